@@ -1,0 +1,53 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnuGetgpx As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetkml As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetPosFrom As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetPIDsLd As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetPIDSRst As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusep10 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuGeoInv As ToolStripMenuItem
+    Public WithEvents mnuGPPC As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusep12 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuDOStoUnix As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuUnixToDOS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuMacToDOS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSep14 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuGarminToHH As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuConvHHToDsc As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusep16 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuConvToRecvr As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuConvert As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSep17 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuRenPhoto As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuRenWODes As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSep18 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuFindProbChar As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTools As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuViewGE As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuViewSelMks As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAVMksByCty As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAVNoCo As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAerialViewNeighbors As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAVTowns As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAVFromFile As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAVT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAV As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuWebBrowzer As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuConv27To83 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuCreateDesFromHgz As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuDiscrepForAll As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetDataSheets As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetElevNGS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetGeiodHts As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuWebToolsGrav As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetHistText As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetPos As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetCounties As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGetTownNGS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGet As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuWebToolsGNIS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuListPhotosOnServer As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuNeighborForAll As System.Windows.Forms.ToolStripMenuItem
+End Class

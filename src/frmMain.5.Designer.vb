@@ -1,0 +1,55 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OFD1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SFD1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents PD1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents ClrD1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents PB As System.Windows.Forms.ProgressBar
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents FtD1 As System.Windows.Forms.FontDialog
+    Friend WithEvents FBD1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents mnuRecent As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewPhoto As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDelPhotos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuChgFont As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPosAcc As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileExpBBK As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSupThreeParChk As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPidsByNeighbor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuImportFromDsc As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsAutolabel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDevToolsAnalyze As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuResetSpellCheck As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsAutoResize As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAutoCrop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGeographically As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListPhotoIDBHardDrive As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRenWSerfil As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGetSPCZones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuChange As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuChgCoByPoly As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuChgFiModDt As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCreate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCreCSVRestart As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuMkDesFromRestart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewPhotoAttrib As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListAllPhotos As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents sbStatusBar As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents mnuToolsRenumBFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGetPosOpusBFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuChkDestroyed As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSup9000Chk As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFixCounty As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSendTR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDelAllCurText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintForm1 As Microsoft.VisualBasic.PowerPacks.Printing.PrintForm
+    Friend WithEvents mnuNGSTools As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemAgcyNYrSet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemoveAlias As System.Windows.Forms.ToolStripMenuItem
+End Class

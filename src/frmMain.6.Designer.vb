@@ -1,0 +1,49 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuRemDup27Recs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemHistTextForAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemStockPhrases As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRenByPid As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNGSToolsList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListMkAttr As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNGSToolsListStatesAndCounties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListUIDsAndPIDs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuStaStateName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemOrigSetData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuImportByCORSID As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewAccuracies As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNGSToolsGet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNGSToolsGetData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNGSToolsChange As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNGSToolsChangeUdgMk As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNGSToolsChg30Codes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNGSToolsImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNGSToolsImportMkAttribFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUpdtBFileOrtho As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuChkMkAttrib As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGetUIDs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTestURLs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsUpdtRinex As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSep6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuToolsListRINEXInfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListBlankCondCodes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListMkAttrFromFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListMkAttrFromIDB As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDevToolGetEmail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemSetClassForLandmks As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListBBKInfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuExpHistText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemCoOutUS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListRecByAgcy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuListHHPosInHText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpRegister As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFixMTCat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGetEmailsDSWorldUsers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGetEmailsWebUsers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGetPBUsers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuChkEmailRec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAutoClip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGetFPR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDelVMNum As System.Windows.Forms.ToolStripMenuItem
+End Class

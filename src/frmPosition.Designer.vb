@@ -1,0 +1,49 @@
+Partial Class frmPosition
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents txtCorrSn As System.Windows.Forms.TextBox
+    Public WithEvents txtCorrNE As System.Windows.Forms.TextBox
+    Public WithEvents txtStdh As System.Windows.Forms.TextBox
+    Public WithEvents txtStdE As System.Windows.Forms.TextBox
+    Public WithEvents txtStdN As System.Windows.Forms.TextBox
+    Public WithEvents lblCorrNE As System.Windows.Forms.Label
+    Public WithEvents lblStdh As System.Windows.Forms.Label
+    Public WithEvents StdE As System.Windows.Forms.Label
+    Public WithEvents lblStdN As System.Windows.Forms.Label
+    Public WithEvents FraGPS As System.Windows.Forms.GroupBox
+    Public WithEvents txtPack As System.Windows.Forms.TextBox
+    Public WithEvents cboTransCode As System.Windows.Forms.ComboBox
+    Public WithEvents lblPack As System.Windows.Forms.Label
+    Public WithEvents lblTranCode As System.Windows.Forms.Label
+    Public WithEvents fraLagacy As System.Windows.Forms.GroupBox
+    Public WithEvents cboZone_5 As System.Windows.Forms.ComboBox
+    Public WithEvents cboZone_4 As System.Windows.Forms.ComboBox
+    Public WithEvents cboZone_3 As System.Windows.Forms.ComboBox
+    Public WithEvents cboZone_2 As System.Windows.Forms.ComboBox
+    Public WithEvents cboZone_1 As System.Windows.Forms.ComboBox
+    Public WithEvents fraZones As System.Windows.Forms.GroupBox
+    Public WithEvents cmdClear As System.Windows.Forms.Button
+    Public WithEvents cboGeoidModel As System.Windows.Forms.ComboBox
+    Public WithEvents cboGeoidSource As System.Windows.Forms.ComboBox
+    Public WithEvents txtGeoidHt As System.Windows.Forms.TextBox
+    Public WithEvents lblGeoidModel As System.Windows.Forms.Label
+    Public WithEvents lblGeoidSource As System.Windows.Forms.Label
+    Public WithEvents lblGHt As System.Windows.Forms.Label
+    Public WithEvents fraGeoid As System.Windows.Forms.GroupBox
+    Public WithEvents cboEDatum As System.Windows.Forms.ComboBox
+    Public WithEvents cboESource As System.Windows.Forms.ComboBox
+    Public WithEvents cboETech As System.Windows.Forms.ComboBox
+    Public WithEvents cboEClass As System.Windows.Forms.ComboBox
+    Public WithEvents cboEOrder As System.Windows.Forms.ComboBox
+    Public WithEvents txtEHt As System.Windows.Forms.TextBox
+    Public WithEvents txtEEpoch As System.Windows.Forms.TextBox
+    Public WithEvents txtEAdjDt As System.Windows.Forms.TextBox
+    Public WithEvents lblEHt As System.Windows.Forms.Label
+    Public WithEvents lblEDatum As System.Windows.Forms.Label
+    Public WithEvents lblESource As System.Windows.Forms.Label
+    Public WithEvents lblEAdj As System.Windows.Forms.Label
+    Public WithEvents lblETech As System.Windows.Forms.Label
+    Public WithEvents lblEClass As System.Windows.Forms.Label
+    Public WithEvents lblEOrder As System.Windows.Forms.Label
+    Public WithEvents lblEEpoch As System.Windows.Forms.Label
+End Class
