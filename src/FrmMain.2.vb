@@ -94,7 +94,7 @@ Partial Friend Class frmMain
     ''' </summary>
     Dim strRXD As String = ""
     Dim FTPCommand As String = ""
-    Dim DatFile As String = ""
+    Public DatFile As String = ""
     ''' <summary>
     ''' This browser form is created with every main window, before InitializeComponent runs, and
     ''' exists whether or not it is ever shown.

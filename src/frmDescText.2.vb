@@ -83,5 +83,5 @@ Partial Friend Class frmDescText
     ''' </summary>
     Dim strLastDTxt As String = ""
     Dim strFromTown As String = ""
-    Dim strOrigText As String = ""
+    Public strOrigText As String = ""
 End Class

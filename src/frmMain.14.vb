@@ -112,8 +112,8 @@ DispErr:
                 Latlng(X) = Microsoft.VisualBasic.Left(Desc.Latitude, 2) & "-" & Mid(Desc.Latitude, 3, 2) & "-" & Mid(Desc.Latitude, 5, 4) & "_" &
                 Microsoft.VisualBasic.Left(Desc.Longitude, 3) & "-" & Mid(Desc.Longitude, 4, 2) & "-" & Mid(Desc.Longitude, 6, 4)
                 If X = 1000 Then
-                    SleepTime = Timer + 30
-                    Do While SleepTime < Timer
+                    SleepTime = DateAndTime.Timer + 30
+                    Do While SleepTime < DateAndTime.Timer
 
                     Loop
                 End If

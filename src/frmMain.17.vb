@@ -245,7 +245,7 @@ ErrHandler:
         If frmOptions.Tag = "" Then Exit Sub
 
         ' The first two characters of the chosen entry are the state code sent to the service.
-        varstate = Left(frmOptions.cboChoices.Text, 2)
+        varstate = VB.Left(frmOptions.cboChoices.Text, 2)
         ToolStripStatusLabel1.Text = "Retrieving data..."
         Cursor.Current = Cursors.WaitCursor
         idb = BaseUrl & "/retrieveMarkData/stcity?ST=" & varstate

@@ -84,8 +84,8 @@ Err_Handler:
         Text = "WINDESC - " & DesFile
         ' This drops the last four characters, so it expects a four-character extension such as
         ' ".des". For example, "C:\m\a.des" becomes "C:\m\a.inx".
-        InxFile = Left(DesFile, Len(DesFile) - 4) & ".inx"
-        BbkFile = Left(DesFile, Len(DesFile) - 4) & ".ha"
+        InxFile = Strings.Left(DesFile, Len(DesFile) - 4) & ".inx"
+        BbkFile = Strings.Left(DesFile, Len(DesFile) - 4) & ".ha"
         strNewDesFile = System.IO.Path.GetDirectoryName(DesFile) & "\"
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", strNewDesFile)
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullname", OFD1.FileName)

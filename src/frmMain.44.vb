@@ -347,7 +347,7 @@ WarningErrorHandler:
                 ReDim Preserve aryList(CInt(y - 2))
                 ' The designation is cut to 30 characters. With the separator space, that matches
                 ' the 31 columns the header gives DESIGNATION plus 20 spaces.
-                aryList(y - 2) = Desc.SSNum & " " & Desc.Pid & " " & Left(Desc.Designation, 30) _
+                aryList(y - 2) = Desc.SSNum & " " & Desc.Pid & " " & Strings.Left(Desc.Designation, 30) _
                 & " " & Desc.Latitude & " " & Desc.Longitude & " " & Desc.Country & " " & Desc.State & " " & Desc.County
             Next y
 

@@ -1,4 +1,4 @@
-Partial Public Class frmMain
+Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' Rewrites the two station numbers in each GFile C record (columns 2-5 and 6-9) to the BFile

@@ -30,7 +30,7 @@ Partial Friend Class frmMain
 
         i = FreeFile()
         txt = txt & "SSN   DESIGNATION                     SC  O  N" & vbCrLf
-        FileOpen(i, DesFile, OpenMode.Random, Len:=DescLen)
+        FileOpen(i, DesFile, OpenMode.Random, RecordLength:=DescLen)
         For J = 2 To I1
             FileGet(i, Desc, J)
 
@@ -135,7 +135,7 @@ ErrHandler:
 
             i = FreeFile()
             [cstr] = [cstr] & "SSN   DESIGNATION                     RP" & vbCrLf
-            FileOpen(i, DesFile, OpenMode.Random, Len:=k)
+            FileOpen(i, DesFile, OpenMode.Random, RecordLength:=k)
             For J = 2 To I1
                 FileGet(i, Desc, J)
 
@@ -242,7 +242,7 @@ ErrHandler:
         DescLinesRead = FileLen(DesFile) / DescLen
 
         j = FreeFile()
-        FileOpen(j, DesFile, OpenMode.Random, Len:=DescLen)
+        FileOpen(j, DesFile, OpenMode.Random, RecordLength:=DescLen)
         For i = 2 To DescLinesRead
             FileGet(j, Desc, i)
             If Desc.LoadThisDesc = "N" Then
@@ -393,7 +393,7 @@ ErrHandler:
         End If
 
         j = FreeFile()
-        FileOpen(j, DesFile, OpenMode.Random, Len:=RecordLen)
+        FileOpen(j, DesFile, OpenMode.Random, RecordLength:=RecordLen)
         txt = "SSN   DESIGNATION" & vbCrLf & vbCrLf
 
         For i = 2 To rLinesRead

@@ -1673,7 +1673,7 @@ WriteErr:
     ''' count and width. intMode picks view, edit or all-character display, each either modal or
     ''' not.
     ''' </summary>
-    Public Sub ViewFile(ByRef FName As String, ByVal blnFile As Boolean, ByVal intMode As Int16, ByVal strCaption As String, _
+    Public Sub ViewFile(ByRef FName As String, ByVal blnFile As Boolean, Optional ByVal intMode As Int16 = 0, Optional ByVal strCaption As String = "", _
      Optional ByVal strOrient As String = "P", Optional ByVal blnWordWrap As Boolean = False, _
      Optional ByVal blnSort As Boolean = False, Optional blnHighlightO As Boolean = False, Optional strExt As String = "txt")
 
@@ -1842,7 +1842,7 @@ SubErr:
     ''' Keeps only the last error: each call overwrites the five values in the program's registry
     ''' settings. The time is stored as "yyyyMMdd-HHmm".
     ''' </summary>
-    Public Sub SaveErrorInfo(ByVal strErrorDescription As String, ByVal strErrMsg As String, ByVal strFormName As String, ByVal strAction As String)
+    Public Sub SaveErrorInfo(ByVal strErrorDescription As String, Optional ByVal strErrMsg As String = "", Optional ByVal strFormName As String = "", Optional ByVal strAction As String = "", Optional ByVal strErrType As String = "")
         Try
             SaveSetting(My.Application.Info.Title, "ErrorInfo", "LastErrDesc", strErrorDescription)
             SaveSetting(My.Application.Info.Title, "ErrorInfo", "LastErrMsg", strErrMsg)

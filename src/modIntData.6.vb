@@ -177,8 +177,8 @@ Partial Module modIntData
                     x4 += 10
                     frmMain.sbStatusBar.Items(0).Text = "Unable to connect.  Retrying in " & x4.ToString & " secs."
                     Dim x5 As Double
-                    x5 = Timer + x4
-                    Do While Timer < x5
+                    x5 = DateAndTime.Timer + x4
+                    Do While DateAndTime.Timer < x5
                     Loop
                     GetIntData(strURL, strIDBData, gblTimeOut, 0, ErrMsg)
                     If ErrMsg = "" Then
@@ -320,8 +320,8 @@ Partial Module modIntData
 					x4 = x4 + 10
                     frmMain.sbStatusBar.Items(0).Text = "Unable to connect.  Retrying in " & x4.ToString & " secs."
 					Dim x5 As Double
-					x5 = Timer + x4
-					Do While Timer < x5
+					x5 = DateAndTime.Timer + x4
+					Do While DateAndTime.Timer < x5
 					Loop
 					GetIntData(strURL, strIDBData, gblTimeOut, 0, ErrMsg)
 					If ErrMsg = "" Then
@@ -596,8 +596,8 @@ Partial Module modIntData
 			x3 = x3 + 100
 			
 			' Pauses two seconds between batches.
-			Dim dblEnd As Double = Timer + 2
-			Do While Timer < dblEnd
+			Dim dblEnd As Double = DateAndTime.Timer + 2
+			Do While DateAndTime.Timer < dblEnd
 			Loop
 			
 		Next

@@ -1397,8 +1397,8 @@ ERR_TRAP:
                             DelPhotoOnServer(arrPhotoPID(0), objDRG.Cells(5).Value, strResp, ErrMsg)
                             ' Timer is seconds since midnight. This loop holds the UI thread for
                             ' one second between server calls.
-                            sngTimeOut = Timer
-                            Do Until Timer - sngTimeOut >= 1
+                            sngTimeOut = DateAndTime.Timer
+                            Do Until DateAndTime.Timer - sngTimeOut >= 1
                             Loop
                             ' The response must equal the literal "Sucess" exactly. Any other text
                             ' counts as a failure, and the delete is retried once after a 3 second
@@ -1406,8 +1406,8 @@ ERR_TRAP:
                             If strResp = "Sucess" Then
                                 IDCount += 1
                             Else
-                                sngTimeOut = Timer
-                                Do Until Timer - sngTimeOut >= 3
+                                sngTimeOut = DateAndTime.Timer
+                                Do Until DateAndTime.Timer - sngTimeOut >= 3
                                 Loop
                                 DelPhotoOnServer(arrPhotoPID(0), objDRG.Cells(5).Value, strResp, ErrMsg)
                                 If strResp = "Sucess" Then
