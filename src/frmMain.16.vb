@@ -662,10 +662,10 @@ Partial Friend Class frmMain
                             Call PCGPLC(strProjParams, dblLat, dblLong, dblNorth, dblEast, dblFalseNorthing, dblFalseEasting)
                         ElseIf Microsoft.VisualBasic.Mid(strProjParams, 225, 2) = "TM" Then
                             Call PCGPTM(strProjParams, dblLat, dblLong, dblNorth, dblEast, dblFalseNorthing, dblFalseEasting)
-                        ElseIf Microsoft.VisualBasic.Mid(strProjParams, 225, 2) = "TM" Then
+                        ElseIf Microsoft.VisualBasic.Mid(strProjParams, 225, 2) = "OM" Then
                             Call PCGPOM(strProjParams, dblLat, dblLong, dblNorth, dblEast, dblFalseNorthing, dblFalseEasting)
                         End If
-                        RadToDMS(dblLat, Desc.Latitude, 4, 5, False, True)
+                        RadToDMS(dblLat, Desc.Latitude, 4, 5, False, False)
                         RadToDMS(dblLong, Desc.Longitude, 4, 5, False, True)
                     End If
 

@@ -318,6 +318,9 @@ ErrHandler:
 
         dlgLatLonRad.ShowDialog()
         If dlgLatLonRad.Tag = "" Then Exit Sub
+        RadLat = Trim(dlgLatLonRad.txtLat.Text)
+        RadLng = Trim(dlgLatLonRad.txtLon.Text)
+        RadMi = Trim(dlgLatLonRad.txtRadius.Text)
 
         ' Mid skips the leading hemisphere letter. The degree limit is 90 for latitude and 360 for
         ' longitude.

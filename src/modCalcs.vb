@@ -93,21 +93,24 @@ Public Module modCalcs
         Return Join(lines, vbCrLf)
     End Function
 
+    ''' <summary>Radians from degrees.</summary>
     Public Function DegToRad(ByVal d As Double) As Double
         Return d * Math.PI / 180.0
     End Function
 
+    ''' <summary>Degrees from radians.</summary>
     Public Function RadToDeg(ByVal r As Double) As Double
         Return r * 180.0 / Math.PI
     End Function
 
-    ''' <summary>Radians from packed dddmmss.sss text or spaced "ddd mm ss.sss"; a leading "-" is south/east.</summary>
+    ''' <summary>Radians from packed dddmmss.sss text, or "ddd mm ss.sss" / "ddd-mm-ss.sss"
+    ''' separated by blanks or dashes; a leading "-" is south/east.</summary>
     Public Function DMSToRad(ByVal s As String) As Double
         Dim d, m, sec As Double
         s = Trim(RemNull(s))
         Dim sign As Double = 1
-        If Strings.Left(s, 1) = "-" Then sign = -1 : s = Mid(s, 2)
-        Dim parts() As String = Split(Text.RegularExpressions.Regex.Replace(s, " +", " "), " ")
+        If Strings.Left(s, 1) = "-" Then sign = -1 : s = Trim(Mid(s, 2))
+        Dim parts() As String = Split(Text.RegularExpressions.Regex.Replace(s, "[ -]+", " "), " ")
         If UBound(parts) >= 1 Then
             d = Val(parts(0)) : m = Val(parts(1))
             If UBound(parts) >= 2 Then sec = Val(parts(2))
@@ -121,8 +124,9 @@ Public Module modCalcs
         Return sign * DegToRad(d + m / 60.0 + sec / 3600.0)
     End Function
 
-    ''' <summary>Radians as text: Fmt 4 = packed ddmmss.s (dddmmss.s when IsLon), 3 = "ddd mm ss.s";
-    ''' nDec decimals of seconds.</summary>
+    ''' <summary>Radians as text with nDec decimals of seconds. Fmt 4 = packed ddmmss.s,
+    ''' 3 = "dd-mm-ss.s", 5 = a label dd°mm'ss". Degrees get 3 digits when IsLon
+    ''' (longitudes, some azimuths); blnSign puts "-" before a negative angle.</summary>
     Public Sub RadToDMS(ByVal rad As Double, ByRef strOut As String, ByVal intFmt As Short, ByVal nDec As Short, ByVal blnSign As Boolean, ByVal IsLon As Boolean)
         Dim deg As Double = Math.Abs(RadToDeg(rad))
         Dim secs As Double = Math.Round(deg * 3600.0, nDec, MidpointRounding.AwayFromZero)
@@ -131,11 +135,15 @@ Public Module modCalcs
         Dim sec As Double = secs - d * 3600.0 - m * 60.0
         Dim secFmt As String = "00" & If(nDec > 0, "." & New String("0"c, nDec), "")
         Dim sg As String = If(blnSign And rad < 0, "-", "")
-        If intFmt = 4 Then
-            strOut = sg & d.ToString(If(IsLon, "000", "00")) & m.ToString("00") & sec.ToString(secFmt)
-        Else
-            strOut = sg & d.ToString(If(IsLon, "000", "00")) & " " & m.ToString("00") & " " & sec.ToString(secFmt)
-        End If
+        Dim degFmt As String = If(IsLon, "000", "00")
+        Select Case intFmt
+            Case 4
+                strOut = sg & d.ToString(degFmt) & m.ToString("00") & sec.ToString(secFmt)
+            Case 5
+                strOut = sg & d.ToString & ChrW(176) & m.ToString("00") & "'" & sec.ToString(secFmt) & Chr(34)
+            Case Else
+                strOut = sg & d.ToString(degFmt) & "-" & m.ToString("00") & "-" & sec.ToString(secFmt)
+        End Select
     End Sub
 
 End Module

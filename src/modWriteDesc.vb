@@ -239,7 +239,7 @@ Public Module modWriteDesc
     End Sub
 
     Private Function BlankRecord() As DescRecord
-        Dim o As Object = New DescRecord
+        Dim o As ValueType = New DescRecord
         For Each f As Reflection.FieldInfo In GetType(DescRecord).GetFields()
             f.SetValue(o, "")
         Next
@@ -248,7 +248,7 @@ Public Module modWriteDesc
 
     ''' <summary>Converts a record read from an older file to the current field conventions.</summary>
     Public Function V4Desc(ByVal d As DescRecord) As DescRecord
-        Dim o As Object = d
+        Dim o As ValueType = d
         For Each f As Reflection.FieldInfo In GetType(DescRecord).GetFields()
             If f.GetValue(o) Is Nothing Then f.SetValue(o, "")
         Next
@@ -526,5 +526,38 @@ Public Module modWriteDesc
         Buf = If(n > 0, Space(CInt(n)), "")
         If n > 0 Then FileGet(FileNum, Buf)
     End Sub
+
+    ''' <summary>
+    ''' The designation without the trailing words that repeat the setting data: the 4-digit year
+    ''' found in strYrSet ("1934" or "19340615"), the agency symbol, the logo agency and the county
+    ''' ("X", "X COUNTY", "X CO"), removed from the end one at a time (any case), with a comma or
+    ''' dash left before them, until none is left: "K 123 USGS 1934" -> "K 123". The rest is kept
+    ''' as written (trimmed); a designation that is only such a word is kept. strStamping and the
+    ''' two flags are not used.
+    ''' </summary>
+    Public Function ShortDesi(ByVal strDesig As String, ByVal strYrSet As String, ByVal strCounty As String, ByVal strAgency As String,
+                              ByVal strStamping As String, ByVal strLogo As String, ByVal blnOpt1 As Boolean, ByVal blnOpt2 As Boolean) As String
+        Dim d As String = Trim(RemNull(strDesig))
+        Dim tails As New List(Of String)
+        Dim yr As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(RemNull(strYrSet), "\d{4}")
+        If yr.Success Then tails.Add(yr.Value)
+        For Each a As String In {strAgency, strLogo}
+            If Trim(RemNull(a)) <> "" Then tails.Add(UCase(Trim(RemNull(a))))
+        Next
+        Dim c As String = UCase(Trim(RemNull(strCounty)))
+        If c <> "" Then tails.AddRange({c & " COUNTY", c & " CO", c})
+        Dim changed As Boolean = True
+        Do While changed
+            changed = False
+            For Each t As String In tails
+                If UCase(d).EndsWith(" " & t) Then
+                    d = Strings.Left(d, Len(d) - Len(t) - 1).TrimEnd(" "c, ","c, "-"c)
+                    changed = True
+                    Exit For
+                End If
+            Next
+        Loop
+        Return d
+    End Function
 
 End Module
