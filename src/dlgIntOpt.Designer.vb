@@ -114,7 +114,7 @@ Partial Class dlgIntOpt
         Me.MinimizeBox = False
         Me.Name = "dlgIntOpt"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Import Options"
         Me.ResumeLayout(False)
 

@@ -108,7 +108,7 @@ Partial Class frmSelectPoints
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmSelectPoints"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = ""
         Me.ResumeLayout(False)
 

@@ -17,6 +17,19 @@ Namespace My
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.WinDesc.frmMain
+            AddHandler Global.System.Windows.Forms.Application.Idle, AddressOf EnableAfterModal
+        End Sub
+
+        ' Mono leaves the owner of a modal dialog disabled when the dialog ends with Hide(), as
+        ' the program's dialogs do: once no modal form is showing, the forms are enabled again.
+        Private Sub EnableAfterModal(ByVal sender As Object, ByVal e As Global.System.EventArgs)
+            Dim forms As Global.System.Windows.Forms.FormCollection = Global.System.Windows.Forms.Application.OpenForms
+            For Each f As Global.System.Windows.Forms.Form In forms
+                If f.Visible AndAlso f.Modal Then Exit Sub
+            Next
+            For Each f As Global.System.Windows.Forms.Form In forms
+                If Not f.Enabled Then f.Enabled = True
+            Next
         End Sub
     End Class
 End Namespace

@@ -5,30 +5,10 @@ Imports Xunit
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class RecordLayerTests
-    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "windesc-tests-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Dir As String = NewDir()
 
-    Public Sub New()
-        Directory.CreateDirectory(Dir)
-    End Sub
-
-    ''' <summary>A .des with its header and the given marks (SSN, PID, designation).</summary>
-    Friend Function MakeDes(ParamArray marks() As String) As String
-        Dim f As String = Path.Combine(Dir, "job.des")
-        Dim err As String = "", isNew As Boolean
-        DesFile = f
-        ClearDescVariable()
-        Desc.DescriptiveText = "PROJECT"
-        WriteRecord(f, 0, isNew, err)
-        For Each m As String In marks
-            Dim p() As String = m.Split("|"c)
-            ClearDescVariable()
-            Desc.Pid = p(1)
-            Desc.Designation = p(2)
-            WriteRecord(f, CShort(p(0)), isNew, err)
-            Assert.Equal("", err)
-        Next
-        ReIndex(f, err)
-        Return f
+    Private Function MakeDes(ParamArray marks() As String) As String
+        Return TestFiles.MakeDes(Path.Combine(Dir, "job.des"), marks)
     End Function
 
     <Fact>
