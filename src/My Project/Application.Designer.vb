@@ -12,6 +12,12 @@ Namespace My
             Me.EnableVisualStyles = True
             Me.SaveMySettingsOnExit = False
             Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+            ' On Mono the user's application-data folder (~/.config) has no "Roaming" part, so
+            ' modFU.Main would take the program's own folder for its working files, which File >
+            ' Delete Temporary Files empties. It is put under ~/AppData/Roaming as the code expects.
+            If Global.System.Environment.OSVersion.Platform = Global.System.PlatformID.Unix Then
+                Global.System.Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Global.System.IO.Path.Combine(Global.System.Environment.GetFolderPath(Global.System.Environment.SpecialFolder.UserProfile), "AppData", "Roaming"))
+            End If
         End Sub
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
