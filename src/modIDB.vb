@@ -276,7 +276,7 @@ Public Module modIDB
 
     ''' <summary>
     ''' The e-mail addresses (one per line, sorted, unique) of the submitters of the marks in
-    ''' DesFile whose Software code is strKind ("D" DSWorld, "O" web, "P" PB). ErrMsg "" = OK.
+    ''' DesFile whose Software code is strKind (the web import sets "O"). ErrMsg "" = OK.
     ''' </summary>
     Public Sub GetEmails(ByVal strKind As String, ByRef strEmails As String, ByRef ErrMsg As String)
         Dim fn As Integer = 0, lst As New List(Of String)
