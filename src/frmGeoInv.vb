@@ -56,7 +56,7 @@ Friend Class frmGeoInv
             'Display results
             RadToDMS(Latitude, LatStr, 4, 5, False, False)
             txtToLat.Text = LatStr
-            RadToDMS(Longitude, LatStr, 4, 5, True, False)
+            RadToDMS(Longitude, LatStr, 4, 5, True, True)
             txtToLon.Text = LatStr
 
             RadToDMS(BkAz, LatStr, 3, 1, True, False)

@@ -341,7 +341,7 @@ ErrHandler:
 
             'Use arrSites later to get the STATION data
             For intCtr = LBound(arrStateSites) To UBound(arrStateSites)
-                vURL = "ftp://www.ngs.noaa.gov/cors/coord/coord_08/" & LCase(arrStateSites(intCtr)) & "_08.coord.txt"
+                vURL = BaseFtp & "/cors/coord/coord_08/" & LCase(arrStateSites(intCtr)) & "_08.coord.txt"
                 FtpDnldFile("anonymous", "ftpuser@mail.example", CStr(vURL), strDestFolder, LCase(arrStateSites(intCtr)) & "_08.coord.txt", False, strMsg)
                 ' The first failed download stops the remaining downloads.
                 If strMsg <> "" Then Exit For

@@ -1,0 +1,145 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports System.Xml
+Imports WinDesc
+Imports Xunit
+
+''' <summary>Geodesy, plot and maps: Geodetic Forward/Inverse, GPPC, File > Plot, Aerial View, the
+''' browser and the CORS centroid. Reference values from PROJ (cs2cs, geod) on GRS 80.</summary>
+Public Class Issue11Tests
+    Private ReadOnly Dir As String = NewDir()
+    Private Const Alpha As String = "1|ALPHA|381344.20065|0771154.16835"
+    Private Const Bravo As String = "2|BRAVO|390000.00000|0763000.00000"
+
+    ''' <summary>A .des of marks "SSN|designation|lat|lon" (packed DMS, N and W) that becomes DesFile.</summary>
+    Private Function MakePosDes(ByVal name As String, ParamArray marks() As String) As String
+        Dim err As String = "", isNew As Boolean
+        Dim f As String = MakeDes(Path.Combine(Dir, name))
+        For Each m As String In marks
+            Dim p() As String = m.Split("|"c)
+            ClearDescVariable()
+            Desc.Designation = p(1)
+            Desc.Latitude = p(2) : Desc.Hemi1 = "N"
+            Desc.Longitude = p(3) : Desc.Hemi2 = "W"
+            WriteRecord(f, CShort(p(0)), isNew, err)
+        Next
+        ReIndex(f, err)
+        WinDesc.My.MyProject.Forms.frmDescription.LoadSSNBox()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub GeodeticInverseAndForwardBetweenTwoMarks()
+        MakePosDes("geo.des", Alpha, Bravo)
+        Dim g As New frmGeoInv
+        g.OptInverse.Checked = True
+        g.cboSSN.Text = "0001" : Run(g, "cbo_Leave", g.cboSSN, EventArgs.Empty)
+        g.cboToSSN.Text = "0002" : Run(g, "cbo_Leave", g.cboToSSN, EventArgs.Empty)
+        Run(g, "cmdCompute_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("105,003.545", g.txtEllpDistM.Text)
+        Assert.Equal("35-10-52.6", g.txtFdAz.Text)
+        Assert.Equal("215-37-01.7", g.txtBkAz.Text)
+
+        ' Forward from ALPHA with that course comes back to BRAVO, longitude with its 3 degree digits.
+        g.OptForward.Checked = True
+        g.txtFdAz.Text = "35-10-52.59"
+        Run(g, "cmdCompute_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(39.0, DMSToDeg(g.txtToLat.Text), 7)
+        Assert.Equal(76.5, DMSToDeg(g.txtToLon.Text), 7)
+        Assert.Equal("076", Strings.Left(g.txtToLon.Text, 3))
+    End Sub
+
+    <Fact>
+    Public Sub GppcShowsStatePlaneLambertAndTransverseMercatorAndUtm()
+        MakePosDes("gppc.des", Alpha, "3|DELTA|391930.12345|0753112.34567")
+        Dim g As New frmGPPC
+        g.Show()
+        g.cboSPCZone.Text = "MD"
+        g.cboSource.Text = "0001"
+        Run(g, "ComputeAll")
+        Assert.Contains("NORTHING     62,434.425 m    EASTING    382,629.883 m", g.txtResults.Text)
+
+        g.cboSPCZone.Text = "DE"
+        g.cboSource.Text = "0003"
+        Run(g, "ComputeAll")
+        Assert.Contains("NORTHING    147,095.179 m    EASTING    191,081.468 m", g.txtResults.Text)
+
+        g.cboSource.Text = "0001"
+        g.cboDestination.Text = "0003"
+        g.cmdSPCUTM.PerformClick()
+        Assert.Contains("NORTHING  4,233,502.353 m    EASTING    307,578.529 m", g.txtResults.Text)
+        Assert.Equal("UTM zone 18", g.lblUTMZone.Text)
+        g.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ObliqueMercatorZoneGoesBothWays()
+        Dim abbr As String = "AK 1", code As String = "", par As String = ""
+        Dim n, e, c, k, lat, lon As Double, msg As String = ""
+        GetZonePar(abbr, code, par)
+        Assert.Equal("5001", code)
+        GPPCZone(par, DMSToRad("573000"), DMSToRad("1343000"), n, e, c, k, msg)
+        Assert.Equal(631079.6648, n, 3)
+        Assert.Equal(768720.0822, e, 3)
+        PCGPOM(par, lat, lon, 631079.6648, 768720.0822, c, k)
+        Assert.Equal(57.5, RadToDeg(lat), 8)
+        Assert.Equal(134.5, RadToDeg(lon), 8)
+    End Sub
+
+    <Fact>
+    Public Sub PlotFileListsBothMarksInTheirUtmZone()
+        MakePosDes("plot.des", Alpha, Bravo)
+        Dim msg As String = "x"
+        CreateUTMFile(msg)
+        Assert.Equal("", msg)
+        Dim lines() As String = File.ReadAllLines(gblAppDataFolder & "UTMCoords.dat")
+        Assert.Equal(2, lines.Length)
+        Assert.Equal("    1 4233502   307579 ALPHA", lines(0).TrimEnd)
+        Assert.Equal("    2 4317847   370109 BRAVO", lines(1).TrimEnd)
+    End Sub
+
+    <Fact>
+    Public Sub AerialViewWritesAPlacemarkPerMarkAndOpensIt()
+        Dim f As String = MakePosDes("aerial.des", Alpha, Bravo)
+        Dim m As New frmMain
+        m.mnuViewGE_Click(Nothing, EventArgs.Empty)
+        Dim kml As String = Path.ChangeExtension(f, ".kml")
+        Assert.Equal(kml, GoogleEarth.OpenedFiles.Last)
+        Dim doc As New XmlDocument
+        doc.Load(kml)
+        Dim ns As New XmlNamespaceManager(doc.NameTable)
+        ns.AddNamespace("k", "http://www.opengis.net/kml/2.2")
+        Dim pts As XmlNodeList = doc.SelectNodes("//k:Placemark", ns)
+        Assert.Equal(2, pts.Count)
+        Assert.Equal("BRAVO", pts(1).SelectSingleNode("k:name", ns).InnerText)
+        Assert.Equal("-76.5,39.0,0", pts(1).SelectSingleNode("k:Point/k:coordinates", ns).InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub ProjectProposalOpensTheBrowserAtTheBaseUrl()
+        Dim m As New frmMain, msg As String = ""
+        m.CheckLoadFiles(msg)
+        m.mnuProjProp_Click(Nothing, EventArgs.Empty)
+        Dim b As frmBrowser = Application.OpenForms.OfType(Of frmBrowser).Last
+        Assert.Equal("HTTP://127.0.0.1:8085/project_tracking/surveyproposal", b.cboAddress.Text)
+        b.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CorsCentroidOfTheStateSites()
+        Assert.True(IsValidState("md"))
+        Assert.False(IsValidState("XX"))
+        Dim page As String = "    MD" & Space(67) & "ANP1" & Space(17) & "NULL" & vbLf &
+                             "    VA" & Space(67) & "LOY2" & Space(17) & "NULL" & vbLf &
+                             "    MD" & Space(67) & "SAL1" & Space(17) & "NULL" & vbLf
+        Dim ids() As String = Nothing, msg As String = ""
+        ParseHTMLCorsWebPage(page, "MD", ids, msg)
+        Assert.Equal({"ANP1", "SAL1"}, ids)
+        Dim lat() As Double = {DMSToRad("380000"), DMSToRad("390000")}, lon() As Double = {DMSToRad("0760000"), DMSToRad("0760000")}
+        Dim latC, lonC As Double, az() As Double = Nothing, dist() As Double = Nothing
+        Centroid(lat, lon, latC, lonC, az, dist, msg)
+        Assert.Equal(38.5, RadToDeg(latC), 9)
+        Assert.Equal(Math.PI, az(0), 9)
+        Assert.Equal(55505.358, dist(1), 3)
+    End Sub
+End Class
