@@ -102,7 +102,7 @@ Friend Class frmDescEdit
                             End If
                         End If
                     Next j
-                    If CurrentSSN > HighSSN Then
+                    If j > HighSSN Then
                         MsgBox("Search complete!", vbOKOnly, My.Application.Info.Title)
                     End If
                 End If

@@ -218,7 +218,7 @@ Partial Friend Class frmDescText
             For i = 1 To UBound(Cnty)
                 ' The county seat is the place in the given county and state whose flag is "S".
                 ' Only the first match is used.
-                If Dr(i) = strCounty And Ob(i) = strState And MCD(i) = "S" Then
+                If Trim(Dr(i)) = Trim(strCounty) And Ob(i) = strState And MCD(i) = "S" Then
                     If gblUnits = "METERS" Then
                         ' 1.61 is a rounded km-per-mile factor, so KM values are approximate.
                         ' Example: 10.0 MI gives 16.1 KM.
