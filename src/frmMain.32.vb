@@ -124,8 +124,8 @@ ErrHandler:
         FileOpen(aTempFile, gblAppDataFolder & "temp.$$$", OpenMode.Output)
 
         ' Output
-        PrintLine(aTempFile, strHeader1)
-        PrintLine(aTempFile, strHeader2)
+        PrintLine(aTempFile, wp)
+        PrintLine(aTempFile, strHeader)
 
         ' Records
         For i As Short = 1 To 9999

@@ -430,7 +430,7 @@ ErrHand:
 
         ' This is the folder of the selected files, taken up to the last backslash of the first
         ' name.
-        strT = OFD1.FileName.Substring(0, (OFD1.FileName.LastIndexOf("\")))
+        strT = OFD1.FileName.Substring(0, (OFD1.FileName.LastIndexOfAny("\/".ToCharArray)))
 
         If InStr(DesFile, "-rec.des") > 0 Then SaveSetting(My.Application.Info.Title, "Settings", "LastRecDir", strT)
 

@@ -386,7 +386,7 @@ bye:
 
         End If
 
-        tmpDir = OFD1.FileName.Substring(0, OFD1.FileName.LastIndexOf("\"))
+        tmpDir = OFD1.FileName.Substring(0, OFD1.FileName.LastIndexOfAny("\/".ToCharArray))
 
         For Each tmpFile In OFD1.FileNames
 

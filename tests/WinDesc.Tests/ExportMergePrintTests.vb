@@ -1,0 +1,160 @@
+Imports System.IO
+Imports System.Drawing.Printing
+Imports WinDesc
+Imports Xunit
+
+''' <summary>File > Export, File > Merge and File > Print, run through the program's own routines.</summary>
+Public Class ExportMergePrintTests
+    Private ReadOnly Dir As String = NewDir()
+
+    ''' <summary>A .des with a recovered mark with position and height (SSN 1) and a new mark without
+    ''' position (SSN 2); it becomes DesFile and the export file names are set beside it.</summary>
+    Private Function TwoMarks(ByVal name As String) As String
+        Dim f As String = MakeDes(Path.Combine(Dir, name), "1|AB1234|SMITH", "2||JONES")
+        Dim st As Short, isNew As Boolean, err As String = ""
+        ReadRecord(f, st, 1)
+        Desc.DRCode = "R" : Desc.Condition = "G" : Desc.State = "MD" : Desc.County = "HOWARD" : Desc.Country = "US"
+        Desc.Hemi1 = "N" : Desc.Latitude = "391234.56789" : Desc.Hemi2 = "W" : Desc.Longitude = "0764512.34567"
+        Desc.HDat = "83" : Desc.HSource = "A" : Desc.HOrder = "1" : Desc.OHt = "123.456" : Desc.VDatum = "88" : Desc.VSource = "A"
+        Desc.VOrder = "2" : Desc.RcvrDate = "20200115" : Desc.RcvrAgcySymbol = "NGS" : Desc.RPDepth = "10" : Desc.RPUnits = "FT"
+        Desc.SurfMkr = "DB" : Desc.Stamping = "SMITH 1934" : Desc.DescriptiveText = "RECOVERED AS DESCRIBED."
+        WriteRecord(f, 1, isNew, err)
+        ReadRecord(f, st, 2)
+        Desc.DRCode = "D" : Desc.Condition = "S" : Desc.State = "MD" : Desc.County = "HOWARD"
+        Desc.MonDate = "20230301" : Desc.MonAgcySymbol = "NGS" : Desc.RcvrDate = "20230301" : Desc.RcvrAgcySymbol = "NGS"
+        Desc.DescriptiveText = "THE MARK IS 1 KM NORTH OF TOWN." & vbCrLf & "IT IS A DISK." & vbCrLf & "SET IN ROCK."
+        WriteRecord(f, 2, isNew, err)
+        ReIndex(f, err)
+        Dim b As String = Strings.Left(f, Len(f) - 4)
+        InxFile = b & ".inx" : CSVFile = b & ".csv" : POIFile = b & "_poi.csv" : CTFile = b & "-ct.txt" : ErrFile = b & ".err"
+        Return f
+    End Function
+
+    Private Function Rec(ByVal f As String, ByVal ssn As Short) As DescRecord
+        Dim st As Short
+        ReadRecord(f, st, ssn)
+        Assert.Equal(0S, st)
+        Return Desc
+    End Function
+
+    <Fact>
+    Public Sub DFileExportReadsBackIntoAnEqualDes()
+        Dim des As String = TwoMarks("d.des"), dsc As String = Path.Combine(Dir, "d.dsc"), err As String = ""
+        ExportDscFile(des, {"", "0002 JONES", "0001 SMITH"}, dsc)
+        Dim des2 As String = Path.Combine(Dir, "back.des")
+        ImportDFile(dsc, des2, True, err)
+        Assert.Equal("", err)
+        ReIndex(des2, err)
+        For Each s As Short In {1S, 2S}
+            Dim a As DescRecord = Rec(des, s), b As DescRecord = Rec(des2, s)
+            For Each fi As Reflection.FieldInfo In GetType(DescRecord).GetFields()
+                Assert.True(RTrim(RemNull(fi.GetValue(a))) = RTrim(RemNull(fi.GetValue(b))), fi.Name & ": " & fi.GetValue(b))
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DsdataExportReadsBackWithGetDsht()
+        Dim des As String = TwoMarks("ds.des"), dat As String = Path.Combine(Dir, "ds.dat"), err As String = ""
+        Dim a As DescRecord = Rec(des, 1)
+        gblAppDataFolder = Dir & "/"
+        Dim p As New frmPlot
+        SetField(p, "SnapPt", 1S)
+        p.mnuDSht_Click(p, EventArgs.Empty)
+        Dim lines() As String = File.ReadAllLines(gblAppDataFolder & "temp.$$$")
+        ClearDescVariable()
+        GetDsht("AB1234", lines, 0, True, True, True, True, err)
+        Assert.Equal("", err)
+        For Each n As String In {"Pid", "Designation", "State", "County", "Latitude", "Hemi1", "Longitude", "Hemi2", "HSource", "HOrder", "OHt", "VDatum", "VSource", "VOrder", "RcvrDate", "RcvrAgcySymbol", "Condition", "DRCode", "RPDepth", "RPUnits", "SurfMkr", "Stamping"}
+            Dim fi As Reflection.FieldInfo = GetType(DescRecord).GetField(n)
+            Assert.True(Trim(RemNull(fi.GetValue(a))) = Trim(RemNull(fi.GetValue(Desc))), n & ": " & fi.GetValue(Desc))
+        Next
+        Assert.Contains("RECOVERED AS DESCRIBED.", Desc.HistoricalText)
+    End Sub
+
+    <Fact>
+    Public Sub IndexListsBothMarks()
+        TwoMarks("i.des")
+        Dim err As String = ""
+        Dim m As New frmMain
+        m.mnuViewInx_Click(m.mnuViewInx, EventArgs.Empty)
+        Dim t As String = File.ReadAllText(InxFile)
+        Assert.Contains("0001 AB1234 SMITH", t)
+        Assert.Contains("0002        JONES", t)
+        ExportCSV(err, False, True)
+        Dim c() As String = File.ReadAllLines(CSVFile)
+        Assert.Equal(3, c.Length)
+        Assert.StartsWith("0001,AB1234,""SMITH"",N391234.56789,W0764512.34567,39.2096022,-76.7534294,", c(1))
+    End Sub
+
+    <Fact>
+    Public Sub BbkFileReadsBackThroughTheBFileImport()
+        Dim des As String = TwoMarks("b.des"), bbk As String = Path.Combine(Dir, "b_bbk.txt"), err As String = ""
+        ExportBfl(bbk, {"0001", "0002"}, False, err)
+        Assert.Equal("", err)
+        Dim l() As String = File.ReadAllLines(bbk)
+        Assert.Equal("*80*0001SMITH", Mid(l(1), 7, 13))
+        Assert.Equal("39123456789N076451234567W", Mid(l(1), 45, 25))
+        Assert.Equal("123456", Trim(Mid(l(2), 17, 7)))
+        Dim st As Short, isNew As Boolean
+        ReadRecord(des, st, 1)
+        Desc.Latitude = "" : Desc.Longitude = "" : Desc.OHt = ""
+        WriteRecord(des, 1, isNew, err)
+        Dim n1, n2, n3 As Integer
+        ImportBFile(bbk, "SSN", n1, n2, n3, err)
+        Assert.Equal("", err)
+        Dim a As DescRecord = Rec(des, 1)
+        Assert.Equal("391234.56789", Trim(a.Latitude))
+        Assert.Equal("0764512.34567", Trim(a.Longitude))
+        Assert.Equal(123.456, Val(a.OHt), 3)
+    End Sub
+
+    <Fact>
+    Public Sub MergeAppendsTheMarksAndRenumbersThemWhenSSNsAreDisregarded()
+        Dim other As String = MakeDes(Path.Combine(Dir, "other.des"), "1|CD5678|BROWN")
+        Dim des As String = TwoMarks("m.des"), err As String = ""
+        Dim fn As Integer = OpenDesMap(des, Nothing, 0)
+        MergeFile(CShort(fn), other, False, err)
+        FileSystem.FileClose(fn)
+        Assert.Equal("", err)
+        ReIndex(des, err)
+        Assert.Equal("BROWN", Trim(Rec(des, 3).Designation))
+        Assert.Equal("SMITH", Trim(Rec(des, 1).Designation))
+        RenumberdesSSNs(Path.Combine(Dir, "m_Renum.txt"), err)
+        Assert.Equal("", err)
+        Assert.Equal(3S, HighSSN)
+    End Sub
+
+    <Fact>
+    Public Sub PrintReachesThePageEventWithEveryLine()
+        Dim m As New frmMain
+        Dim t As String = Path.Combine(Dir, "list.txt")
+        File.WriteAllLines(t, Enumerable.Range(1, 60).Select(Function(i) "LINE " & i).ToArray)
+        Dim arr() As String = Nothing, typ As String = "", err As String = ""
+        FTA(t, arr, typ, err, False)
+        m.arrPrint = arr
+        m.PF = New System.Drawing.Font("Courier New", 12.0!)
+        SetField(m, "intMaxLines", 50S)
+        m.PrintDocument1.PrintController = New PreviewPrintController
+        m.PrintDocument1.Print()
+        Assert.Equal(CLng(UBound(arr)), CLng(m.GetType().GetField("intArrayIndex", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(m)))
+        Assert.Equal(2S, CShort(m.GetType().GetField("intPgNum", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(m)))
+    End Sub
+
+    <Fact>
+    Public Sub WaypointExportsLeaveOutTheMarkWithoutPosition()
+        TwoMarks("w.des")
+        Dim err As String = ""
+        ExportPOI(err)
+        Assert.Equal("", err)
+        Dim p() As String = File.ReadAllLines(POIFile)
+        Assert.Equal(1, p.Length)
+        Assert.StartsWith("-76.7534294,39.2096022,""SMITH""", p(0))
+        Dim mxLat, mnLon, mnLat, mxLon, span As Double, ns As String = "", ew As String = ""
+        Dim la(9999), lo(9999) As Double
+        GetLatLonLimits(DesFile, mnLat, mnLon, mxLat, mxLon, span, ns, ew, la, lo)
+        Assert.Equal(39.2096022, mnLat, 6)
+        Assert.Equal(76.7534294, mxLon, 6)
+        Assert.Equal("W", ew)
+    End Sub
+End Class
