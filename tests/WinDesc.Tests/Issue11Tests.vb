@@ -11,6 +11,10 @@ Public Class Issue11Tests
     Private Const Alpha As String = "1|ALPHA|381344.20065|0771154.16835"
     Private Const Bravo As String = "2|BRAVO|390000.00000|0763000.00000"
 
+    Public Sub New()
+        SupportFilePath = WinDesc.My.MyProject.Application.Info.DirectoryPath & "/"
+    End Sub
+
     ''' <summary>A .des of marks "SSN|designation|lat|lon" (packed DMS, N and W) that becomes DesFile.</summary>
     Private Function MakePosDes(ByVal name As String, ParamArray marks() As String) As String
         Dim err As String = "", isNew As Boolean
