@@ -437,7 +437,7 @@ Partial Friend Class frmMain
             .Title = "Select Files to Convert from DOS to UNIX"
             If (.ShowDialog() = DialogResult.Cancel) Then Exit Sub
         End With
-        ChangeDir = OFD1.FileName.Substring(0, OFD1.FileName.LastIndexOf("\"))
+        ChangeDir = System.IO.Path.GetDirectoryName(OFD1.FileName)
 
         For Each AllFiles In OFD1.FileNames
             ' The match is a case-sensitive substring test on the whole path, so upper-case

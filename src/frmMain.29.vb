@@ -283,7 +283,7 @@ ErrHandler:
             If .ShowDialog = DialogResult.Cancel Then Exit Sub
         End With
 
-        Path = OFD1.FileName.Substring(0, OFD1.FileName.LastIndexOf("\"))
+        Path = System.IO.Path.GetDirectoryName(OFD1.FileName)
         For Each FileNm In OFD1.FileNames
 
             ' InStr matches ".des" anywhere in the full path, not only at the end.

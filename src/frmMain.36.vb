@@ -24,7 +24,7 @@ Partial Friend Class frmMain
             If .ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
         End With 'OFD1
 
-        DirName = OFD1.FileName.Substring(0, OFD1.FileName.LastIndexOf("\"))
+        DirName = System.IO.Path.GetDirectoryName(OFD1.FileName)
         For Each FName In OFD1.FileNames
             If InStr(1, FName, ".des") > 0 Then
                 MsgStr = "Cannot convert .des file!"

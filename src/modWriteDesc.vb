@@ -433,7 +433,7 @@ Public Module modWriteDesc
     ''' <summary>Loads the mark with this PID. Status 0 = found, 2 = no such PID, 1 = error.</summary>
     Public Sub ReadRecPID(ByRef Status As Short, ByVal PID As String)
         Try
-            Status = If(FindRecord(Function(r) UCase(Trim(RemNull(r.Pid))) = UCase(Trim(PID))), 0S, 2S)
+            Status = If(Trim(PID) <> "" AndAlso FindRecord(Function(r) UCase(Trim(RemNull(r.Pid))) = UCase(Trim(PID))), 0S, 2S)
         Catch ex As Exception
             Status = 1
         End Try
@@ -443,7 +443,7 @@ Public Module modWriteDesc
     Public Sub ReadRecDesig(ByVal Desig As String, ByRef ErrMsg As String)
         ErrMsg = ""
         Try
-            If Not FindRecord(Function(r) UCase(Trim(RemNull(r.Designation))) = UCase(Trim(Desig))) Then ErrMsg = "Point Not Found"
+            If Trim(Desig) = "" OrElse Not FindRecord(Function(r) UCase(Trim(RemNull(r.Designation))) = UCase(Trim(Desig))) Then ErrMsg = "Point Not Found"
         Catch ex As Exception
             ErrMsg = ex.Message
         End Try

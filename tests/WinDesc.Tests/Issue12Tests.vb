@@ -1,0 +1,146 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports WinDesc
+Imports Xunit
+
+''' <summary>The Tools jobs of positions from files, conversions and file repairs, run through the
+''' program's own routines and forms on small files written here.</summary>
+Public Class Issue12Tests
+    Private ReadOnly Dir As String = NewDir()
+
+    Private Function Mark(ByVal ssn As Short) As DescRecord
+        Dim st As Short
+        ReadRecord(DesFile, st, ssn)
+        Assert.Equal(0S, st)
+        Return Desc
+    End Function
+
+    <Fact>
+    Public Sub OpusBFileUpdatesUnadjustedPositionsAndHeights()
+        MakeDes(Path.Combine(Dir, "opus.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
+        Dim err As String = "", isNew As Boolean
+        Desc = Mark(2) : Desc.HSource = "A" : Desc.Latitude = "380000" : WriteRecord(DesFile, 2, isNew, err)
+        Dim b As String = Path.Combine(Dir, "opus.bfl")
+        File.WriteAllLines(b, {"000010*AA*HZTLOBS OPUS",
+            "000020*80*0001ALPHA                         38300012345N077150067890W",
+            "000030*86*0001    12345             -33210B   -20865",
+            "000040*80*0002BRAVO                         38300012345N077150067890W"})
+        Dim nPos, nOrtho, nGeoid, nEllip As Integer
+        UpdatePosByOpusBfile(b, nPos, nOrtho, nGeoid, nEllip, err)
+        Assert.Equal("", err)
+        Assert.Equal({1, 1, 1, 1}, {nPos, nOrtho, nGeoid, nEllip})
+        Dim d As DescRecord = Mark(1)
+        Assert.Equal("N383000.12345", d.Hemi1 & Trim(d.Latitude))
+        Assert.Equal("W0771500.67890", d.Hemi2 & Trim(d.Longitude))
+        Assert.Equal("12.345", Trim(d.OHt))
+        Assert.Equal("-33.210", Trim(d.GHt))
+        Assert.Equal("380000", Trim(Mark(2).Latitude))
+    End Sub
+
+    <Fact>
+    Public Sub WaypointWithoutPidIsNotMatchedToAMarkWithoutPid()
+        ' A .gpx waypoint named ECHO is looked up with an empty PID first; it used to update the
+        ' first mark without a PID (CHARLIE) instead of becoming a new mark.
+        MakeDes(Path.Combine(Dir, "gpx.des"), "1|AB1234|ALPHA", "3||CHARLIE")
+        Dim st As Short, msg As String = ""
+        ReadRecPID(st, "")
+        Assert.Equal(2S, st)
+        ReadRecDesig("", msg)
+        Assert.Equal("Point Not Found", msg)
+        ReadRecPID(st, "ab1234")
+        Assert.Equal(0S, st)
+        Assert.Equal("0001", Desc.SSNum)
+
+        Dim names() As String = {""}, lats() As Double = {0}, lons() As Double = {0}, cmts() As String = {""}
+        ParseGPX("<gpx><wpt lat=""38.75"" lon=""-77.5""><name>ECHO</name><cmt>NEW MARK</cmt></wpt></gpx>", names, lats, lons, cmts)
+        Assert.Equal({"ECHO", "NEW MARK"}, {names(1), cmts(1)})
+        Assert.Equal({38.75, -77.5}, {lats(1), lons(1)})
+    End Sub
+
+    <Fact>
+    Public Sub DelimitedDialogMapsTheColumnsItsImportReads()
+        Dim f As String = Path.Combine(Dir, "pts.csv")
+        File.WriteAllText(f, "AB1234,N38.5,W077.25" & vbCrLf)
+        Dim dlg As New dlgDelimAndType
+        dlg.strFile = f
+        dlg.Show()
+        ClearTextBoxes(dlg)
+        Assert.Equal(Drawing.SystemColors.Window, dlg.txtSampleData.BackColor)
+        dlg.txtSampleData.Text = "AB1234,N38.5,W077.25"
+        dlg.cboDelimChar.Text = "Comma (,)"
+        Run(dlg, "cboDelimChar_Leave", Nothing, EventArgs.Empty)
+        Assert.Equal("PID", dlg.cboDataType_00.Text)
+        Assert.Equal("N38.5", dlg.txtFileData_1.Text)
+        dlg.cboDataType_00.SelectedIndex = 2
+        dlg.cboDataType_01.SelectedIndex = 25
+        dlg.cboDataType_02.SelectedIndex = 38
+        dlg.OKButton.PerformClick()
+        Assert.Equal(",", CStr(dlg.Tag))
+        Assert.Equal(New Short() {2, 25, 38}, dlg.arrDataTypes)
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub LineEndingsAreConverted()
+        Dim dos As String = Path.Combine(Dir, "dos.txt"), unix As String = Path.Combine(Dir, "unix.txt"), mac As String = Path.Combine(Dir, "mac.txt")
+        File.WriteAllText(dos, "ONE" & vbCrLf & "TWO" & vbCrLf)
+        File.WriteAllText(unix, "ONE" & vbLf & "TWO" & vbLf)
+        File.WriteAllText(mac, "ONE" & vbCr & "TWO" & vbCr)
+        Dim e1 As String = "x", e2 As String = "", e3 As String = "x"
+        gblAppDataFolder = Dir & "/"
+        DOSToUnix(dos, e1)
+        UnixToDOS(unix, e2)
+        MacToDOS(mac, e3)
+        Assert.Equal({"", "", ""}, {e1, e2, e3})
+        Assert.Equal("ONE" & vbLf & "TWO" & vbLf, File.ReadAllText(dos))
+        Assert.Equal("ONE" & vbCrLf & "TWO" & vbCrLf, File.ReadAllText(unix))
+        Assert.Equal("ONE" & vbCrLf & "TWO" & vbCrLf, File.ReadAllText(mac))
+    End Sub
+
+    <Fact>
+    Public Sub HandHeldFileBecomesADscAndListsItsBadLines()
+        ' The NGS check goes to BASE URL; with no server there it is reported, not fatal.
+        gblAppDataFolder = Dir & "/"
+        DesFile = Path.Combine(Dir, "none.des")
+        Dim src As String = Path.Combine(Dir, "job-hh.txt"), dsc As String = Path.Combine(Dir, "job-hh.dsc")
+        File.WriteAllLines(src, {"AB1234|ALPHA|N383000.1|W0771500.2|HH2|GEOCAC", "AB12|BAD|N383000.1|W0771500.2|HH2|GEOCAC"})
+        Dim errs As String = "", msg As String = ""
+        ConvertHHToDsc(src, dsc, errs, 2, msg)
+        Assert.Equal("", msg)
+        Assert.Contains("Line 2: invalid PID", errs)
+        Dim text As String = File.ReadAllText(dsc)
+        Assert.Contains("AB1234", text)
+        Assert.Contains("ALPHA", text)
+        Assert.DoesNotContain("BAD", text)
+    End Sub
+
+    <Fact>
+    Public Sub ProblemCharactersAreListedWithTheirLine()
+        Dim f As String = Path.Combine(Dir, "text.txt"), rpt As String = Path.Combine(Dir, "text-rpt.txt")
+        File.WriteAllBytes(f, {65, 13, 10, 66, 9, 200, 13, 10, 0, 67})
+        FindProbChar(f, rpt)
+        Dim lines() As String = File.ReadAllLines(rpt)
+        Assert.Contains(lines, Function(l) l.StartsWith(Fmt3("6", 12) & Fmt3("2", 10) & Fmt3("200", 8)))
+        Assert.Contains(lines, Function(l) l.StartsWith(Fmt3("9", 12) & Fmt3("3", 10) & Fmt3("0", 8) & "Null"))
+        Assert.Contains("2 problem characters", lines(lines.Length - 1))
+    End Sub
+
+    <Fact>
+    Public Sub MoveFilesTakesMatchingFilesOutOfSubfolders()
+        Dim main As String = Path.Combine(Dir, "main"), target As String = Path.Combine(Dir, "target")
+        Directory.CreateDirectory(Path.Combine(main, "a"))
+        Directory.CreateDirectory(Path.Combine(main, "b"))
+        Directory.CreateDirectory(target)
+        File.WriteAllText(Path.Combine(main, "a", "one.18o"), "1")
+        File.WriteAllText(Path.Combine(main, "b", "two.18o"), "2")
+        File.WriteAllText(Path.Combine(main, "b", "keep.txt"), "3")
+        Dim msg As String = ""
+        MoveFiles(main, "*.18o", target, msg)
+        Assert.Equal("", msg)
+        Assert.True(File.Exists(Path.Combine(target, "one.18o")))
+        Assert.True(File.Exists(Path.Combine(target, "two.18o")))
+        Assert.True(File.Exists(Path.Combine(main, "b", "keep.txt")))
+        MoveFiles(main, "*.18o", target, msg)
+        Assert.Equal("No *.18o files found!", msg)
+    End Sub
+End Class
