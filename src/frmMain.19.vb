@@ -165,7 +165,7 @@ Error_Handler:
 		End With
 
 		' The folder of the first selected file is remembered for the next import.
-		x = OFD1.FileName.Substring(0, OFD1.FileName.LastIndexOf("\"))
+		x = OFD1.FileName.Substring(0, OFD1.FileName.LastIndexOfAny("\/".ToCharArray))
 		SaveSetting(My.Application.Info.Title, "Settings", "LastXMLDirectory", x)
 
 		GetHighestSSN(TempHighSSN)

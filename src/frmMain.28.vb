@@ -379,7 +379,7 @@ SaveError:
 
             FTA(DatFile, Datalines, OrigPID, ErrorMsg, False)
 
-            Call GetHighestSSN(ErrorMsg)
+            Call GetHighestSSN(ErrorMsg) : HighestSSN = HighSSN
 
             FileOpen(DatFileNumber, DesFile, OpenMode.Random, , OpenShare.Shared, RecMax)
 

@@ -36,6 +36,7 @@ Public Module modBluebook
         ErrMsg = ""
         Try
             Dim lines() As String = File.ReadAllLines(BbkFile)
+            If Not lines.Any(Function(x) BbkCode(x) = "10") Then ErrMsg = BbkFile & " holds no description (*10*) records." : Exit Sub
             fn = OpenDesMap(DesFile, map, mx)
             wasEmpty = (LOF(fn) = 0)
             For Each l As String In lines
@@ -138,6 +139,7 @@ Public Module modBluebook
         Dim bySSN As Boolean = (UCase(MatchBy) = "SSN")
         ErrMsg = "" : nDesig = 0 : nPos = 0 : nOrtho = 0
         Try
+            If BbkLines(BFile, "80").Count + BbkLines(BFile, "86").Count = 0 Then ErrMsg = BFile & " holds no *80* or *86* records." : Exit Sub
             fn = OpenDesMap(DesFile, map, mx)
             If LOF(fn) = 0 Then
                 d = EmptyDescRecord() : d.SSNum = "0000" : PutDesc(fn, d, map)

@@ -203,6 +203,18 @@ Public Class ImportTests
     End Sub
 
     <Fact>
+    Public Sub J09_J11_FilesWithoutBluebookRecordsLeaveTheDesAsItWas()
+        Dim f As String = Des("1|AA0001|ONE")
+        Dim before() As Byte = File.ReadAllBytes(f), err As String = "", n As Integer
+        BbkFile = Text("notes.ha", "JUST SOME NOTES")
+        ImportBlueBook(err)
+        Assert.Contains("no description (*10*) records", err)
+        ImportBFile(BbkFile, "SSN", n, n, n, err)
+        Assert.Contains("no *80* or *86* records", err)
+        Assert.Equal(before, File.ReadAllBytes(f))
+    End Sub
+
+    <Fact>
     Public Sub J08_FileWithoutDatasheetsListsNothing()
         Dim listing() As String = {"x"}
         GetMarkListing(Text("notes.dat", "JUST SOME NOTES"), listing)
