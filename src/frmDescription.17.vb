@@ -6,16 +6,61 @@ Partial Friend Class frmDescription
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Fills the right-click menu with the function-key commands of FKP the first time the form
-    ''' loads; ContextMenuStrip1_ItemClicked turns "F5-...", "Shift F6-..." and "Ctrl F5-..." back into keys.
+    ''' Load: restores the window's place, fills the code lists from the support files (the SSN list
+    ''' comes from LoadSSNBox, the state-dependent lists from the Leave handlers) and the right-click
+    ''' menu with the function-key commands of FKP; ContextMenuStrip1_ItemClicked turns "F5-...",
+    ''' "Shift F6-..." and "Ctrl F5-..." back into keys.
     ''' </summary>
-    Private Sub frmDescription_LoadFKeys(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDescription_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim strErr As String = ""
+        Dim arrLines(0) As String
+        On Error Resume Next
+        My.KeepOleSystemColors(Me)
+        LoadFormLocationSize(Me)
         If ContextMenuStrip1.Items.Count > 0 Then Exit Sub
+        cboDRCode.Items.AddRange(New Object() {"D-DESCRIPTION OF A NEW MARK", "R-RECOVERY", "N-NOT RECOVERED"})
+        cboRecCode.Items.AddRange(New Object() {" -CONDITION REPORT", "F-NEW RECORD", "M-MARK IN NGSIDB", "T-T RECOVERY", "N-NOT FOUND"})
+        cboCondition.Items.AddRange(New Object() {"G-GOOD", "P-POOR", "X-DESTROYED", "N-NOT FOUND", "O", "Y"})
+        cboApp.Items.AddRange(New Object() {"F", "O", "T-TIDAL BENCH MARK", "W-WATER LEVEL BENCH MARK"})
+        cboSatellite.Items.AddRange(New Object() {"Y-SUITABLE FOR SATELLITE OBSERVATIONS", "N-NOT SUITABLE"})
+        cboStabOver.Items.AddRange(New Object() {"A-MOST RELIABLE", "B-PROBABLY HOLDS POSITION WELL", "C-MAY HOLD POSITION", "D-QUESTIONABLE OR UNKNOWN"})
+        cboUStab.Items.AddRange(New Object() {"A-MOST RELIABLE", "B-PROBABLY HOLDS POSITION WELL", "C-MAY HOLD POSITION", "D-QUESTIONABLE OR UNKNOWN"})
+        LoadCombo(SupportFilePath & "Monumentation_Category.dat", cboSurfCat, 1, strErr)
+        LoadCombo(SupportFilePath & "Magnetism.dat", cboSurfMag, 1, strErr)
+        LoadCombo(SupportFilePath & "Magnetism.dat", cboUMagCode, 1, strErr)
+        LoadCombo(SupportFilePath & "Setting.dat", cboSurfSet, 2, strErr)
+        LoadCombo(SupportFilePath & "Underground_Setting.dat", cboUSetCode, 2, strErr)
+        ' The underground mark types are the types of Umonuset.dat, the agency groups the group
+        ' letters of Contrib.dat, each once.
+        FTA(SupportFilePath & "Umonuset.dat", arrLines, "", strErr)
+        For Each strLine As String In arrLines
+            If Trim(VB.Left(strLine, 2)) <> "" And Not cboUMkType.Items.Contains(Trim(VB.Left(strLine, 2))) Then cboUMkType.Items.Add(Trim(VB.Left(strLine, 2)))
+        Next
+        FTA(SupportFilePath & "Contrib.dat", arrLines, "", strErr)
+        For Each strLine As String In arrLines
+            If Trim(VB.Left(strLine, 1)) <> "" And Not cboMonAgcyGrp.Items.Contains(VB.Left(strLine, 1)) Then
+                cboMonAgcyGrp.Items.Add(VB.Left(strLine, 1))
+                cboRcvrAgcyGrp.Items.Add(VB.Left(strLine, 1))
+                cboLogoGroup.Items.Add(VB.Left(strLine, 1))
+            End If
+        Next
+        LoadComboRegion(cboCountry, "Country", "")
+        LoadComboRegion(cboState, "State", gblCountry)
         For Each strItem As String In {"F1-Help", "F2-Position", "F3-Descriptive Text", "F4-Datasheet", "F5-Aerial View",
                 "Ctrl F5-Plot Neighbors", "F6-Discrepancies", "Shift F6-Error Viewer", "F7-Dsdata", "F8-Get Data From NGS IDB",
                 "F9-NGS Web Photos", "F10-Carry", "F11-OPUS", "F12-Save"}
             ContextMenuStrip1.Items.Add(strItem)
         Next
+    End Sub
+
+    Private Sub cboUSetCode_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboUSetCode.KeyPress
+        CheckKeyPress(e, 1)
+    End Sub
+
+    ''' <summary>The Text button: the descriptive and historical text of the current mark (LoadForm filled it).</summary>
+    Private Sub cmdTextForm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdTextForm.Click
+        frmDescText.Show()
+        frmDescText.BringToFront()
     End Sub
 
     ''' <summary>

@@ -108,7 +108,7 @@ Partial Friend Class frmDescription
             ' Codes 0 and 8 (backspace) pass unchanged. Listed capitals pass as typed.
             Case 0, 8
             Case Asc("A"), Asc("B"), Asc("H"), Asc("I"), Asc("M") To Asc("P"), Asc("R") To Asc("T")
-            Case Asc("a"), Asc("b"), Asc("g"), Asc("i"), Asc("m") To Asc("p"), Asc("r") To Asc("t")
+            Case Asc("a"), Asc("b"), Asc("h"), Asc("i"), Asc("m") To Asc("p"), Asc("r") To Asc("t")
                 ' Lowercase letters are shifted to capitals, e.g. "m" (109) becomes "M" (77).
                 KeyAscii = KeyAscii - 32
             Case Else

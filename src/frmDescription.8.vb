@@ -115,7 +115,7 @@ Partial Friend Class frmDescription
                 If cboCountry.Text = "" Then
                     ' A blank country is filled from the state and PID; the lookup below then
                     ' checks the derived value if one was set.
-                    GetCountry(cboState.Text, pid)
+                    GetCountry(cboState.Text, cboCountry.Text)
                 Else
                     'Tape format allows automatic calculation of country if blank
                     If Len(cboCountry.Text) <> 2 Then

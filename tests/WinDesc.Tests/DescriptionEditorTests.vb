@@ -1,0 +1,162 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports WinDesc
+Imports Xunit
+
+''' <summary>
+''' Edit > Descriptive Data (J30): frmDescription with frmPosition and the Text window, and its
+''' Delete (W01), Carry (W02), Text (W11) and function-key (W10) commands.
+''' </summary>
+Public Class DescriptionEditorTests
+    Private ReadOnly Dir As String = NewDir()
+
+    Private ReadOnly Property Pos As frmPosition
+        Get
+            Return WinDesc.My.MyProject.Forms.frmPosition
+        End Get
+    End Property
+
+    Private ReadOnly Property Txt As frmDescText
+        Get
+            Return WinDesc.My.MyProject.Forms.frmDescText
+        End Get
+    End Property
+
+    ''' <summary>Opens the editor as Edit > Descriptive Data does and loads mark 1 as leaving the SSN box does.</summary>
+    Private Function OpenEditorOnMark1() As frmDescription
+        MakeDes(Path.Combine(Dir, "site.des"), "1|AB1234|FIRST MARK", "2|AB1235|SECOND MARK")
+        LastSSN = 0
+        Dim m As New frmMain
+        m.mnuEditDesc_Click(Nothing, EventArgs.Empty)
+        Dim d As frmDescription = WinDesc.My.MyProject.Forms.frmDescription
+        d.Tag = ""
+        d.cboSSN.Text = "1"
+        Run(d, "cboSSN_Leave", d.cboSSN, EventArgs.Empty)
+        Return d
+    End Function
+
+    <Fact>
+    Public Sub EditedMarkIsCheckedSavedAndReadsBack()
+        Dim d As frmDescription = OpenEditorOnMark1()
+        Assert.Equal(2, d.cboSSN.Items.Count)
+        Assert.Equal("FIRST MARK", d.txtDesignation.Text)
+        Assert.Equal("AB1234", d.txtPid.Text)
+        Assert.Contains("D-DESCRIPTION OF A NEW MARK", d.cboDRCode.Items.Cast(Of Object).Select(Function(o) CStr(o)))
+        Assert.NotEqual(0, d.cboSurfSet.Items.Count)
+
+        d.cboDRCode.Text = "D"
+        d.txtDesignation.Text = "FIRST  MARK RENAMED"
+        d.cboCountry.Text = ""
+        d.cboState.Text = "MD"
+        d.cboCounty.Text = "MONTGOMERY"
+        d.cboSurfCat.Text = "D"
+        d.cboSurfType.Text = "DD"
+        d.cboSurfMag.Text = "M"
+        d.cboStabOver.Text = "C"
+        d.cboSurfSet.Text = "7"
+        Pos.txtLatitude.Text = "390102.12345"
+        Pos.txtHemi1.Text = "N"
+        Pos.txtLongitude.Text = "770304.12345"
+        Pos.txtHemi2.Text = "W"
+        Pos.cboHDatum.Text = "83"
+        Pos.cboHSource.Text = "A"
+        Txt.txtViewFile.Text = "THE MARK IS SET IN A CONCRETE POST."
+        d.cmdSave_Click(d.cmdSave, EventArgs.Empty)
+
+        Dim st As Short
+        ReadRecord(DesFile, st, 1)
+        Assert.Equal("FIRST MARK RENAMED", Trim(Desc.Designation))
+        Assert.Equal("US", Desc.Country)
+        Assert.Equal("MONTGOMERY", Trim(Desc.County))
+        Assert.Equal("DD", Trim(Desc.SurfMkr))
+        Assert.Equal("07", Trim(Desc.SurfSet))
+        Assert.Equal("S", Desc.Condition)
+        Assert.Equal("390102.12345", Trim(Desc.Latitude))
+        Assert.Equal("0770304.12345", Trim(Desc.Longitude))
+        Assert.Equal("THE MARK IS SET IN A CONCRETE POST.", Trim(RemNull(Desc.DescriptiveText)))
+    End Sub
+
+    <Fact>
+    Public Sub CarryStartsANewMarkWithTheCurrentFields()
+        Dim d As frmDescription = OpenEditorOnMark1()
+        d.cboState.Text = "MD"
+        Run(d, "cmdCarry_Click", d.cmdCarry, EventArgs.Empty)
+        Assert.Equal("", d.cboSSN.Text)
+        Assert.Equal("", d.txtPid.Text)
+        Assert.Equal("", d.txtDesignation.Text)
+        Assert.Equal("MD", d.cboState.Text)
+        Assert.Equal(Drawing.Color.Red, d.cboState.ForeColor)
+        Assert.Equal("Carry", CStr(Txt.Tag))
+        Txt.Tag = ""
+    End Sub
+
+    <Fact>
+    Public Sub DeletedMarkLeavesTheListAndTheFile()
+        Dim d As frmDescription = OpenEditorOnMark1()
+        Dim before As Long = FileLen(DesFile), status As String = ""
+        DeleteRecord(DesFile, 2, status)
+        Compress(DesFile, status)
+        d.LoadSSNBox()
+        Assert.Equal("", status)
+        Assert.Equal(1, d.cboSSN.Items.Count)
+        Assert.True(FileLen(DesFile) < before)
+    End Sub
+
+    <Fact>
+    Public Sub TextButtonAndFunctionKeysOpenTheOtherWindows()
+        Dim d As frmDescription = OpenEditorOnMark1()
+        Txt.Hide()
+        Pos.Hide()
+        Run(d, "cmdTextForm_Click", d.cmdTextForm, EventArgs.Empty)
+        Assert.True(Txt.Visible)
+        Dim item As ToolStripItem = d.ContextMenuStrip1.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "F2-Position")
+        Run(d, "ContextMenuStrip1_ItemClicked", d.ContextMenuStrip1, New ToolStripItemClickedEventArgs(item))
+        Assert.True(Pos.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub TextWarningsAreReportedForTheSaveToAsk()
+        Dim d As New frmDescription
+        Dim msg As String = ""
+        Txt.txtViewFile.Text = "THE MARK IS SET IN A POST."
+        d.CheckDescText(msg)
+        Assert.Equal("", msg)
+        Txt.txtViewFile.Text = "The mark is set in a post."
+        d.CheckDescText(msg)
+        Assert.Contains("lower case", msg)
+    End Sub
+
+    <Fact>
+    Public Sub PositionCheckRefusesABadLatitudeAndCancelsABlankOne()
+        Dim msg As String = ""
+        Pos.Clearform()
+        Pos.txtLatitude.Text = "397502.12345"
+        Pos.txtHemi1.Text = "N"
+        Pos.txtLongitude.Text = "0770304.12345"
+        Pos.txtHemi2.Text = "W"
+        Pos.cboHDatum.Text = "83"
+        Pos.cboHSource.Text = "A"
+        Pos.CheckPosition(msg)
+        Assert.Contains("Invalid latitude!", msg)
+        Pos.txtLatitude.Text = ""
+        Pos.CheckPosition(msg)
+        Assert.Equal("Canceled", msg)
+    End Sub
+
+    <Fact>
+    Public Sub CodeBoxesTakeOnlyTheirCodes()
+        Dim d As New frmDescription
+        Dim e As New KeyPressEventArgs("A"c)
+        Run(d, "cboUSetCode_KeyPress", d.cboUSetCode, e)
+        Assert.True(e.Handled)
+        e = New KeyPressEventArgs("5"c)
+        Run(d, "cboUSetCode_KeyPress", d.cboUSetCode, e)
+        Assert.False(e.Handled)
+        e = New KeyPressEventArgs("h"c)
+        Run(d, "cboUMagCode_KeyPress", d.cboUMagCode, e)
+        Assert.Equal("H"c, e.KeyChar)
+        e = New KeyPressEventArgs("g"c)
+        Run(d, "cboUMagCode_KeyPress", d.cboUMagCode, e)
+        Assert.True(e.Handled)
+    End Sub
+End Class
