@@ -15,7 +15,6 @@ Partial Friend Class frmDescription
         Dim strErr As String = ""
         Dim arrLines(0) As String
         On Error Resume Next
-        My.KeepOleSystemColors(Me)
         LoadFormLocationSize(Me)
         If ContextMenuStrip1.Items.Count > 0 Then Exit Sub
         cboDRCode.Items.AddRange(New Object() {"D-DESCRIPTION OF A NEW MARK", "R-RECOVERY", "N-NOT RECOVERED"})
