@@ -10,6 +10,12 @@ Imports Xunit
 Public Class DescriptionEditorTests
     Private ReadOnly Dir As String = NewDir()
 
+    Public Sub New()
+        ' The editor fills its code lists from the program's support files when it loads.
+        SupportFilePath = WinDesc.My.MyProject.Application.Info.DirectoryPath & "/"
+        WinDesc.My.MyProject.Forms.frmDescription = Nothing
+    End Sub
+
     Private ReadOnly Property Pos As frmPosition
         Get
             Return WinDesc.My.MyProject.Forms.frmPosition
