@@ -226,7 +226,7 @@ Partial Friend Class frmDescription
                             ' This only checks for a connection; when offline the handler leaves
                             ' here, so no destroyed warning is shown and the semicolon removal at
                             ' the end is skipped.
-                            If IsWebConnected("https://www.google.com") Then
+                            If IsWebConnected(BaseUrl) Then
                                 Call GetIDBData(txtPid.Text, str, gblTimeOut, errMsg)
                                 If Not IsNothing(str) And errMsg = "" Then
                                     ' The date is read from element 11 of the returned array and

@@ -148,7 +148,7 @@ ErrTrap:
         ' FileClose with no arguments closes every file opened with FileOpen, so no file number
         ' stays open after a failure.
         FileClose()
-        MsgBox(Err.Description, vbExclamation)
+        MsgBox(Err.Description & vbCrLf & Resp, vbExclamation)
         SaveErrorInfo(Err.Description, Resp, Me.Name, sender.name)
 
     End Sub

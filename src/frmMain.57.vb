@@ -300,7 +300,7 @@ ErrHandler:
         End If
 
         'get datasheet
-        url = "https://ngsweb.ngs.noaa.gov/cgi-bin/ds_mark.prl?PidBox=" & pid
+        url = BaseUrl & "/cgi-bin/ds_mark.prl?PidBox=" & pid
         Call GetIntData(url, HTML, gblTimeOut, 3, errText)
 
         'keep only the lines of the datasheet that begin with the PID

@@ -104,10 +104,12 @@ Public Module modCalcs
     End Function
 
     ''' <summary>Radians from packed dddmmss.sss text, or "ddd mm ss.sss" / "ddd-mm-ss.sss"
-    ''' separated by blanks or dashes; a leading "-" is south/east.</summary>
+    ''' separated by blanks or dashes; a leading "-" is south/east. A leading hemisphere letter
+    ''' (N384837.12, W0760215.12, as the web services write positions) is passed over.</summary>
     Public Function DMSToRad(ByVal s As String) As Double
         Dim d, m, sec As Double
         s = Trim(RemNull(s))
+        If s Like "[NSEWnsew]#*" Then s = Mid(s, 2)
         Dim sign As Double = 1
         If Strings.Left(s, 1) = "-" Then sign = -1 : s = Trim(Mid(s, 2))
         Dim parts() As String = Split(Text.RegularExpressions.Regex.Replace(s, "[ -]+", " "), " ")

@@ -108,7 +108,7 @@ Public Sub GetIntPhotoListForAll(ByRef arrPIDList() As String, ByRef arrPhotoDat
     Dim TrueCount As Integer
     ' 50 batches of 100 PIDs each, joined with "+" in one request.
     For n = 1 To 50
-        strUrl = "https://www.ngs.noaa.gov/get_image/ListImages?p="
+        strUrl = modWriteDesc.BaseUrl & "/get_image/ListImages?p="
         For SitePos = 0 To 99
             If Trim$(arrPIDOnly(SitePos + TrueCount)) <> "" Then
                 strUrl = strUrl & arrPIDOnly(SitePos + TrueCount) & "+"

@@ -334,7 +334,7 @@ Partial Module modIntData
         '************************************************************************************************************************
         Dim strInfo As String, strWebAddress As String, JSONNCAT As clsNCAT
         strInfo = ""
-        strWebAddress = "https://geodesy.noaa.gov/api/ncat/llh?"
+        strWebAddress = BaseUrl & "/api/ncat/llh?"
         ErrMsg = ""
         ' The coordinates are appended as given, without URL encoding, so they must already be in
         ' a form the query string accepts.
