@@ -61,9 +61,9 @@ Friend Class dlgRepData
 
             Case "Recovering Agency", "Logo"
 
-                strSupportFile1 = SupportFilePath & "contrib.dat"
+                strSupportFile1 = SupportFilePath & "Contrib.dat"
                 LoadComboPart(strSupportFile1, cboChgFrom, 2, 6, lstTemp)
-                strSupportFile2 = SupportFilePath & "contrib.dat"
+                strSupportFile2 = SupportFilePath & "Contrib.dat"
                 LoadComboPart(strSupportFile2, cboChangeTo, 2, 6, lstTemp)
 
             Case "Recovery Condition"
@@ -81,9 +81,9 @@ Friend Class dlgRepData
 
             Case "Setting Agency Symbol"
 
-                strSupportFile1 = SupportFilePath & "contrib.dat"
+                strSupportFile1 = SupportFilePath & "Contrib.dat"
                 LoadComboPart(strSupportFile1, cboChgFrom, 2, 6, lstTemp)
-                strSupportFile2 = SupportFilePath & "contrib.dat"
+                strSupportFile2 = SupportFilePath & "Contrib.dat"
                 LoadComboPart(strSupportFile2, cboChangeTo, 2, 6, lstTemp)
 
             Case "SPCZ1", "SPCZ2", "SPCZ3", "SPCZ4", "SPCZ5"

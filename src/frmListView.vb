@@ -52,7 +52,7 @@ Friend Class frmListView
             ' The first column is the item's own Text; the rest come from SubItems(1) onward.
             Print(FileNum, ListView1.Items(rw).Text & ",")
             For cf = 1 To NumCols - 1
-                Print(FileNum, ListView1.Items(rw).SubItems(cf).Text)
+                If cf < ListView1.Items(rw).SubItems.Count Then Print(FileNum, ListView1.Items(rw).SubItems(cf).Text)
                 If cf = NumCols - 1 Then
                     PrintLine(FileNum, "")
                 Else

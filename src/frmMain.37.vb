@@ -281,7 +281,7 @@ ErrHandler:
                 ' Counts the descriptive text length after nulls and outer spaces are removed.
                 RX1 = RX1 + Fmt(Len(Trim(RemNull(Desc.DescriptiveText))), "###0") + " "
                 RX1 = RX1 + Fmt3(Desc.Hardware, 1) + " " + Fmt3(Desc.Software, 1) + " "
-                RX1 = RX1 + Fmt3(Desc.RecFileName, 22) + " " + Desc.FileVersion + "." + Desc.FileRevision + ControlChars.NewLine
+                RX1 = RX1 + Fmt3(Desc.RecFileName, 22) + " " + RemNull(Desc.FileVersion) + "." + RemNull(Desc.FileRevision) + ControlChars.NewLine
             End If
         Next I
         FileClose(FMH)

@@ -80,6 +80,8 @@ Module modFormUtil
             strLeft = "Left" & gblMonitors.ToString
             strWidth = "Width" & gblMonitors.ToString
             strHeight = "Height" & gblMonitors.ToString
+            ' SaveFormLocationSize writes one monitor's keys without a number ("Top", not "Top1").
+            If gblMonitors < 2 Then strTop = "Top" : strLeft = "Left" : strWidth = "Width" : strHeight = "Height"
             oForm.Top = CInt(GetSetting(My.Application.Info.Title, oForm.Name, strTop, "0"))
             oForm.Left = CInt(GetSetting(My.Application.Info.Title, oForm.Name, strLeft, "0"))
             ' Values within 5 pixels of zero snap to the edge.

@@ -216,7 +216,7 @@ Module modLibCalls
     ''' and writes one line per problem to file intFileNum. blnFix fills a blank category from the type.
     ''' </summary>
     Public Sub CheckMarkAttributes(ByVal intFileNum As Short, ByVal blnFix As Boolean)
-        Dim strId As String = Desc.SSNum & " " & Fmt3(Desc.Pid, 6) & " " & Fmt3(Trim(Desc.Designation), 30) & " "
+        Dim strId As String = RemNull(Desc.SSNum) & " " & Fmt3(Desc.Pid, 6) & " " & Fmt3(Trim(Desc.Designation), 30) & " "
         Dim strType As String = Trim(RemNull(Desc.SurfMkr)), strCat As String = ""
         If Desc.Condition = "X" Or Desc.DRCode = "N" Then Exit Sub
         If strType = "" Then
@@ -225,18 +225,18 @@ Module modLibCalls
             PrintLine(intFileNum, strId & "Unknown surface mark type " & strType)
         End If
         If Trim(RemNull(Desc.SurfSet)) <> "" And Not CodeInFile("Setting.dat", Trim(Desc.SurfSet)) Then
-            PrintLine(intFileNum, strId & "Unknown setting code " & Desc.SurfSet)
+            PrintLine(intFileNum, strId & "Unknown setting code " & Trim(Desc.SurfSet))
         End If
         GetMonCatCode(strType, strCat)
         If blnFix And Trim(RemNull(Desc.SurfCat)) = "" Then Desc.SurfCat = strCat
         If Trim(RemNull(Desc.SurfCat)) = "" Or InStr("DLOR", Desc.SurfCat) = 0 Then
-            PrintLine(intFileNum, strId & "Invalid surface mark category '" & Desc.SurfCat & "'")
+            PrintLine(intFileNum, strId & "Invalid surface mark category '" & RemNull(Desc.SurfCat) & "'")
         ElseIf strCat <> "" And Desc.SurfCat <> strCat Then
             PrintLine(intFileNum, strId & "Category " & Desc.SurfCat & " does not match type " & strType)
         End If
         If strCat <> "L" Then
-            If InStr("IMNOR", Desc.SurfMag) = 0 Or Trim(Desc.SurfMag) = "" Then PrintLine(intFileNum, strId & "Invalid magnetic code '" & Desc.SurfMag & "'")
-            If InStr("ABCD", Desc.StabOver) = 0 Or Trim(Desc.StabOver) = "" Then PrintLine(intFileNum, strId & "Invalid stability code '" & Desc.StabOver & "'")
+            If InStr("IMNOR", Desc.SurfMag) = 0 Or Trim(Desc.SurfMag) = "" Then PrintLine(intFileNum, strId & "Invalid magnetic code '" & RemNull(Desc.SurfMag) & "'")
+            If InStr("ABCD", Desc.StabOver) = 0 Or Trim(Desc.StabOver) = "" Then PrintLine(intFileNum, strId & "Invalid stability code '" & RemNull(Desc.StabOver) & "'")
         End If
     End Sub
 

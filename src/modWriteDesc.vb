@@ -176,7 +176,7 @@ Public Module modWriteDesc
     ''' <summary>Left-justified: padded with spaces or cut to exactly n characters.</summary>
     Public Function Fmt3(ByVal s As String, ByVal n As Integer) As String
         If s Is Nothing Then s = ""
-        Return Strings.Left(s & Space(n), n)
+        Return Strings.Left(RemNull(s) & Space(n), n)
     End Function
 
     Public Enum KeypressOpts

@@ -1,0 +1,194 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports WinDesc
+Imports Xunit
+
+''' <summary>The jobs of the Edit and View menus and the text viewer, run through the program's own code.</summary>
+Public Class EditViewTests
+    Private ReadOnly Dir As String = NewDir()
+
+    ''' <summary>Three marks 0003, 0005 (not recovered) and 0007 along a meridian, with a setting code.</summary>
+    Private Function Site() As String
+        Dim f As String = MakeDes(Path.Combine(Dir, "site.des"), "3|AA0003|THREE", "5|AA0005|FIVE", "7|AA0007|SEVEN")
+        Dim st As Short, err As String = ""
+        For Each s As Short In {3S, 5S, 7S}
+            ReadRecord(f, st, s)
+            Desc.Latitude = (380000 + s * 100).ToString & ".00000"
+            Desc.Longitude = "0760000.00000"
+            Desc.Condition = If(s = 5, "N", "G")
+            Desc.SurfSet = If(s = 7, "99", "30")
+            WriteRecord(f, s, False, err)
+        Next
+        Return f
+    End Function
+
+    Private Function Viewer(ByVal caption As String) As frmEdit
+        Return Application.OpenForms.OfType(Of frmEdit).Last(Function(v) v.Text = caption)
+    End Function
+
+    Private Function Designation(ByVal ssn As Short) As String
+        Dim st As Short
+        ReadRecord(DesFile, st, ssn)
+        Return If(st = 0, Trim(RemNull(Desc.Designation)), "")
+    End Function
+
+    <Fact>
+    Public Sub LoadStatusListStartsWithEachSSN()
+        Site()
+        WinDesc.My.MyProject.Forms.frmDescription.LoadSSNBox()
+        Assert.Equal({"0003", "0005", "0007"}, WinDesc.My.MyProject.Forms.frmListings.lstChoices.Items.Cast(Of Object).Select(Function(i) Strings.Left(i.ToString, 4)).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub DeletedMarkIsCompressedAway()
+        Site()
+        WinDesc.My.MyProject.Forms.frmDescription.LoadSSNBox()
+        Dim err As String = ""
+        DeleteRecord(DesFile, 5, err)
+        Compress(DesFile, err)
+        Assert.Equal("", err)
+        Assert.Equal(3L * Len(Desc), FileLen(DesFile))
+        Assert.Equal("SEVEN", Designation(7))
+        Assert.Equal("", Designation(5))
+    End Sub
+
+    <Fact>
+    Public Sub QuadNumberFromRadians()
+        Assert.Equal("380762", GetQuad(DMSToRad("380000.00000"), DMSToRad("0760000.00000")))
+        Assert.Equal("380761", GetQuad(DMSToRad("384500.00000"), DMSToRad("0761000.00000")))
+    End Sub
+
+    <Fact>
+    Public Sub RenumberByOffsetMovesEveryMark()
+        Site()
+        Dim err As String = "", rpt As String = Path.Combine(Dir, "site_Renum.txt")
+        RenumberSSNByOffset(100, err, rpt)
+        Assert.Equal("", err)
+        Assert.Equal(4L * Len(Desc), FileLen(DesFile))
+        Assert.Equal("THREE", Designation(103))
+        Assert.Equal("SEVEN", Designation(107))
+        Assert.Equal("", Designation(3))
+        Assert.Contains("3 of 3 marks renumbered.", File.ReadAllText(rpt))
+    End Sub
+
+    <Fact>
+    Public Sub NotRecoveredMarksGoTo9000()
+        Site()
+        Dim err As String = ""
+        RenumTo9000(err, Path.Combine(Dir, "r.txt"))
+        Assert.Equal("FIVE", Designation(9001))
+        Assert.Equal("THREE", Designation(3))
+    End Sub
+
+    <Fact>
+    Public Sub SerfilAndBFileGiveTheirNumbers()
+        Site()
+        Dim err As String = ""
+        RenumberSSNbySerfil({"0001   0020 THREE", "0002   0030 SEVEN"}, Path.Combine(Dir, "r.txt"), err)
+        Assert.Equal("", err)
+        Assert.Equal("THREE", Designation(20))
+        Assert.Equal("SEVEN", Designation(30))
+        Assert.Equal("FIVE", Designation(5))
+        RenumberSSNbyBFile({"000010*80*0040FIVE"}, Path.Combine(Dir, "r.txt"), err)
+        Assert.Equal("FIVE", Designation(40))
+    End Sub
+
+    <Fact>
+    Public Sub GeographicOrderSortsWithKeys()
+        Dim v() As Double = {0, 0, 5.5, -2, 3}
+        Dim k() As Short = Nothing
+        SortNumbers(v, k)
+        Assert.Equal({3S, 0S, 1S, 4S, 2S}.Skip(3), k.Skip(3))
+        Assert.Equal(3S, k(0))
+    End Sub
+
+    <Fact>
+    Public Sub IndividualRenumberListAndCsv()
+        Site()
+        Dim lv As New frmListView
+        lv.strFunction = "RenumberSSN"
+        lv.SetUpForm()
+        Assert.Equal(3, lv.ListView1.Items.Count)
+        Run(lv, "cmdCSVFile_Click", Nothing, EventArgs.Empty)
+        Dim csv() As String = File.ReadAllLines(Path.Combine(Dir, "Data.csv"))
+        Assert.Equal(4, csv.Length)
+        Assert.Contains("SEVEN", csv(3))
+        Assert.Contains("SEVEN", Viewer("Comma Separated Values").txtEdit.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceDataListsCodesOfTheChosenType()
+        Dim d As New dlgRepData
+        d.cboDataTypes.Text = "Surf mkr mag code"
+        Run(d, "cboDataTypes_Leave", Nothing, EventArgs.Empty)
+        Assert.NotEmpty(d.cboChangeTo.Items)
+        d.cboDataTypes.Text = "Recovering Agency"
+        Run(d, "cboDataTypes_Leave", Nothing, EventArgs.Empty)
+        Assert.Contains("NGS", d.cboChangeTo.Items.Cast(Of Object).Select(Function(i) Trim(i.ToString)))
+    End Sub
+
+    <Fact>
+    Public Sub TownLineIsReadByApproximateLocation()
+        Dim towns As String = "TestTowns.txt"
+        Dim fn As Integer = FreeFile()
+        FileOpen(fn, SupportFilePath & towns, OpenMode.Output)
+        PrintLine(fn, Fmt3("FARAWAY", 58) & " " & Fmt3("450000", 6) & Fmt3("0900000", 7) & " " & " " & " " & "MD" & " " & "ALLEGANY")
+        PrintLine(fn, Fmt3("BAYTOWN", 58) & " " & Fmt3("381000", 6) & Fmt3("0760000", 7) & " " & "S" & " " & "MD" & " " & "TALBOT")
+        FileClose(fn)
+        Dim phrase As String = ""
+        Dim t As New frmDescText
+        t.ApproxLocation(DMSToRad("380000"), DMSToRad("0760000"), phrase, 3S, "TALBOT", "MD", towns)
+        File.Delete(SupportFilePath & towns)
+        Assert.Contains("BAYTOWN", UCase(phrase))
+        Assert.DoesNotContain("FARAWAY", UCase(phrase))
+    End Sub
+
+    <Fact>
+    Public Sub RecordIndexListsEveryMark()
+        Site()
+        Dim m As New frmMain
+        m.mnuViewRecIncx_Click(m.mnuViewRecIncx, EventArgs.Empty)
+        Dim v As frmEdit = Viewer("Record Index")
+        Assert.Contains("0007  AA0007  SEVEN", v.txtEdit.Text)
+        Assert.Equal(6, v.intRows)
+    End Sub
+
+    <Fact>
+    Public Sub MarkAttributeCheckNamesABadSetting()
+        Site()
+        Dim m As New frmMain
+        Run(m, "mnuChkMkAttrib_Click", m.mnuChkMkAttrib, EventArgs.Empty)
+        Dim bad() As String = Viewer("Error Report").txtEdit.Lines.Where(Function(l) l.Contains("setting")).ToArray
+        Assert.Single(bad)
+        Assert.StartsWith("0007", bad(0))
+    End Sub
+
+    <Fact>
+    Public Sub TextFileViewerFindReplaceSave()
+        Dim f As String = Path.Combine(Dir, "notes.txt")
+        File.WriteAllText(f, "ALPHA" & vbCrLf & "BETA" & vbCrLf & "ALPHA" & vbCrLf)
+        ViewFile(f, True, 2, "Text File", "N", False, False, False, "txt")
+        Dim v As frmEdit = Viewer("Text File")
+        v.txtFind.Text = "alpha"
+        v.txtReplace.Text = "GAMMA"
+        v.cmdFindNext_Click(Nothing, EventArgs.Empty)
+        Assert.Equal(0, v.txtEdit.SelectionStart)
+        Run(v, "cmdReplace_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(11, v.txtEdit.SelectionStart)
+        v.mnuSaveFile_Click(Nothing, EventArgs.Empty)
+        Assert.Equal("GAMMA" & vbCrLf & "BETA" & vbCrLf & "ALPHA" & vbCrLf, File.ReadAllText(f))
+        v.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ViewerReopensWhereItWasLeft()
+        gblMonitors = Screen.AllScreens.Length
+        Dim f As New frmEdit With {.Name = "frmViewItTest"}
+        f.Top = 120 : f.Left = 100
+        SaveFormLocationSize(f)
+        Dim g As New frmEdit With {.Name = "frmViewItTest"}
+        LoadFormLocationSize(g)
+        Assert.Equal(120, g.Top)
+        Assert.Equal(100, g.Left)
+    End Sub
+End Class
