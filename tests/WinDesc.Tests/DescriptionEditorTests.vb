@@ -12,7 +12,7 @@ Public Class DescriptionEditorTests
 
     Public Sub New()
         ' The editor fills its code lists from the program's support files when it loads.
-        SupportFilePath = WinDesc.My.MyProject.Application.Info.DirectoryPath & "/"
+        UseProgramSupportFiles()
         WinDesc.My.MyProject.Forms.frmDescription = Nothing
     End Sub
 

@@ -7,6 +7,10 @@ Imports Xunit
 Public Class EditViewTests
     Private ReadOnly Dir As String = NewDir()
 
+    Public Sub New()
+        UseProgramSupportFiles()
+    End Sub
+
     ''' <summary>Three marks 0003, 0005 (not recovered) and 0007 along a meridian, with a setting code.</summary>
     Private Function Site() As String
         Dim f As String = MakeDes(Path.Combine(Dir, "site.des"), "3|AA0003|THREE", "5|AA0005|FIVE", "7|AA0007|SEVEN")
@@ -109,6 +113,7 @@ Public Class EditViewTests
         lv.strFunction = "RenumberSSN"
         lv.SetUpForm()
         Assert.Equal(3, lv.ListView1.Items.Count)
+        ChDir(Dir)
         Run(lv, "cmdCSVFile_Click", Nothing, EventArgs.Empty)
         Dim csv() As String = File.ReadAllLines(Path.Combine(Dir, "Data.csv"))
         Assert.Equal(4, csv.Length)

@@ -12,7 +12,7 @@ Public Class Issue11Tests
     Private Const Bravo As String = "2|BRAVO|390000.00000|0763000.00000"
 
     Public Sub New()
-        SupportFilePath = WinDesc.My.MyProject.Application.Info.DirectoryPath & "/"
+        UseProgramSupportFiles()
     End Sub
 
     ''' <summary>A .des of marks "SSN|designation|lat|lon" (packed DMS, N and W) that becomes DesFile.</summary>

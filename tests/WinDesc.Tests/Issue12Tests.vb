@@ -6,7 +6,12 @@ Imports Xunit
 ''' <summary>The Tools jobs of positions from files, conversions and file repairs, run through the
 ''' program's own routines and forms on small files written here.</summary>
 Public Class Issue12Tests
+    Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
+
+    Public Sub New(ByVal srv As NgsServerFixture)
+        BaseUrl = srv.Url
+    End Sub
 
     Private Function Mark(ByVal ssn As Short) As DescRecord
         Dim st As Short
@@ -99,7 +104,7 @@ Public Class Issue12Tests
 
     <Fact>
     Public Sub HandHeldFileBecomesADscAndListsItsBadLines()
-        ' The NGS check goes to BASE URL; with no server there it is reported, not fatal.
+        ' The NGS check goes to BASE URL, the stand-in.
         gblAppDataFolder = Dir & "/"
         DesFile = Path.Combine(Dir, "none.des")
         Dim src As String = Path.Combine(Dir, "job-hh.txt"), dsc As String = Path.Combine(Dir, "job-hh.dsc")

@@ -4,38 +4,6 @@ Imports System.Net.Sockets
 Imports WinDesc
 Imports Xunit
 
-''' <summary>Starts the NGS stand-in (stubs/NgsServer, built beside the tests) under Mono on a free
-''' port for the tests of one class, and stops it afterwards.</summary>
-Public Class NgsServerFixture
-    Implements IDisposable
-    Public ReadOnly Url As String
-    Private ReadOnly Proc As Process
-
-    Public Sub New()
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NgsServer.exe")
-        Proc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Url = "HTTP://127.0.0.1:" & port
-        For i As Integer = 1 To 100
-            Try
-                Using wc As New WebClient
-                    wc.DownloadString(Url & "/")
-                End Using
-                Exit For
-            Catch ex As WebException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Not Proc.HasExited Then Proc.Kill()
-    End Sub
-End Class
-
 ''' <summary>The jobs that ask the NGS web services (File > Import > From Internet, the Dsdata web
 ''' button, the one-PID look-ups, Test URLs), run through the program's routines against the
 ''' stand-in, as BASE URL (upper-cased as the ini reader leaves it) points at it.</summary>

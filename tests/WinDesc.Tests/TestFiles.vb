@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
 Imports System.Reflection
 Imports WinDesc
 
@@ -33,7 +35,44 @@ Friend Module TestFiles
         Return obj.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(obj, args)
     End Function
 
+    ''' <summary>The program's folder as its support-file path, as CheckLoadFiles leaves it.</summary>
+    Friend Sub UseProgramSupportFiles()
+        SupportFilePath = WinDesc.My.MyProject.Application.Info.DirectoryPath & "/"
+    End Sub
+
     Friend Sub SetField(ByVal obj As Object, ByVal name As String, ByVal value As Object)
         obj.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(obj, value)
     End Sub
 End Module
+
+''' <summary>Starts the NGS stand-in (stubs/NgsServer, built beside the tests) under Mono on a free
+''' port for the tests of one class, and stops it afterwards.</summary>
+Public Class NgsServerFixture
+    Implements IDisposable
+    Public ReadOnly Url As String
+    Private ReadOnly Proc As Process
+
+    Public Sub New()
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NgsServer.exe")
+        Proc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Url = "HTTP://127.0.0.1:" & port
+        For i As Integer = 1 To 100
+            Try
+                Using wc As New WebClient
+                    wc.DownloadString(Url & "/")
+                End Using
+                Exit For
+            Catch ex As WebException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Proc.HasExited Then Proc.Kill()
+    End Sub
+End Class
