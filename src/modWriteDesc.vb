@@ -246,6 +246,17 @@ Public Module modWriteDesc
         Return CType(o, DescRecord)
     End Function
 
+    ''' <summary>The record with each member blank-padded to its width. Mono's FilePut writes an empty
+    ''' member as NUL bytes where the framework writes blanks; WriteRecord writes blanks.</summary>
+    Private Function Padded(ByVal d As DescRecord) As DescRecord
+        Dim o As ValueType = d
+        For Each f As Reflection.FieldInfo In GetType(DescRecord).GetFields()
+            Dim n As Integer = CType(f.GetCustomAttributes(GetType(VBFixedStringAttribute), False)(0), VBFixedStringAttribute).Length
+            f.SetValue(o, Fmt3(CStr(f.GetValue(o)), n))
+        Next
+        Return CType(o, DescRecord)
+    End Function
+
     ''' <summary>Converts a record read from an older file to the current field conventions.</summary>
     Public Function V4Desc(ByVal d As DescRecord) As DescRecord
         Dim o As ValueType = d
@@ -318,7 +329,7 @@ Public Module modWriteDesc
             Dim i As Integer = FindSSN(fn, nSSN)
             NewRec = (i = 0)
             If i = 0 Then i = RecCount(fn) + 1
-            FilePut(fn, Desc, i)
+            FilePut(fn, Padded(Desc), i)
             RecordNumber(nSSN) = i
         Catch ex As Exception
             ErrMsg = ex.Message
@@ -335,7 +346,7 @@ Public Module modWriteDesc
             fn = OpenDes(FileName)
             Dim i As Integer = FindSSN(fn, nSSN)
             If i > 1 Then
-                FilePut(fn, BlankRecord(), i)
+                FilePut(fn, Padded(BlankRecord()), i)
                 RecordNumber(nSSN) = 0
             Else
                 ErrMsg = "SSN " & nSSN.ToString("0000") & " not found."

@@ -86,7 +86,10 @@ Public Class RecordLayerTests
     <Fact>
     Public Sub RemoveNullsReplacesEveryNullInTheFile()
         Dim f As String = MakeDes("1|AA0001|ONE")
-        Assert.Contains(CByte(0), File.ReadAllBytes(f))
+        Dim b() As Byte = File.ReadAllBytes(f)
+        Assert.DoesNotContain(CByte(0), b)
+        Array.Clear(b, Len(Desc) + 60, 50)
+        File.WriteAllBytes(f, b)
         RemNullInDesFile()
         Assert.DoesNotContain(CByte(0), File.ReadAllBytes(f))
         Dim st As Short
