@@ -413,7 +413,7 @@ ErrorHandler:
         MsgBox(Err.Description & vbCrLf & Err_Renamed)
         SaveErrorInfo(Err.Description, Err_Renamed, Me.Name, Sender.name)
     End Sub
-    Private Sub mnuEditMirror_Click(sender As Object, e As EventArgs)
+    Private Sub mnuEditMirror_Click(sender As Object, e As EventArgs) Handles mnuEditMirror.Click
         Dim blnTop As Boolean = Me.TopMost
         Dim intLabelHt As Integer
         Dim intThick As Integer

@@ -77,7 +77,7 @@ Partial Friend Class frmImage
         ' until it is disposed. Disposing TempBitmap below frees Temp.jpg so the next load can
         ' delete it, and the photo's own file is never held open.
         FileCopy(Me.PicFName, gblAppDataFolder & "Temp.jpg")
-        Dim TempBitmap As New Bitmap(gblAppDataFolder & "Temp.jpg")
+        Dim TempBitmap As New Bitmap(Path.GetFullPath(gblAppDataFolder & "Temp.jpg"))
         m_Bitmap = New Bitmap(CInt(TempBitmap.Width), CInt(TempBitmap.Height))
         Me.m_PicWd = TempBitmap.Width
         Me.m_PicHt = TempBitmap.Height

@@ -433,7 +433,7 @@ PROC_ERR:
         Dim PhotoUrl As Object
         Dim Item, temp As String
 
-        PhotoUrl = "https://photos.example/ImageTools/RenameImage?p="
+        PhotoUrl = BaseUrl & "/ImageTools/RenameImage?p="
         On Error GoTo PROC_ERR
         GetPhotodataFromFilename(PicFName, PicPid, picDesig, PicNumber, PicDirection, PicDate, PageNum, DescPgNum, PidNum, desig, county, max5, state, PhotoInArchive, filenum, State2, archive, ImageType, strMsg)
 

@@ -216,7 +216,7 @@ Public Sub GetIntPhotoFile(ByVal strPid As String, ByVal strPhotoNum As String, 
             PhotoFile = Mid$(strPhotoNum, InStrRev(strPhotoNum, "/", -1, vbBinaryCompare) + 1)
         Else
             Dim strUrl As String
-            strUrl = "https://www.ngs.noaa.gov/cgi-bin/get_image.prl?" &
+            strUrl = modWriteDesc.BaseUrl & "/cgi-bin/get_image.prl?" &
                  "PROCESSING=get_image&PID=" & strPid & "&filename=" & PhotoFile
             Call GetIntBinaryData(strUrl, arrByte, 1, ErrMsg)
         End If

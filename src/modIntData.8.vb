@@ -468,7 +468,7 @@ Partial Module modIntData
         Dim strUrl As String
         If IsValidPhotoLoader() Then
             strPhotoName = IO.Path.GetFileName(strPhotoName)
-            strUrl = "https://ngsweb.ngs.noaa.gov/ImageTools/DeleteImage?p=" & strPID & "&n=" & strPhotoName &
+            strUrl = BaseUrl & "/ImageTools/DeleteImage?p=" & strPID & "&n=" & strPhotoName &
             "&c=YOUR_IMAGE_TOOLS_KEY&un=" & strUser & "&v=3.4"
             GetIntData(strUrl, strResult, gblTimeOut, 0, ErrMsg)
             strResult = Replace(strResult, vbLf, "")

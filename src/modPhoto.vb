@@ -250,7 +250,7 @@ ERR_TRAP:
             End If
 
             If PicDataFilename = "" Then
-                If dtDate.ToString <> "1/1/0001 12:00:00 AM" Then
+                If dtDate <> Date.MinValue Then
                     dtExifDate = dtDate
                 End If
             End If
