@@ -7,6 +7,10 @@ Imports Xunit
 Public Class ExportMergePrintTests
     Private ReadOnly Dir As String = NewDir()
 
+    Public Sub New()
+        UseProgramSupportFiles()
+    End Sub
+
     ''' <summary>A .des with a recovered mark with position and height (SSN 1) and a new mark without
     ''' position (SSN 2); it becomes DesFile and the export file names are set beside it.</summary>
     Private Function TwoMarks(ByVal name As String) As String

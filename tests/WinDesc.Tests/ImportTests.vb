@@ -5,6 +5,10 @@ Imports Xunit
 Public Class ImportTests
     Private ReadOnly Dir As String = NewDir()
 
+    Public Sub New()
+        UseProgramSupportFiles()
+    End Sub
+
     Private Function Des(ParamArray marks() As String) As String
         Return MakeDes(Path.Combine(Dir, "job.des"), marks)
     End Function

@@ -12,6 +12,7 @@ Public Class Issue10Tests
     Private ReadOnly Fm As WinDesc.My.MyProject.MyForms = WinDesc.My.MyProject.Forms
 
     Public Sub New(ByVal srv As NgsServerFixture)
+        UseProgramSupportFiles()
         BaseUrl = srv.Url
         UseProgramSupportFiles()
         ' The program's own form of the folder: modFU builds it with "\" separators.

@@ -10,6 +10,7 @@ Public Class Issue12Tests
     Private ReadOnly Dir As String = NewDir()
 
     Public Sub New(ByVal srv As NgsServerFixture)
+        UseProgramSupportFiles()
         BaseUrl = srv.Url
     End Sub
 

@@ -15,6 +15,7 @@ Public Class Issue8Tests
     Public Sub New(ByVal srv As NgsServerFixture)
         Me.Srv = srv
         BaseUrl = srv.Url
+        UseProgramSupportFiles()
         gblAppDataFolder = Dir & "/"
         gblTimeOut = 30
     End Sub

@@ -7,6 +7,10 @@ Imports Xunit
 Public Class MainWindowTests
     Private ReadOnly Dir As String = NewDir()
 
+    Public Sub New()
+        UseProgramSupportFiles()
+    End Sub
+
     <Fact>
     Public Sub StartReadsIniAndDefaults()
         Dim f As New frmMain
