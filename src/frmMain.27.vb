@@ -266,7 +266,7 @@ ErrorRoutine:
         If ErrCode <> "" Then GoTo ErrorRoutine
 
         'check to see if web is up
-        Do While IsWebConnected("https://www.google.com") = False
+        Do While IsWebConnected(BaseUrl) = False
             YesNo = MsgBox("Unable to connect to NGS!", MsgBoxStyle.AbortRetryIgnore, "Get Positions")
             If YesNo = MsgBoxResult.Abort Then
                 PB.Visible = False

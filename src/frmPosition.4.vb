@@ -492,7 +492,7 @@ APPROXIMATE_QUAD_NAME:
         End If
 
 		'Get zone if circumstance is correct
-		If Trim(cboZone_1.Text) = "" And IsWebConnected("https://www.google.com") Then
+		If Trim(cboZone_1.Text) = "" And IsWebConnected(BaseUrl) Then
 			Call GetStCoSPCZone(txtHemi1.Text, Latitude, txtHemi2.Text, Longitude, StateName, CountyName, Zone1, Zone2, gblTimeOut, msg)
 			GetZonePar(cboZone_1.Text, Zone1, ZonePar)
 			If Zone2 <> "" Then

@@ -399,7 +399,7 @@ Partial Module modIntData
         Dim strData As String = ""
         Dim strPids As String = Join(arrPids, "")
 
-        Dim strUrl As String = "https://ngsweb.ngs.noaa.gov/cgi-bin/scan_idb_pid.prl?PidsSelected=" & strPids
+        Dim strUrl As String = BaseUrl & "/cgi-bin/scan_idb_pid.prl?PidsSelected=" & strPids
 
         GetIntData(strUrl, strData, 30, 0, strError)
         If strError <> "" Then

@@ -48,6 +48,8 @@ Public Class Reply
     Public Status As Integer = 200
     Public ContentType As String = "text/html"
     Public Body As String = ""
+    ''' <summary>A binary body, sent instead of Body when set.</summary>
+    Public Bytes() As Byte
 
     Public Shared Function Text(ByVal body As String, Optional ByVal type As String = "text/html") As Reply
         Return New Reply With {.Body = body, .ContentType = type}
@@ -72,6 +74,8 @@ Public Module Routes
         MarkServices.Register()
         Datasheets.Register()
         MarkLists.Register()
+        Computations.Register()
+        SupportLists.Register()
     End Sub
 
     Public Function Dispatch(ByVal req As Request) As Reply
@@ -118,7 +122,7 @@ Public Class HttpServer
         End Try
         Console.WriteLine(rep.Status & " " & ctx.Request.RawUrl)
         Try
-            Dim bytes() As Byte = Encoding.UTF8.GetBytes(rep.Body)
+            Dim bytes() As Byte = If(rep.Bytes, Encoding.UTF8.GetBytes(rep.Body))
             ctx.Response.StatusCode = rep.Status
             ctx.Response.ContentType = rep.ContentType & "; charset=utf-8"
             ctx.Response.ContentLength64 = bytes.Length

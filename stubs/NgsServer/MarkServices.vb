@@ -111,6 +111,11 @@ Public Module MarkServices
     Private Function Neighbors(ByVal r As Request) As Reply
         Dim lat As Double = Geo.ParseDms(r.Value("Lat")), lon As Double = Geo.ParseDms(r.Value("Lon"))
         If Double.IsNaN(lat) Or Double.IsNaN(lon) Then Return Reply.Json("[]")
+        Return Reply.Json("[" & String.Join("," & vbLf, NeighborObjs(lat, lon)) & "]")
+    End Function
+
+    ''' <summary>The neighbor objects of a point (degrees, west positive), nearest first.</summary>
+    Public Function NeighborObjs(ByVal lat As Double, ByVal lon As Double) As List(Of String)
         Dim near = Store.Marks.Where(Function(m) m.HasPosition).
             Select(Function(m) New With {.M = m, .D = Geo.Distance(lat, lon, m.Lat, m.LonW)}).
             Where(Function(x) x.D <= NeighborRadiusM).OrderBy(Function(x) x.D)
@@ -123,14 +128,12 @@ Public Module MarkServices
             Dim m As Mark = x.M
             objs.Add(JObj(keys, Function(k) If(k = "County", m.Fips, m.Field(src(Array.IndexOf(keys, k))))))
         Next
-        Return Reply.Json("[" & String.Join("," & vbLf, objs) & "]")
+        Return objs
     End Function
 
-    ''' <summary>NAD 27 to NAD 83: the point is moved by the datum shift (NAD 83 less NAD 27) of the
-    ''' nearest mark that has both positions.</summary>
-    Private Function Ncat(ByVal r As Request) As Reply
-        Dim lat As Double = Geo.ParseDms(r.Value("lat")), lon As Double = Geo.ParseDms(r.Value("lon"))
-        If Double.IsNaN(lat) Or Double.IsNaN(lon) Then Return Reply.Json("{""message"":""Invalid input coordinates""}")
+    ''' <summary>NAD 27 to NAD 83: the point (degrees, west positive) is moved by the datum shift
+    ''' (NAD 83 less NAD 27) of the nearest mark that has both positions; False when none has.</summary>
+    Public Function Shift27To83(ByVal lat As Double, ByVal lon As Double, ByRef lat83 As Double, ByRef lon83 As Double) As Boolean
         Dim best As Mark = Nothing, bestD As Double = Double.MaxValue
         For Each m As Mark In Store.Marks
             Dim la27 As Double = Geo.ParseDms(m("NAD_27_LAT")), lo27 As Double = Geo.ParseDms(m("NAD_27_LON"))
@@ -138,9 +141,18 @@ Public Module MarkServices
             Dim d As Double = Geo.Distance(lat, lon, la27, lo27)
             If d < bestD Then best = m : bestD = d
         Next
-        If best Is Nothing Then Return Reply.Json("{""message"":""No shift available""}")
-        Dim lat83 As Double = lat + best.Lat - Geo.ParseDms(best("NAD_27_LAT"))
-        Dim lon83 As Double = lon + best.LonW - Geo.ParseDms(best("NAD_27_LON"))
+        If best Is Nothing Then Return False
+        lat83 = lat + best.Lat - Geo.ParseDms(best("NAD_27_LAT"))
+        lon83 = lon + best.LonW - Geo.ParseDms(best("NAD_27_LON"))
+        Return True
+    End Function
+
+    ''' <summary>NAD 27 to NAD 83 by Shift27To83.</summary>
+    Private Function Ncat(ByVal r As Request) As Reply
+        Dim lat As Double = Geo.ParseDms(r.Value("lat")), lon As Double = Geo.ParseDms(r.Value("lon"))
+        If Double.IsNaN(lat) Or Double.IsNaN(lon) Then Return Reply.Json("{""message"":""Invalid input coordinates""}")
+        Dim lat83, lon83 As Double
+        If Not Shift27To83(lat, lon, lat83, lon83) Then Return Reply.Json("{""message"":""No shift available""}")
         Return Reply.Json(JObj({"srcLatDms", "srcLonDms", "destLatDms", "destLonDms", "srcDatum", "destDatum"},
             Function(k)
                 Select Case k

@@ -87,7 +87,9 @@ End Class
 ''' the other files: "|"-separated rows, "#" lines are comments:
 ''' heights.txt PID|HEIGHT|SOURCE|DATUM|DATE|TECH|ORDER|CLASS|GRAVITY (gals) - rows of one PID adjacent;
 ''' recoveries.txt PID|YYYYMMDD|COND|AGENCY|COP|TEXT - oldest first;
-''' photos.txt PID|YYYYMMDD|FILE NAME; counties.txt ST|FIPS|NAME; cors.txt ID|PID.</summary>
+''' photos.txt PID|YYYYMMDD|FILE NAME; counties.txt ST|FIPS|NAME; cors.txt ID|PID;
+''' states.txt ST|NAME|SPC ZONE CODES (blank-separated); towns.txt ST|CODE|LATITUDE|LONGITUDE|NAME;
+''' agencies.txt GROUP LETTER|SYMBOL|NAME. Files the program downloads whole (updates) lie in updates/.</summary>
 Public Module Store
     Public Marks As New List(Of Mark)
     Public Heights As New List(Of String())
@@ -95,8 +97,14 @@ Public Module Store
     Public Photos As New List(Of String())
     Public Counties As New List(Of String())
     Public Cors As New List(Of String())
+    Public States As New List(Of String())
+    Public Towns As New List(Of String())
+    Public Agencies As New List(Of String())
+
+    Public DataDir As String = ""
 
     Public Sub Load(ByVal dir As String)
+        DataDir = dir
         Marks.Clear()
         Dim m As Mark = Nothing
         For Each ln As String In File.ReadAllLines(Path.Combine(dir, "marks.txt"))
@@ -117,6 +125,9 @@ Public Module Store
         Photos = Table(dir, "photos.txt")
         Counties = Table(dir, "counties.txt")
         Cors = Table(dir, "cors.txt")
+        States = Table(dir, "states.txt")
+        Towns = Table(dir, "towns.txt")
+        Agencies = Table(dir, "agencies.txt")
     End Sub
 
     Private Function Table(ByVal dir As String, ByVal name As String) As List(Of String())
