@@ -191,4 +191,43 @@ Public Class Issue9Tests
             ChDir(cur)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub PositionFunctionKeysFillTheFormFromTheServices()
+        Dim f As New frmPosition
+        WinDesc.My.MyProject.Forms.frmDescription.txtPid.Text = "HV0048"
+        WinDesc.My.MyProject.Forms.frmDescription.cboState.Text = "MD"
+        f.FKP("F2", False)
+        Assert.Equal("N382215.47345", f.txtHemi1.Text & f.txtLatitude.Text)
+        f.FKP("F4", False)
+        Assert.Equal("12.101", f.txtOrthoHt.Text)
+        Assert.Equal("980046.2", f.txtGravity.Text)
+        f.FKP("F6", False)
+        Assert.Equal("980021.7", f.txtGravity.Text)
+        f.FKP("F8", False)
+        Assert.InRange(Val(f.txtGeoidHt.Text), -40.0, -30.0)
+        f.FKP("F11", False)
+        Assert.Equal("MD", Strings.Left(f.cboZone_1.Text, 2))
+        ' F10: the position of the reference mark from its parent's box score.
+        f.txtLatitude.Text = ""
+        f.FKP("F10", False)
+        Assert.Equal("382215.47", Strings.Left(f.txtLatitude.Text, 9))
+        ' F9 gives the NAD 27 position and F5 turns it into NAD 83.
+        WinDesc.My.MyProject.Forms.frmDescription.txtPid.Text = "HV0047"
+        f.FKP("F9", False)
+        Assert.Equal("382214.79345", f.txtLatitude.Text)
+        f.cboHDatum.Text = "27"
+        f.FKP("F5", False)
+        Assert.Equal("382215.12345", f.txtLatitude.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DiscrepForAllReportsWhereTheDesDiffersFromTheIdb()
+        Recoveries("dis.des", "1|HV0047|TOWER BASE|20240101", "2|HV0041|MILL PONDS|20240101")
+        Dim m As New frmMain
+        Run(m, "mnuDiscrepForAll_Click", m.mnuDiscrepForAll, EventArgs.Empty)
+        Dim rep As String = File.ReadAllText(Path.Combine(Dir, "dis.dis"))
+        Assert.Matches("DESIGNATION +MILL PONDS +MILL POND ", rep)
+        Assert.DoesNotMatch("DESIGNATION +TOWER BASE", rep)
+    End Sub
 End Class
