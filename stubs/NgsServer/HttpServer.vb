@@ -48,6 +48,7 @@ Public Class Reply
     Public Status As Integer = 200
     Public ContentType As String = "text/html"
     Public Body As String = ""
+    ''' <summary>A binary body, sent instead of Body when set.</summary>
     Public Bytes() As Byte
 
     Public Shared Function Text(ByVal body As String, Optional ByVal type As String = "text/html") As Reply
@@ -74,6 +75,8 @@ Public Module Routes
         Datasheets.Register()
         MarkLists.Register()
         Photos.Register()
+        Computations.Register()
+        SupportLists.Register()
     End Sub
 
     Public Function Dispatch(ByVal req As Request) As Reply
