@@ -196,8 +196,14 @@ Partial Friend Class frmMain
                 Desc.HDat = "83"
                 Desc.Restart = "Y"
                 Desc.LoadThisDesc = "N"
-                TmpFields = Split(TmpHData(y), "|")
-                Desc.HistoricalText = RemNull(TmpFields(y))
+                ' The history comes as one pid|date|status|agency|cop|text line a report, not one a
+                ' PID: the texts of this mark's reports are joined.
+                TmpString = ""
+                For Each TmpInfo In If(TmpHData, New String() {})
+                    TmpFields = Split(TmpInfo, "|")
+                    If TmpFields(0) = TmpPID And UBound(TmpFields) >= 5 Then TmpString = TmpString & RemNull(TmpFields(5)) & vbCrLf & vbCrLf
+                Next
+                Desc.HistoricalText = TmpString
 
                 ' Add ending .des information
                 TmpFields = Split(TmpVData(y), "|")

@@ -261,7 +261,8 @@ Public Module modBluebook
 
     ''' <summary>Creates a .des (replacing any) from the *30* records of a VERTOBS .hgz file (SSN
     ''' 11-14, designation 15-39, elevation 52-61, PID 62-67), one mark per SSN, filled from the NGS
-    ''' IDB for marks with a PID. A failed download is returned in ErrMsg; the file is still written.</summary>
+    ''' IDB for marks with a PID. A failed download is returned in ErrMsg; the file is still written.
+    ''' The new file becomes DesFile, which the caller's RemNullInDesFile then cleans.</summary>
     Public Sub CreateDesFromHgz(ByVal SrcFile As String, ByVal DesFileName As String, ByVal TimeOut As Integer, ByRef ErrMsg As String)
         Dim fn As Integer = 0, map As Dictionary(Of Integer, Integer) = Nothing, mx As Integer
         Dim marks As New Dictionary(Of Integer, String), pids As New List(Of String)
@@ -280,6 +281,7 @@ Public Module modBluebook
                 GetIDBDataForAllJson(arr, idb, TimeOut, ErrMsg, False)
             End If
             If File.Exists(DesFileName) Then File.Delete(DesFileName)
+            DesFile = DesFileName
             fn = OpenDesMap(DesFileName, map, mx)
             d = EmptyDescRecord() : d.SSNum = "0000" : PutDesc(fn, d, map)
             For Each kv As KeyValuePair(Of Integer, String) In marks

@@ -276,12 +276,13 @@ Public Module modIDB
 
     ''' <summary>
     ''' The e-mail addresses (one per line, sorted, unique) of the submitters of the marks in
-    ''' DesFile whose Software code is strKind (the web import sets "O"). ErrMsg "" = OK.
+    ''' DesFile whose Software code is strKind (the web import sets "O"). An error is raised to the
+    ''' caller, whose handler shows it with ErrMsg (the file read); ErrMsg "" = OK.
     ''' </summary>
     Public Sub GetEmails(ByVal strKind As String, ByRef strEmails As String, ByRef ErrMsg As String)
         Dim fn As Integer = 0, lst As New List(Of String)
         Dim r As DescRecord = Nothing
-        strEmails = "" : ErrMsg = ""
+        strEmails = "" : ErrMsg = "Des file: " & DesFile
         Try
             fn = FreeFile()
             FileOpen(fn, DesFile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, Len(Desc))
@@ -292,8 +293,7 @@ Public Module modIDB
             Next
             lst.Sort(StringComparer.Ordinal)
             strEmails = Join(lst.ToArray, vbCrLf)
-        Catch ex As Exception
-            ErrMsg = ex.Message
+            ErrMsg = ""
         Finally
             If fn > 0 Then FileClose(fn)
         End Try

@@ -1,0 +1,152 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports WinDesc
+Imports Xunit
+
+''' <summary>NGS Tools and DevTools jobs (issue 13): the recoding rules, the mark-attribute
+''' county codes, a .des from a leveling .hgz file, the restart flag, the QA scan for resets and
+''' the e-mail lists, run through the program's own handlers and routines on small files.</summary>
+Public Class Issue13Tests
+    Implements IClassFixture(Of NgsServerFixture)
+    Private ReadOnly Dir As String = NewDir()
+
+    Public Sub New(ByVal srv As NgsServerFixture)
+        BaseUrl = srv.Url
+        UseProgramSupportFiles()
+    End Sub
+
+    Private Function Mark(ByVal ssn As Short) As DescRecord
+        Dim st As Short
+        ReadRecord(DesFile, st, ssn)
+        Assert.Equal(0S, st)
+        Return Desc
+    End Function
+
+    ''' <summary>Sets fields ("Field=value") of one mark of DesFile and writes it back.</summary>
+    Private Sub Edit(ByVal ssn As Short, ParamArray fields() As String)
+        Dim err As String = "", isNew As Boolean
+        Dim d As ValueType = Mark(ssn)
+        For Each f As String In fields
+            Dim i As Integer = f.IndexOf("="c)
+            d.GetType().GetField(f.Substring(0, i)).SetValue(d, f.Substring(i + 1))
+        Next
+        Desc = CType(d, DescRecord)
+        WriteRecord(DesFile, ssn, isNew, err)
+        Assert.Equal("", err)
+    End Sub
+
+    Private Function Viewer(ByVal caption As String) As frmEdit
+        Return Application.OpenForms.OfType(Of frmEdit).Last(Function(v) v.Text = caption)
+    End Function
+
+    <Fact>
+    Public Sub MagneticCodeRuleRecodesARodAndReportsIt()
+        MakeDes(Path.Combine(Dir, "mag.des"), "1|AB1001|ROD ONE", "2|AB1002|DISK TWO")
+        Edit(1, "SurfSet=16")
+        Edit(2, "SurfMkr=DD", "SurfSet=16", "SurfMag=I")
+        Dim m As New frmMain
+        Run(m, "mnuChMagCode_Click", m.mnuChMagCode, EventArgs.Empty)
+        Assert.Equal("I", Mark(1).SurfMag)
+        Dim lines() As String = Viewer("Proposed Changes").txtEdit.Lines.Where(Function(l) l.Trim <> "").ToArray
+        Assert.Equal(2, lines.Length)
+        Assert.StartsWith("0001  ROD ONE", lines(1))
+        Assert.EndsWith("16     I", lines(1).TrimEnd)
+    End Sub
+
+    <Fact>
+    Public Sub TidalDiskTypeOnlyForNosTidalDesignations()
+        MakeDes(Path.Combine(Dir, "tidal.des"), "1|AB1001|844 3970 A", "2|AB1002|TIDAL 5", "3|AB1003|K 123")
+        For Each s As Short In {1S, 2S, 3S}
+            Edit(s, "SurfMkr=DD", "LogoAgcyCode=" & If(s = 2, "USGS", "NOS"))
+        Next
+        Dim m As New frmMain
+        Run(m, "mnuNGSToolsChgTidal_Click", m.mnuNGSToolsChgTidal, EventArgs.Empty)
+        Assert.Equal({"DJ", "DD", "DD"}, {Mark(1).SurfMkr, Mark(2).SurfMkr, Mark(3).SurfMkr})
+        Assert.Contains("0001  844 3970 A", Viewer("Change Tidal Disk Type").txtEdit.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ProjectingHeightIsReadFromTheHistory()
+        MakeDes(Path.Combine(Dir, "proj.des"), "1|AB1001|POST", "2|AB1002|WALL")
+        Edit(1, "SurfSet=07", "HistoricalText=THE MARK PROJECTS 2-1/2 INCHES ABOVE THE GROUND. ")
+        Edit(2, "SurfSet=07", "HistoricalText=THE DISK IS FLUSH WITH THE WALL. ")
+        Dim m As New frmMain
+        Run(m, "mnuProjecting_Click", m.mnuProjecting, EventArgs.Empty)
+        Assert.Equal("P6", Mark(1).RFP & Trim(Mark(1).RFPHeight))
+        Assert.Equal("CM", Mark(1).RFPUnits)
+        Assert.Equal("F", Mark(2).RFP)
+    End Sub
+
+    <Fact>
+    Public Sub AttributeFileCountyCodeGivesTheCountyName()
+        ' The -ct.txt import turns a state and county code into the county name, and the county
+        ' name back into its code.
+        Dim county As String = "", code As String = "031"
+        GetStateCo("md", county, code)
+        Assert.Equal("MONTGOMERY", county)
+        county = "Montgomery" : code = ""
+        GetStateCo("MD", county, code)
+        Assert.Equal("031", code)
+        county = "NOWHERE"
+        GetStateCo("MD", county, code)
+        Assert.Equal("", code)
+    End Sub
+
+    <Fact>
+    Public Sub DesFromTwoLineHgzHoldsBothMarks()
+        Dim hgz As String = Path.Combine(Dir, "lev.hgz")
+        File.WriteAllLines(hgz, {"000010*30*0001" & "TOWER BASE".PadRight(37) & "12.34567  HV0047",
+                                 "000020*30*0002" & "NEW BM 2".PadRight(37) & "5.00000"})
+        Dim des As String = Path.Combine(Dir, "lev.des"), err As String = ""
+        DesFile = ""
+        CreateDesFromHgz(hgz, des, 30, err)
+        RemNullInDesFile()
+        Assert.Equal("", err)
+        Assert.Equal(des, DesFile)
+        Assert.DoesNotContain(CByte(0), File.ReadAllBytes(des))
+        Assert.Equal(3 * Len(Desc), CInt(FileLen(des)))
+        ReIndex(des, err)
+        Assert.Equal("WICOMICO", Trim(Mark(1).County))
+        Assert.Equal("12.34567", Trim(Mark(1).OHt))
+        Assert.Equal({"NEW BM 2", "5.00000"}, {Trim(Mark(2).Designation), Trim(Mark(2).OHt)})
+    End Sub
+
+    <Fact>
+    Public Sub RestartFlagOfTheHeaderIsReadWithTheFile()
+        Dim f As String = MakeDes(Path.Combine(Dir, "rst.des"), "1|HV0047|TOWER BASE")
+        Dim err As String = ""
+        ReadFile(f, err)
+        Assert.Equal("", err)
+        Assert.False(blnRestart)
+        Edit(0, "Restart=Y")
+        ReadFile(f, err)
+        Assert.True(blnRestart)
+        File.WriteAllBytes(f, File.ReadAllBytes(f).Take(Len(Desc) + 10).ToArray)
+        ReadFile(f, err)
+        Assert.Contains("corrupted", err)
+    End Sub
+
+    <Fact>
+    Public Sub ResetsWithoutObservationsAreListed()
+        MakeDes(Path.Combine(Dir, "resets.des"), "1|HV0047|TOWER BASE RESET", "2|HV0041|MILL POND RESET", "3|HV0052|OLD CHURCH")
+        For Each s As Short In {1S, 2S, 3S}
+            Edit(s, "SurfMkr=DS")
+        Next
+        Dim m As New frmMain
+        Run(m, "mnuFindResetWOObs_Click", m.mnuFindResetWOObs, EventArgs.Empty)
+        Dim pids() As String = Viewer("Pids Without Obs").txtEdit.Lines.Where(Function(l) l.Trim <> "").ToArray
+        Assert.Equal({"HV0041"}, pids)
+    End Sub
+
+    <Fact>
+    Public Sub EmailListOfWebUsers()
+        MakeDes(Path.Combine(Dir, "mail.des"), "1|AB1001|ONE", "2|AB1002|TWO", "3|AB1003|THREE", "4|AB1004|FOUR")
+        Edit(1, "Software=O", "SubmitEmail=Zed~Example.com")
+        Edit(2, "Software=O", "SubmitEmail=ann~example.com")
+        Edit(3, "Software=D", "SubmitEmail=dee~example.com")
+        Edit(4, "Software=O", "SubmitEmail=ANN~example.com")
+        Dim m As New frmMain
+        Run(m, "mnuGetEmailsDSWorldUsers_Click", m.mnuGetEmailsWebUsers, EventArgs.Empty)
+        Assert.Equal({"ann@example.com", "zed@example.com"}, Viewer("mnuGetEmailsWebUsers Emails").txtEdit.Lines.Where(Function(l) l <> "").ToArray)
+    End Sub
+End Class
