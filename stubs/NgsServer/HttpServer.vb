@@ -77,6 +77,7 @@ Public Module Routes
         Photos.Register()
         Computations.Register()
         SupportLists.Register()
+        MarkSources.Register()
     End Sub
 
     Public Function Dispatch(ByVal req As Request) As Reply
