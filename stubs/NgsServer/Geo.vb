@@ -9,9 +9,9 @@ Public Module Geo
 
     ''' <summary>Degrees from "N382215.12345", "W0753612.5", "-382215", "38 22 15.1" or
     ''' "38-22-15.1" (packed DDMMSS / DDDMMSS with seconds last). S and E and a leading "-" give a
-    ''' negative value (longitudes are west positive). NaN when the text is no angle.</summary>
+    ''' negative value (longitudes are west positive). NaN when the text is no angle; quote marks are passed over.</summary>
     Public Function ParseDms(ByVal s As String) As Double
-        s = s.Trim.ToUpperInvariant
+        s = s.Replace("""", "").Replace("'", "").Trim.ToUpperInvariant
         If s = "" Then Return Double.NaN
         Dim sign As Double = 1
         If "NSEW".Contains(s(0)) Then

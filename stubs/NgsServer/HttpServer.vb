@@ -9,10 +9,10 @@ Public Class Request
     Public Path As String = ""
     Public ReadOnly Pairs As New List(Of KeyValuePair(Of String, String))
 
-    ''' <summary>The value of a query key (keys compared as written), "" when absent.</summary>
+    ''' <summary>The value of a query key (keys in any case), "" when absent.</summary>
     Public Function Value(ByVal key As String) As String
         For Each p As KeyValuePair(Of String, String) In Pairs
-            If p.Key = key Then Return p.Value
+            If String.Equals(p.Key, key, StringComparison.OrdinalIgnoreCase) Then Return p.Value
         Next
         Return ""
     End Function

@@ -59,6 +59,7 @@ Public Class NgsServerFixture
         l.Stop()
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NgsServer.exe")
         Proc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Proc.BeginOutputReadLine()
         Url = "HTTP://127.0.0.1:" & port
         For i As Integer = 1 To 100
             Try
