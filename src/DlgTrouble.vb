@@ -33,17 +33,14 @@ Friend Class DlgTrouble
 	End Sub
 
 	''' <summary>
-	''' Saves the note and report as TroubleReport.txt in gblAppDataFolder, posts them as JSON to
-	''' BaseUrl/trouble_report and tells the user whether sending worked.
+	''' Sends the report and tells the user whether sending worked.
 	''' </summary>
 	Private Sub cmdSend_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSend.Click
 		Dim strFile As String = gblAppDataFolder & "TroubleReport.txt"
-		Dim strReport As String = "Date: " & Format(Now, "yyyy-MM-dd HH:mm") & vbCrLf & "Problem: " & txtNote.Text & vbCrLf & vbCrLf & txtReport.Text
 
 		On Error GoTo SubErr
-		System.IO.File.WriteAllText(strFile, strReport)
 		Cursor.Current = Cursors.WaitCursor
-		If New JsonPost(BaseUrl & "/trouble_report").postData(New Dictionary(Of String, Object) From {{"email", GetSetting(My.Application.Info.Title, "Settings", "Email", "")}, {"report", strReport}}) Then
+		If SendReport() Then
 			MsgBox("Trouble report sent.", MsgBoxStyle.Information, Me.Text)
 		Else
 			MsgBox("The report could not be sent. It was saved as" & vbCrLf & strFile & vbCrLf & "Please e-mail it to: support@surveytools.example", MsgBoxStyle.Exclamation, Me.Text)
@@ -56,6 +53,17 @@ SubErr:
 		MsgBox(Err.Description, MsgBoxStyle.Exclamation, Me.Text)
 		SaveErrorInfo(Err.Description, strFile, Me.Name, "cmdSend_Click")
 	End Sub
+
+	''' <summary>
+	''' Saves the note and report as TroubleReport.txt in gblAppDataFolder and posts them as JSON
+	''' (JsonPost) to BaseUrl/trouble_report; True when the post succeeds.
+	''' </summary>
+	Public Function SendReport() As Boolean
+		Dim strReport As String = "Date: " & Format(Now, "yyyy-MM-dd HH:mm") & vbCrLf & "Problem: " & txtNote.Text & vbCrLf & vbCrLf & txtReport.Text
+
+		System.IO.File.WriteAllText(gblAppDataFolder & "TroubleReport.txt", strReport)
+		Return New JsonPost(BaseUrl & "/trouble_report").postData(New Dictionary(Of String, Object) From {{"email", GetSetting(My.Application.Info.Title, "Settings", "Email", "")}, {"report", strReport}})
+	End Function
 
 	''' <summary>
 	''' Closes without sending.

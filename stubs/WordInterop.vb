@@ -60,9 +60,19 @@ Namespace Global.Microsoft.Office.Interop.Word
 	Public Class Documents
 		''' <summary>
 		''' Returns a document for the file; Word opened spell.doc only so its proofing could run.
+		''' A missing file raises Word's error 5174. The name is matched without case, as on Windows
+		''' (the program asks for spell.doc and ships Spell.doc).
 		''' </summary>
 		Public Function Open(ByVal FileName As Object) As Document
-			Return New Document
+			Dim strName As String = Replace(CStr(FileName), "\", "/")
+			Dim strDir As String = System.IO.Path.GetDirectoryName(strName)
+			If System.IO.Directory.Exists(strDir) Then
+				For Each strFile As String In System.IO.Directory.GetFiles(strDir)
+					If String.Equals(System.IO.Path.GetFileName(strFile), System.IO.Path.GetFileName(strName), StringComparison.OrdinalIgnoreCase) Then Return New Document
+				Next
+			End If
+			Microsoft.VisualBasic.Err.Raise(5174, "Word.Documents", "This file could not be found: " & CStr(FileName))
+			Return Nothing
 		End Function
 	End Class
 

@@ -72,6 +72,7 @@ Public Module Routes
         MarkServices.Register()
         Datasheets.Register()
         MarkLists.Register()
+        Reports.Register()
     End Sub
 
     Public Function Dispatch(ByVal req As Request) As Reply

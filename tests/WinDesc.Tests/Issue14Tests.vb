@@ -1,0 +1,146 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports WinDesc
+Imports Xunit
+
+''' <summary>Spell check (Word stand-in), program defaults, trouble report, help, about and
+''' registration, run through the program's own forms on files written here and against the NGS
+''' stand-in started by the fixture.</summary>
+Public Class Issue14Tests
+    Implements IClassFixture(Of NgsServerFixture)
+    Private ReadOnly Dir As String = NewDir()
+    Private ReadOnly T As String = WinDesc.My.MyProject.Application.Info.Title
+
+    Public Sub New(ByVal srv As NgsServerFixture)
+        BaseUrl = srv.Url
+        gblAppDataFolder = Dir & "/"
+    End Sub
+
+    ''' <summary>A spell form on a support folder of its own (empty user dictionary and abbreviations).</summary>
+    Private Function SpellForm(ByVal text As String) As frmSpellIt
+        SupportFilePath = Dir & "/"
+        arrIgnored = New String(0) {}
+        File.WriteAllText(Dir & "/UserDictionary.txt", "")
+        File.WriteAllText(Dir & "/Abbreviations.txt", "ABT                 ABOUT" & vbCrLf)
+        File.Copy(WinDesc.My.MyProject.Application.Info.DirectoryPath & "/Spell.doc", Dir & "/spell.doc", True)
+        Dim f As New frmSpellIt With {.blnMultiDesc = True}
+        f.rtfSpell.Text = text
+        f.Show()
+        Assert.Equal("Okay", CStr(f.Tag))
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub SpellCheckOffersTheRightWordAndKeepsTheChange()
+        SaveSetting(T, "Settings", "Learn", "True")
+        Dim f As frmSpellIt = SpellForm("THE MARK IS 3 METERS NORHT OF THE ROAD.")
+        f.cmdStart.PerformClick()
+        Assert.Equal("NORHT", f.lblFind.Text)
+        Assert.Contains("NORTH", f.lstCorrect.Items.Cast(Of String))
+        f.lstCorrect.SelectedItem = "NORTH"
+        f.cmdChange.PerformClick()
+        Assert.Equal("THE MARK IS 3 METERS NORTH OF THE ROAD.", CStr(f.Tag))
+        f.blnMultiDesc = False
+        f.Close()
+        Assert.Contains("NORHT               NORTH", File.ReadAllLines(Dir & "/Abbreviations.txt"))
+    End Sub
+    <Fact>
+    Public Sub SpellCheckSkipsUserWordsAndIgnoredWordsAndSavesAddedOnes()
+        Dim f As frmSpellIt = SpellForm("SET IN A MONEL ROD NEAR THE TRANSFORMR AND THE WELLHED.")
+        f.cmdStart.PerformClick()
+        Assert.Equal("MONEL", f.lblFind.Text)
+        f.cmdAdd.PerformClick()
+        Assert.Equal("TRANSFORMR", f.lblFind.Text)
+        f.cmdIgnore.PerformClick()
+        Assert.Equal("WELLHED", f.lblFind.Text)
+        f.cmdCancel.PerformClick()
+        Assert.Equal("Canceled", CStr(f.Tag))
+        f.blnMultiDesc = False
+        f.Close()
+        Assert.Equal({"monel"}, File.ReadAllLines(Dir & "/UserDictionary.txt"))
+        Assert.Contains("transformr", arrIgnored)
+    End Sub
+
+    <Fact>
+    Public Sub ProgramDefaultsAreWrittenAndReadBack()
+        Dim prog As String = WinDesc.My.MyProject.Application.Info.DirectoryPath & "/"
+        Dim ini As String = File.ReadAllText(prog & "Windesc.ini"), def As String = File.ReadAllText(prog & "Defaults.txt")
+        Dim url As String = BaseUrl
+        Dim m As New frmMain, msg As String = ""
+        m.CheckLoadFiles(msg)
+        Try
+            Dim s As New frmSetup
+            s.SetupDefaults(msg)
+            Assert.Equal("", msg)
+            For Each r As DataGridViewRow In s.dgvDefaults.Rows
+                If CStr(r.Cells(0).Value) = "STATE" Then r.Cells(1).Value = "md"
+                If CStr(r.Cells(0).Value) = "NEWMARKSETCODE" Then r.Cells(1).Value = "66"
+                If CStr(r.Cells(0).Value) = "BASE URL" Then Assert.Equal("http://127.0.0.1:8085", CStr(r.Cells(1).Value))
+            Next
+            s.CreateIniFile(msg)
+            Assert.Equal("", msg)
+            gblState = "" : gblMkSetCode = "" : gblUnits = ""
+            m.CheckLoadFiles(msg)
+            Assert.Equal("", msg)
+            Assert.Equal({"MD", "66", "METERS", "83", "HTTP://127.0.0.1:8085", "FTP://127.0.0.1:2121"}, {gblState, gblMkSetCode, gblUnits, gblHorzDatum, BaseUrl, BaseFtp})
+            Assert.Contains("HELP FILE=Windesc.chm", File.ReadAllLines(prog & "Windesc.ini"))
+        Finally
+            File.WriteAllText(prog & "Windesc.ini", ini)
+            File.WriteAllText(prog & "Defaults.txt", def)
+            m.CheckLoadFiles(msg)
+            BaseUrl = url
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TroubleReportCarriesSystemInfoAndLastErrorAndIsSent()
+        SaveSetting(T, "ErrorInfo", "LastErrDesc", "File not found")
+        SaveSetting(T, "ErrorInfo", "LastErrProc", "mnuOpen_Click")
+        Dim d As DlgTrouble = WinDesc.My.MyProject.Forms.DlgTrouble
+        d.Show()
+        Assert.Contains("Computer Information:", d.txtReport.Text)
+        Assert.Contains("File not found", d.txtReport.Text)
+        Assert.Contains("mnuOpen_Click", d.txtReport.Text)
+        d.txtNote.Text = "THE PLOT WINDOW STAYS EMPTY"
+        Assert.True(d.SendReport())
+        Assert.Contains("THE PLOT WINDOW STAYS EMPTY", File.ReadAllText(Dir & "/TroubleReport.txt"))
+        d.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SystemInfoShowsTheMachineAndRegistryInfoListsTheSettings()
+        SaveSetting(T, "Settings", "Timeout", "45")
+        Dim a As New frmAbout
+        a.cmdSysInfo_Click(Nothing, EventArgs.Empty)
+        Dim v As frmEdit = Application.OpenForms.OfType(Of frmEdit).Last
+        Assert.Contains("Internet Timeout: 45 Sec.", v.txtEdit.Text)
+        Assert.Contains("Operating System Name: ", v.txtEdit.Text)
+        v.Close()
+        Run(a, "btnRegistry_Click", Nothing, EventArgs.Empty)
+        Dim tv As frmTreeView = WinDesc.My.MyProject.Forms.frmTreeView
+        Assert.Contains("Settings", tv.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text), StringComparer.OrdinalIgnoreCase)
+        tv.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RegistrationIsKeptOnlyWhenTheServerTakesIt()
+        SaveSetting(T, "Settings", "Registered", "")
+        Dim r As New frmRegister
+        r.txtName.Text = "PAT SURVEYOR" : r.txtEmail.Text = "pat@example.org" : r.txtAgency.Text = "COUNTY"
+        Dim url As String = BaseUrl
+        BaseUrl = url & "/nothing-here"
+        Assert.False(r.SendRegistration())
+        Assert.Equal("", GetSetting(T, "Settings", "Registered", ""))
+        BaseUrl = url
+        Assert.True(r.SendRegistration())
+        Assert.NotEqual("", GetSetting(T, "Settings", "Registered", ""))
+    End Sub
+
+    <Fact>
+    Public Sub HelpFileHoldsEveryTopicTheProgramOpens()
+        Dim chm As String = File.ReadAllText(WinDesc.My.MyProject.Application.Info.DirectoryPath & "/Windesc.chm", Text.Encoding.GetEncoding(28591))
+        For Each page As String In {"Index", "About", "DescriptiveText", "Discrep", "Photo", "Plot", "Position", "Renumber", "SupportingFiles", "Tools", "ToolsPositionsDelimited", "ReplaceData", "Replacingtext", "GeoFwdInv"}
+            Assert.Contains("/" & page & ".htm", chm)
+        Next
+    End Sub
+End Class
