@@ -27,12 +27,18 @@ Namespace My
         End Sub
 
         ' Mono leaves the owner of a modal dialog disabled when the dialog ends with Hide(), as
-        ' the program's dialogs do: once no modal form is showing, the forms are enabled again.
+        ' the program's dialogs do: once no modal form is showing, the forms are enabled again;
+        ' while one still shows (a dialog opened from a modal dialog, e.g. About), the last one is.
         Private Sub EnableAfterModal(ByVal sender As Object, ByVal e As Global.System.EventArgs)
             Dim forms As Global.System.Windows.Forms.FormCollection = Global.System.Windows.Forms.Application.OpenForms
+            Dim top As Global.System.Windows.Forms.Form = Nothing
             For Each f As Global.System.Windows.Forms.Form In forms
-                If f.Visible AndAlso f.Modal Then Exit Sub
+                If f.Visible AndAlso f.Modal Then top = f
             Next
+            If top IsNot Nothing Then
+                If Not top.Enabled Then top.Enabled = True
+                Exit Sub
+            End If
             For Each f As Global.System.Windows.Forms.Form In forms
                 If Not f.Enabled Then f.Enabled = True
             Next
