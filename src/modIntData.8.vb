@@ -399,7 +399,7 @@ Partial Module modIntData
         Dim strData As String = ""
         Dim strPids As String = Join(arrPids, "")
 
-        Dim strUrl As String = "https://ngsweb.ngs.noaa.gov/cgi-bin/scan_idb_pid.prl?PidsSelected=" & strPids
+        Dim strUrl As String = BaseUrl & "/cgi-bin/scan_idb_pid.prl?PidsSelected=" & strPids
 
         GetIntData(strUrl, strData, 30, 0, strError)
         If strError <> "" Then
@@ -468,7 +468,7 @@ Partial Module modIntData
         Dim strUrl As String
         If IsValidPhotoLoader() Then
             strPhotoName = IO.Path.GetFileName(strPhotoName)
-            strUrl = "https://ngsweb.ngs.noaa.gov/ImageTools/DeleteImage?p=" & strPID & "&n=" & strPhotoName &
+            strUrl = BaseUrl & "/ImageTools/DeleteImage?p=" & strPID & "&n=" & strPhotoName &
             "&c=YOUR_IMAGE_TOOLS_KEY&un=" & strUser & "&v=3.4"
             GetIntData(strUrl, strResult, gblTimeOut, 0, ErrMsg)
             strResult = Replace(strResult, vbLf, "")
