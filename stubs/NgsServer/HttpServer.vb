@@ -78,6 +78,7 @@ Public Module Routes
         Computations.Register()
         SupportLists.Register()
         MarkSources.Register()
+        Reports.Register()
     End Sub
 
     Public Function Dispatch(ByVal req As Request) As Reply
