@@ -53,7 +53,7 @@ Partial Friend Class frmMain
             If .ShowDialog() = DialogResult.Cancel Then Exit Sub
         End With
         ' The saved folder is taken from the first selected file's path.
-        SaveDir = OFD1.FileName.Substring(0, OFD1.FileName.LastIndexOf("\"))
+        SaveDir = OFD1.FileName.Substring(0, OFD1.FileName.LastIndexOfAny("\/".ToCharArray))
         SaveSetting(My.Application.Info.Title, "Settings", "WebRecDir", SaveDir)
 
         RecFileNum = FreeFile()

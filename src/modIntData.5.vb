@@ -206,7 +206,7 @@ Partial Module modIntData
 		
 		'its unlikely that this point would be more than 300 meters from the original point
 		'Get the mark lat and long
-		GetNeighborJSON(CStr(strLat), CStr(strLon), arrDesc, intTimeOut, ErrMsg, False, False, False, False)
+		GetNeighborJSON(CStr(strLat), CStr(strLon), arrDesc, intTimeOut, ErrMsg, True, False, False, False)
 		
 		If ErrMsg <> "" Then
 			Exit Sub
@@ -216,7 +216,7 @@ Partial Module modIntData
 		For intCount = LBound(arrDesc) To UBound(arrDesc)
 			
 			'Look for a "U" point
-			arrData = Split(arrDesc(intCount), "|")
+			arrData = Split("|" & arrDesc(intCount), "|")
 			
 			' Only records with exactly 17 pipe fields are considered.
 			If UBound(arrData) = 16 Then
@@ -233,11 +233,10 @@ Partial Module modIntData
 				'convert to rad
 				dblMarkLat = DMSToRad(strProbeLat)
 				
-				' The mark longitude is negated before the inverse, but the probe longitude is
-				' passed as converted.
+				' Both longitudes are negated before the inverse, as in GetNeighborJSON.
 				dblMarkLng = DMSToRad(strProbeLng)
 				'find inverse of distance from approx probe point to the actual point of the underground mark
-				GeoInv2(dblProbeLat, dblProbeLng, dblMarkLat, -dblMarkLng, dblUtm, dbMarkPID, dblDist, ErrMsg)
+				GeoInv2(dblProbeLat, -dblProbeLng, dblMarkLat, -dblMarkLng, dblUtm, dbMarkPID, dblDist, ErrMsg)
 				
 				'Got a match?
 				If strStamping = strMarkStamping And dblDist < 70 Then

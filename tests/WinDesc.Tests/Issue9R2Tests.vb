@@ -1,0 +1,115 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports WinDesc
+Imports Xunit
+
+''' <summary>Issue 9, second round: datasheets for horizontal PIDs, View > Discrepancy File and
+''' Neighbor File, PIDs by neighbor, web recovery text, Fix County, an unknown PID and a stopped
+''' server, through the program's handlers and routines against the NGS stand-in.</summary>
+Public Class Issue9R2Tests
+    Implements IClassFixture(Of NgsServerFixture)
+    Private ReadOnly Dir As String = NewDir()
+
+    Public Sub New(ByVal srv As NgsServerFixture)
+        BaseUrl = srv.Url
+        gblAppDataFolder = Dir & "/"
+        gblTimeOut = 30
+        UseProgramSupportFiles()
+    End Sub
+
+    ''' <summary>A .des of marks ("SSN|PID|designation|latitude"), state MD; it becomes DesFile
+    ''' with its .dis and .nbr names.</summary>
+    Private Function Marks(ByVal name As String, ParamArray mks() As String) As String
+        Dim f As String = MakeDes(Path.Combine(Dir, name))
+        Dim err As String = "", isNew As Boolean
+        For Each m As String In mks
+            Dim p() As String = m.Split("|"c)
+            ClearDescVariable()
+            Desc.SSNum = CShort(p(0)).ToString("0000") : Desc.Pid = p(1) : Desc.Designation = p(2)
+            Desc.Hemi1 = "N" : Desc.Latitude = p(3) : Desc.Hemi2 = "W" : Desc.Longitude = "0753612.54321"
+            Desc.DRCode = "R" : Desc.Condition = "G" : Desc.RcvrDate = "20240101"
+            Desc.State = "MD" : Desc.County = "WICOMICO" : Desc.DescriptiveText = "RECOVERED AS DESCRIBED."
+            WriteRecord(f, CShort(p(0)), isNew, err)
+        Next
+        ReIndex(f, err)
+        DesFile = f
+        DisFile = Strings.Left(f, Len(f) - 4) & ".dis"
+        NbrFile = Strings.Left(f, Len(f) - 4) & ".nbr"
+        Return f
+    End Function
+
+    ''' <summary>Runs a frmMain handler; returns the text of the frmEdit window it opens.</summary>
+    Private Function Shown(ByVal handler As String) As String
+        Dim m As New frmMain
+        Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+        Run(m, handler, m.mnuViewDisFile, EventArgs.Empty)
+        Dim opened As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) TypeOf f Is frmEdit And Not before.Contains(f))
+        Assert.NotNull(opened)
+        Dim txt As String = CType(opened, frmEdit).txtEdit.Text
+        opened.Close()
+        Return txt
+    End Function
+
+    <Fact>
+    Public Sub DatasheetsForHorizPidsTakeOnlyAdjustedPositions()
+        Marks("hz.des", "1|HW0101|BEACH 1957|382215.12345", "2|HV0047|TOWER BASE|382215.12")
+        Dim txt As String = Shown("ForHorizPidsToolStripMenuItem_Click")
+        Assert.Contains(" HW0101  DESIGNATION -  BEACH 1957", txt)
+        Assert.DoesNotContain("HV0047", File.ReadAllText(Path.Combine(Dir, "hz-DSData.dat")))
+    End Sub
+
+    <Fact>
+    Public Sub DiscrepancyFileIsMadeWhenMissingAndShown()
+        Marks("vd.des", "1|HV0041|MILL PONDS|382215.12345")
+        Assert.Matches("DESIGNATION +MILL PONDS +MILL POND ", Shown("mnuViewDisFile_Click"))
+        Assert.True(File.Exists(DisFile))
+        File.AppendAllText(DisFile, "PLANTED LINE" & vbCrLf)
+        Assert.Contains("PLANTED LINE", Shown("mnuViewDisFile_Click"))
+    End Sub
+
+    <Fact>
+    Public Sub NeighborFileIsShown()
+        Marks("vn.des", "1|HV0047|TOWER BASE|382215.12345")
+        File.WriteAllText(NbrFile, "HV0047|HV0048|TOWER BASE RM 1" & vbCrLf)
+        Assert.Contains("HV0047|HV0048|TOWER BASE RM 1", Shown("mnuViewNbr_Click"))
+    End Sub
+
+    <Fact>
+    Public Sub PidByNeighborFindsTheMarkAtThePosition()
+        Dim pid As String = "", msg As String = ""
+        GetPidFromLatLon("382215.12345", "0753612.54321", "TOWER BASE", "TOWER BASE 1975", pid, gblTimeOut, msg)
+        Assert.Equal("", msg)
+        Assert.Equal("HV0047", pid)
+    End Sub
+
+    <Fact>
+    Public Sub WebRecoveryTextLosesTheStockPhraseAndGivesItsPosition()
+        Dim t As String = " THE MARK WAS FOUND IN GOOD CONDITION.  HANDHELD GPS N 38 22 15.1 W 075 36 12.5."
+        RemoveStockPhrases(t)
+        Assert.Equal("HANDHELD GPS N 38 22 15.1 W 075 36 12.5.", t)
+        Dim la As String = "", lo As String = "", msg As String = ""
+        GetLatLonFromText(t, la, lo, False, msg)
+        Assert.Equal({"N382215.1", "W0753612.5"}, {la, lo})
+    End Sub
+
+    <Fact>
+    Public Sub FixCountyTakesTheCountryOfTheState()
+        Dim c As String = ""
+        GetCountry("ON", c)
+        Assert.Equal("CA", c)
+        GetCountry("MD", c)
+        Assert.Equal("US", c)
+    End Sub
+
+    <Fact>
+    Public Sub UnknownPidGivesABlankRecordAndAStoppedServerTheCodesMessage()
+        Dim d() As String = Nothing, msg As String = ""
+        GetIDBData("ZZ9999", d, gblTimeOut, msg)
+        Assert.Equal("", msg)
+        Assert.Equal(37, UBound(d))
+        Assert.Equal("", d(2))
+        Dim rx As String = ""
+        GetIntData("http://127.0.0.1:9/neighbors41/discreps?PIDS=HV0047&output=json", rx, gblTimeOut, 0, msg)
+        Assert.Equal("Unable to connect to the remote server!", msg)
+    End Sub
+End Class
