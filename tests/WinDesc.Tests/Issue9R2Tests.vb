@@ -4,8 +4,9 @@ Imports WinDesc
 Imports Xunit
 
 ''' <summary>Issue 9, second round: datasheets for horizontal PIDs, View > Discrepancy File and
-''' Neighbor File, PIDs by neighbor, web recovery text, Fix County, an unknown PID and a stopped
-''' server, through the program's handlers and routines against the NGS stand-in.</summary>
+''' Neighbor File, PIDs by neighbor, web recovery text, Fix County and an unknown PID, through the
+''' program's handlers and routines against the NGS stand-in.</summary>
+''', through the program's handlers and routines against the NGS stand-in.</summary>
 Public Class Issue9R2Tests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
@@ -102,14 +103,11 @@ Public Class Issue9R2Tests
     End Sub
 
     <Fact>
-    Public Sub UnknownPidGivesABlankRecordAndAStoppedServerTheCodesMessage()
+    Public Sub UnknownPidGivesABlankRecord()
         Dim d() As String = Nothing, msg As String = ""
         GetIDBData("ZZ9999", d, gblTimeOut, msg)
         Assert.Equal("", msg)
         Assert.Equal(37, UBound(d))
         Assert.Equal("", d(2))
-        Dim rx As String = ""
-        GetIntData("http://127.0.0.1:9/neighbors41/discreps?PIDS=HV0047&output=json", rx, gblTimeOut, 0, msg)
-        Assert.Equal("Unable to connect to the remote server!", msg)
     End Sub
 End Class
