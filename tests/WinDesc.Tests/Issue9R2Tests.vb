@@ -6,7 +6,6 @@ Imports Xunit
 ''' <summary>Issue 9, second round: datasheets for horizontal PIDs, View > Discrepancy File and
 ''' Neighbor File, PIDs by neighbor, web recovery text, Fix County and an unknown PID, through the
 ''' program's handlers and routines against the NGS stand-in.</summary>
-''', through the program's handlers and routines against the NGS stand-in.</summary>
 Public Class Issue9R2Tests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
