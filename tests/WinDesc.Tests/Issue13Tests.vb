@@ -78,6 +78,45 @@ Public Class Issue13Tests
     End Sub
 
     <Fact>
+    Public Sub BlankSettingClassOfAZDiskBecomesZero()
+        MakeDes(Path.Combine(Dir, "blanksc.des"), "1|AB1001|ZDISK", "2|AB1002|YDISK")
+        Edit(1, "SurfMkr=DB", "HistoricalText=" & New String("X"c, 40) & "Z")
+        Edit(2, "SurfMkr=DB", "HistoricalText=" & New String("X"c, 40) & "Y")
+        Dim m As New frmMain
+        Run(m, "mnuChgBlankSC_Click", m.mnuChgBlankSC, EventArgs.Empty)
+        Assert.Equal({"00", "  "}, {Mark(1).SurfSet, Mark(2).SurfSet})
+        Assert.Contains("0001  ZDISK", Viewer("BLanks SC Changed").txtEdit.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RodDepthFromTheHistoryInMetresAndItsSettingClass()
+        MakeDes(Path.Combine(Dir, "rod.des"), "1|AB1001|SHALLOW", "2|AB1002|DEEP", "3|AB1003|FOUR FT")
+        Edit(1, "SurfSet=46", "HistoricalText=STAINLESS ROD DRIVEN TO A DEPTH OF 8 FEET. ")
+        Edit(2, "SurfSet=02", "HistoricalText=COPPER ROD DRIVEN TO A DEPTH OF 40 FT. ")
+        Edit(3, "SurfSet=17", "HistoricalText=ROD SET TO A DEPTH OF 4 FEET. ")
+        Dim m As New frmMain
+        Run(m, "mnuChgRodPipeDepth_Click", m.mnuChgRodPipeDepth, EventArgs.Empty)
+        Assert.Equal({"2.4 ", "M ", "15", "D"}, {Mark(1).RPDepth, Mark(1).RPUnits, Mark(1).SurfSet, Mark(1).StabOver})
+        Assert.Equal({"12.2", "46"}, {Mark(2).RPDepth, Mark(2).SurfSet})
+        Assert.Equal({"16", "I", "    "}, {Mark(3).SurfSet, Mark(3).SurfMag, Mark(3).RPDepth})
+        Assert.Contains("0003  FOUR FT", Viewer("Changes").txtEdit.Text)
+    End Sub
+
+    <Fact>
+    Public Sub UndergroundDiskTakesTheSurfaceCodeUnlessReset()
+        MakeDes(Path.Combine(Dir, "udg.des"), "1|AB1001|UDG", "2|AB1002|UDG RESET")
+        Edit(1, "UdgMkr=DD", "SurfMkr=DS", "UdgSet=04")
+        Edit(2, "UdgMkr=DD", "SurfMkr=DS", "UdgSet=66")
+        Dim m As New frmMain
+        Run(m, "mnuNGSToolsChangeUdgMk_Click", m.mnuNGSToolsChangeUdgMk, EventArgs.Empty)
+        Assert.Equal({"DS", "D"}, {Mark(1).UdgMkr, Mark(1).UdgStab})
+        Assert.Equal({"DD", "A"}, {Mark(2).UdgMkr, Mark(2).UdgStab})
+        Dim rpt As String = Viewer("Change Underground Mark Type").txtEdit.Text
+        Assert.Contains("0001  UDG", rpt)
+        Assert.DoesNotContain("RESET", rpt)
+    End Sub
+
+    <Fact>
     Public Sub AttributeFileCountyCodeGivesTheCountyName()
         ' The -ct.txt import turns a state and county code into the county name, and the county
         ' name back into its code.
@@ -90,6 +129,25 @@ Public Class Issue13Tests
         county = "NOWHERE"
         GetStateCo("MD", county, code)
         Assert.Equal("", code)
+    End Sub
+
+    <Fact>
+    Public Sub CountyPolygonFromThePlacesFileHoldsOnlyTheMarkInside()
+        ' As County By Polygon does: the places file read by FTA, its last polygon, each mark's
+        ' position in degrees tested against it.
+        Dim kml As String = Path.Combine(Dir, "myplaces.kml")
+        File.WriteAllLines(kml, {"<Placemark><Polygon><outerBoundaryIs><LinearRing><coordinates>",
+                                 "-77.5,38.5,0 -76.5,38.5,0 -76.5,39.5,0 -77.5,39.5,0 -77.5,38.5,0",
+                                 "</coordinates></LinearRing></outerBoundaryIs></Polygon></Placemark>"})
+        Dim lines(0) As String, typ As String = "", err As String = ""
+        Dim lon(0) As Double, lat(0) As Double, maxY As Double, maxX As Double
+        FTA(kml, lines, typ, err, False)
+        GetPolygon(lines, lon, lat, maxY, maxX, err)
+        Assert.Equal("", err)
+        lat(0) = DMSToDeg("390000.00000N") : lon(0) = DMSToDeg("0770000.00000W")
+        Assert.True(IsPtInPolygon(lon, lat))
+        lon(0) = DMSToDeg("0780000.00000W")
+        Assert.False(IsPtInPolygon(lon, lat))
     End Sub
 
     <Fact>
