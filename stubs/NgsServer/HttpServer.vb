@@ -79,6 +79,7 @@ Public Module Routes
         SupportLists.Register()
         MarkSources.Register()
         Reports.Register()
+        CorsSites.Register()
     End Sub
 
     Public Function Dispatch(ByVal req As Request) As Reply

@@ -147,3 +147,40 @@ Public Class Issue11Tests
         Assert.Equal(55505.358, dist(1), 3)
     End Sub
 End Class
+
+''' <summary>DevTools &gt; Centroid on the stand-in's CORS lists (the handler's state box and folder
+''' dialog are modal; the FTP download is left to the GUI run). Reference values from PROJ's geod.</summary>
+Public Class Issue11CorsTests
+    Implements IClassFixture(Of NgsServerFixture)
+
+    Public Sub New(ByVal srv As NgsServerFixture)
+        BaseUrl = srv.Url
+        UseProgramSupportFiles()
+    End Sub
+
+    <Fact>
+    Public Sub CentroidOfTheStandInsDelawareCorsSites()
+        Dim page As String = "", msg As String = "", sites() As String = Nothing
+        GetIntData(BaseUrl & "/CORS/sort_sites.shtml", page, gblTimeOut, 3, msg)
+        ParseHTMLCorsWebPage(page, "DE", sites, msg)
+        Assert.Equal({"KNT1", "NWK1"}, sites)
+
+        ' The handler's PID: the 6 characters 15 before the site ID in the state's list.
+        GetIntData(BaseUrl & "/retrieveMarkData/corspid?st=DE", page, gblTimeOut, 3, msg)
+        Dim pids() As String = sites.Select(Function(s) Mid(page, InStr(1, page, s) - 15, 6)).ToArray
+        Assert.Equal({"JA0134", "JA0140"}, pids)
+
+        Dim rows() As String = Nothing
+        GetIDBDataForAllJson(pids, rows, gblTimeOut, msg, False)
+        Assert.Equal("", msg)
+        Dim f() As String = rows.Select(Function(r) r.Split("|"c)).Select(Function(a) a(31) & "|" & a(32)).ToArray
+        Dim lat() As Double = f.Select(Function(s) DMSToRad(Mid(s.Split("|"c)(0), 2))).ToArray
+        Dim lon() As Double = f.Select(Function(s) DMSToRad(Mid(s.Split("|"c)(1), 2))).ToArray
+        Dim latC, lonC As Double, az() As Double = Nothing, dist() As Double = Nothing
+        Centroid(lat, lon, latC, lonC, az, dist, msg)
+        Assert.Equal(39.4197222, RadToDeg(latC), 6)
+        Assert.Equal(161.219, RadToDeg(az(0)), 3)
+        Assert.Equal(30612.533, dist(0), 3)
+        Assert.Equal(30602.016, dist(1), 3)
+    End Sub
+End Class
