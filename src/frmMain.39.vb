@@ -476,12 +476,14 @@ bye:
 
             tmpText = frmDataSet.txtGPSStart.Text
 
-            ' The date falls back to a prompt. Text that IsDate rejects cancels the check, but the
-            ' merged file is already written.
+            ' The date falls back to a prompt; a YYYYMMDD date is reordered to MM/DD/YYYY. Text that
+            ' IsDate rejects cancels the check, but the merged file is already written.
             If Not isValidDate(tmpText) Then
 
                 tmpText = InputBox("Enter the date of the first leveling/GPS observation (MM/DD/YYYY):", "Check D-File", "")
 
+            Else
+                tmpText = Mid(tmpText, 5, 2) & "/" & Mid(tmpText, 7, 2) & "/" & Strings.Left(tmpText, 4)
             End If
 
             If IsDate(tmpText) Then
