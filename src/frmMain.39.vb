@@ -323,7 +323,8 @@ bye:
 
     Public Sub mnuWinDescHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWinDescHelp.Click
 
-        SendKeys.Send("{F1}")
+        ' F1 is handed to KeyDown directly: a key sent while the menu is open never reaches the form.
+        frmMain_KeyDown(Me, New KeyEventArgs(Keys.F1))
 
     End Sub
 

@@ -143,4 +143,43 @@ Public Class Issue14Tests
             Assert.Contains("/" & page & ".htm", chm)
         Next
     End Sub
+
+    <Fact>
+    Public Sub HelpMenuHandsTheHelpFileToTheViewer()
+        ' Mono's Help.ShowHelp starts the program named by MONO_HELP_VIEWER with the file.
+        Dim viewer As String = Dir & "/viewer.sh", got As String = Dir & "/viewer.txt"
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & got & "'" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Dim old As String = Environment.GetEnvironmentVariable("MONO_HELP_VIEWER")
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        Try
+            Dim m As New frmMain
+            m.mnuWinDescHelp_Click(m.mnuWinDescHelp, EventArgs.Empty)
+            Dim t As Date = Now.AddSeconds(10)
+            While Not File.Exists(got) AndAlso Now < t
+                Threading.Thread.Sleep(50)
+            End While
+            Assert.EndsWith("/Windesc.chm", File.ReadAllText(got).Trim())
+        Finally
+            Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", old)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OptionPairsKeepOneCheckedAndSaveTheStateReadAtStart()
+        Dim m As New frmMain
+        m.mnuOptDist.Checked = True : m.mnuOptUID.Checked = False
+        m.mnuOptUID_Click(m.mnuOptUID, EventArgs.Empty)
+        Assert.Equal({False, True}, {m.mnuOptDist.Checked, m.mnuOptUID.Checked})
+        Assert.True(CBool(GetSetting(T, "Settings", "NeighborUID", "")))
+        m.mnuOptDist_Click(m.mnuOptDist, EventArgs.Empty)
+        Assert.Equal({True, False}, {m.mnuOptDist.Checked, m.mnuOptUID.Checked})
+        Assert.False(CBool(GetSetting(T, "Settings", "NeighborUID", "")))
+        m.mnuInxPos.Checked = True : m.mnuInxQuad.Checked = False
+        m.mnuInxQuad_Click(m.mnuInxQuad, EventArgs.Empty)
+        Assert.Equal({False, True}, {m.mnuInxPos.Checked, m.mnuInxQuad.Checked})
+        Assert.True(CBool(GetSetting(T, "Settings", "InxQuad", "")))
+        m.mnuInxQuad_Click(m.mnuInxQuad, EventArgs.Empty)
+        Assert.False(CBool(GetSetting(T, "Settings", "InxQuad", "")))
+    End Sub
 End Class
