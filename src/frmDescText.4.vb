@@ -423,7 +423,7 @@ ErrHandler:
             Case "MX"
                 TownFileName = "MXTowns.txt"
             Case Else
-                TownFileName = "Towns.txt"
+                TownFileName = "USTowns.txt"
         End Select
 
         NumTowns = CShort(Val(GetSetting(My.Application.Info.Title, "Settings", "NumTowns", "3")))

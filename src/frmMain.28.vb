@@ -574,14 +574,14 @@ ERH:
             FileGet(FileNumIn, Desc, r)
 
             ' CA and MX use their own towns lists. Every other country code, including blank, uses
-            ' Towns.txt.
+            ' USTowns.txt (the layout ApproxLocation reads; Towns.txt is the short layout of the towns plots).
             Select Case Desc.Country
                 Case "CA"
                     TownsFile = "CATowns.txt"
                 Case "MX"
                     TownsFile = "MXTowns.txt"
                 Case Else
-                    TownsFile = "Towns.txt"
+                    TownsFile = "USTowns.txt"
 
             End Select
 

@@ -102,7 +102,7 @@ Partial Class frmMain
         Print(ff, Trim(Mid(Desc.DescriptiveText, 35, 3)))
         Print(ff, Trim(Mid(Desc.DescriptiveText, 38, 8)) + "/")
         Print(ff, Trim(Mid(Desc.DescriptiveText, 46, 4)) + " ")
-        PrintLine(ff, Format(Now(), "hh:MM:ss") + " " + Format(Today, "ddd dd mmmm yyyy"))
+        PrintLine(ff, Format(Now(), "HH:mm:ss") + " " + Format(Today, "ddd dd MMMM yyyy"))
         PrintLine(ff, "RECORD", TAB(12), "DESIGNATION", TAB(53), "OLD SSN", TAB(65), "NEW SSN")
         PrintLine(ff, StrDup(80, "-"))
 
@@ -127,7 +127,7 @@ Partial Class frmMain
                 FilePut(fs, Desc, NumbersKey(kk))
                 Print(ff, kk.ToString(), TAB(12), Strings.Left(Desc.Designation, 40))
                 Print(ff, TAB(53), Format(OldSSN, "0000"))
-                PrintLine(ff, TAB(65), Format(Desc.SSNum, "0000"))
+                PrintLine(ff, TAB(65), Desc.SSNum)
             End If
         Next kk
 
