@@ -165,4 +165,43 @@ Public Class DescriptionEditorTests
         Run(d, "cboUMagCode_KeyPress", d.cboUMagCode, e)
         Assert.True(e.Handled)
     End Sub
+
+    <Fact>
+    Public Sub PhotoButtonOpensTheMarksPhotoInThePhotoWindow()
+        ' W07: button "3" finds PID-DESIG-3N-yyyyMMdd.jpg in the photo folder and shows it in frmImage
+        ' with the direction of its name (close-ups, button "1", are found only as PID-DESIG-1-date).
+        Dim d As frmDescription = OpenEditorOnMark1()
+        Using b As New Drawing.Bitmap(48, 32)
+            b.Save(Path.Combine(Dir, "AB1234-FIRST_MARK-3N-20200102.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        gblPhotoDir = Dir & ""
+        Run(d, "cmdPhotoClick", d.cmdPhoto_3, EventArgs.Empty)
+        Dim img As frmImage = WinDesc.My.MyProject.Forms.frmImage
+        Assert.True(img.Visible)
+        Assert.Equal(48, img.Picture2.Image.Width)
+        Assert.Equal("20200102", img.PicDate)
+        Assert.Equal("N", img.PicDirection)
+        img.Close()
+        gblPhotoDir = ""
+    End Sub
+
+    <Fact>
+    Public Sub EditorMarkIsWrittenAsADatasheet()
+        ' W09's D-Sht ends in a modal viewer; the Aerial button (W05) writes the same datasheet of
+        ' the saved editor mark (SaveData, ReadRecord, ExportDsdata) to Dsdata.htm beside the .des.
+        Dim d As frmDescription = OpenEditorOnMark1()
+        gblAppDataFolder = Dir & ""
+        gblPhotoDir = ""
+        d.cboState.Text = "MD"
+        Pos.txtLatitude.Text = "390102.12345"
+        Pos.txtHemi1.Text = "N"
+        Pos.txtLongitude.Text = "770304.12345"
+        Pos.txtHemi2.Text = "W"
+        Run(d, "cmdGoogleView_Click", d.cmdGoogleView, EventArgs.Empty)
+        Dim ds As String = File.ReadAllText(Path.Combine(Dir, "Dsdata.htm"))
+        Assert.Contains("PRELIMINARY DATASHEET  SSN 0001", ds)
+        Assert.Contains("DESIGNATION -  FIRST MARK", ds)
+        Assert.Contains("PID         -  AB1234", ds)
+        Assert.Contains("STATE/COUNTY-  MD/", ds)
+    End Sub
 End Class
