@@ -262,19 +262,19 @@ Partial Module modIntData
 	''''''''''''''''''''''''''''''''''''''''''''''''
 	Public Sub GetNeighborsForAllJSON(ByRef arrLat() As String, ByRef arrLon() As String, ByRef arrNbrs() As String, ByRef ErrMsg As String, Optional ByVal blnChangePB As Boolean = True)
 		
-		Dim arrData As Object, arrStruct As clsNeighbor41
+		Dim arrData As Object, arrStruct As clsNeighbor41, Sent As New List(Of Integer)
 		Dim strData, strThisLat, strThisLon, strStruct, strURL, strIDBData As String
 		Dim x, x2, x3, x4, x6, x7 As Integer
 		
-		' Results are stored at reply index plus batch offset. This assumes the reply holds one
-		' entry per sent coordinate, in order.
+		' Results are stored at the index of the position they were sent for (Sent); blank positions
+		' are not sent. This assumes the reply holds one entry per sent coordinate, in order.
 		ReDim arrNbrs(UBound(arrLat))
 
 		' 100 batches of 100 limits this routine to 10,000 positions. Later positions are not
 		' fetched.
 		For x = 1 To 100
 
-			strThisLat = ""
+			strThisLat = "" : Sent.Clear()
 			strThisLon = ""
 
 			strURL = BaseUrl & "/neighbors41/multi_neighbors?Lat="
@@ -282,7 +282,7 @@ Partial Module modIntData
 			For x2 = 0 To 99
 
 				If Trim(arrLat(x2 + x3)) <> "" Then
-					strThisLat = strThisLat & arrLat(x2 + x3) & ","
+					strThisLat = strThisLat & arrLat(x2 + x3) & "," : Sent.Add(x2 + x3)
 					strThisLon = strThisLon & arrLon(x2 + x3) & ","
 				End If
 
@@ -312,7 +312,7 @@ Partial Module modIntData
                         ' pipe-led row per neighbor.
                         strStruct &= "|" & arrStruct.PID & "|" & arrStruct.VM_NO & "|" & arrStruct.UID & "|" & arrStruct.Designation & "|" & arrStruct.Set_By & "|" & arrStruct.Date_Set & "|" & arrStruct.Mark_Code & "|" & arrStruct.Setting & "|" & arrStruct.Condition & "|" & arrStruct.Rec_By & "|" & arrStruct.Rec_Date & "|" & arrStruct.State & "|" & arrStruct.County & "|" & arrStruct.Stamping & "|" & arrStruct.Latitude & "|" & arrStruct.Longitude & vbCrLf
                     Next
-                    arrNbrs(x6 + x3) = strStruct
+                    arrNbrs(Sent(x6)) = strStruct
                     strStruct = ""
                 Next
 			ElseIf InStr(1, ErrMsg, "null") > 0 Or InStr(ErrMsg, "Unable to connect") > 0 Then

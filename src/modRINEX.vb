@@ -781,7 +781,7 @@ ErrHandler:
 
         ' Online, all file positions go to the NGS lookup in one call. IDBLines comes back on the
         ' same index as LatList.
-        If IsWebConnected("https://www.google.com") Then
+        If IsWebConnected(BaseUrl) Then
             '...get all of the neighbors at once from the NGS web site
             frmMain.sbStatusBar.Items(0).Text = "Retrieving data from NGS IDB..."
             GetNeighborsForAllJSON(LatList, LonList, IDBLines, ErrMsg, True)
