@@ -18,6 +18,7 @@ Public Class DescTextTests
         File.WriteAllText(SupportFilePath & "USTowns.txt", twn)
         File.WriteAllText(SupportFilePath & "Towns.txt", twn)
         gblUnits = "METERS"
+        gblAppDataFolder = SupportFilePath
     End Sub
 
     ''' <summary>A .des whose marks (SSN 1..n) carry the given descriptive texts; mark 1 is at 39N 76-35W in MD.</summary>
@@ -243,5 +244,34 @@ Public Class DescTextTests
         RemoveStockPhrases(t)
         Assert.Equal("IT IS 3 FT N OF A POLE.", t)
         Assert.Equal("K 123", ShortDesi("K 123 USGS 1934", "19340615", "FREDERICK", "USGS", "", "", False, False))
+    End Sub
+
+    <Fact>
+    Public Sub RouteFromKmlGivesToReachLines()
+        Dim kml As String = Path.Combine(Dir, "myplaces.kml")
+        File.WriteAllText(kml, "<kml><Document><name>My Places</name><Folder><name>Directions from Crofton, MD to MARK 1</name>" & vbLf &
+            "<Placemark><name>Head north on Main St</name><description><![CDATA[Go 0.4&#160;mi]]></description><Point><coordinates>-76.6,39,0</coordinates></Point></Placemark>" & vbLf &
+            "<Placemark><name>Turn right onto Oak Rd</name><description>Go 1.2 mi</description><Point><coordinates>-76.6,39.1,0</coordinates></Point></Placemark>" & vbLf &
+            "<Placemark><name>Route</name><LineString><coordinates>-76.6,39,0 -76.6,39.1,0</coordinates></LineString></Placemark></Folder></Document></kml>" & vbLf)
+        Dim lines() As String = Nothing, dirs() As String = Nothing, typ As String = "", err As String = ""
+        FTA(kml, lines, typ, err, False)
+        ParseGoogleRoute("MARK 1", lines, dirs, err)
+        Assert.Equal("", err)
+        Assert.Equal({"TO REACH FROM CROFTON, MD,", "HEAD NORTH ON MAIN ST FOR 0.4 MI,", "TURN RIGHT ONTO OAK RD FOR 1.2 MI TO THE MARK."}, dirs)
+        ParseGoogleRoute("MARK 2", {"<kml><Document><name>My Places</name></Document></kml>"}, dirs, err)
+        Assert.Equal("No saved route found for MARK 2!", err)
+    End Sub
+
+    <Fact>
+    Public Sub TurnByTurnWordsTheLegsFromHandheldPositions()
+        Dim t As New frmDescText
+        t.blnUseMark = True
+        Fm.frmPosition.txtLatitude.Text = "390110.00" : Fm.frmPosition.txtLongitude.Text = "0763900.00"
+        Dim pos As String = "39-00-00.0 076-40-00.0 I ROUTE 2 AND MAIN ST" & vbCrLf & "39-01-00.0 076-40-00.0 I OAK RD" & vbCrLf & "39-01-00.0 076-39-00.0 M"
+        t.txtViewFile.Text = pos
+        t.mnuTurnByTurn_Click(Nothing, EventArgs.Empty)
+        Assert.Equal("TO REACH FROM THE INTERSECTION OF ROUTE 2 AND MAIN ST, GO NORTH ON MAIN ST FOR 1.85 KM (1.15 MI) TO AN INTERSECTION.  " &
+                     "TURN RIGHT AND GO EAST ON OAK RD FOR 1.44 KM (0.90 MI) TO THE MARK ON THE LEFT." & vbCrLf & vbCrLf, t.txtViewFile.Text)
+        Assert.Equal(pos & vbCrLf & vbCrLf, File.ReadAllText(gblAppDataFolder & "Locations.txt"))
     End Sub
 End Class
