@@ -55,7 +55,8 @@ Partial Friend Class frmDescText
 			TempLong = Microsoft.VisualBasic.Left(TempLong, 3) & "-" & Mid(TempLong, 4, 2) & "-" & Mid(TempLong, 6, 4)
 		End If
 
-        TurnText = Split(strTextIn, vbCrLf)
+        ' Lines typed into the box end in LF alone on Mono (CR LF on Windows); both split here.
+        TurnText = Split(Replace(strTextIn, vbCrLf, vbLf), vbLf)
 
         For intInd = LBound(TurnText) To UBound(TurnText)
             ' A position line has the latitude in columns 1-10, the longitude in 12-22, a code

@@ -268,7 +268,7 @@ Public Class DescTextTests
         t.blnUseMark = True
         Fm.frmPosition.txtLatitude.Text = "390110.00" : Fm.frmPosition.txtLongitude.Text = "0763900.00"
         Dim pos As String = "39-00-00.0 076-40-00.0 I ROUTE 2 AND MAIN ST" & vbCrLf & "39-01-00.0 076-40-00.0 I OAK RD" & vbCrLf & "39-01-00.0 076-39-00.0 M"
-        t.txtViewFile.Text = pos
+        t.txtViewFile.Text = Replace(pos, vbCrLf, vbLf) ' as lines typed into the box come on Mono
         t.mnuTurnByTurn_Click(Nothing, EventArgs.Empty)
         Assert.Equal("TO REACH FROM THE INTERSECTION OF ROUTE 2 AND MAIN ST, GO NORTH ON MAIN ST FOR 1.85 KM (1.15 MI) TO AN INTERSECTION.  " &
                      "TURN RIGHT AND GO EAST ON OAK RD FOR 1.44 KM (0.90 MI) TO THE MARK ON THE LEFT." & vbCrLf & vbCrLf, t.txtViewFile.Text)
