@@ -358,7 +358,7 @@ Public Module modMapping
 
     ''' <summary>KML/HTML text without CDATA wrappers, tags and entities, blanks squeezed.</summary>
     Private Function StripMarkup(ByVal s As String) As String
-        s = Replace(Replace(s, "<![CDATA[", ""), "]]>", "")
+        s = s.Replace("<![CDATA[", "").Replace("]]>", "")
         s = Text.RegularExpressions.Regex.Replace(s, "<[^>]*>", " ")
         s = Net.WebUtility.HtmlDecode(s).Replace(ChrW(160), " ")
         Return Trim(Text.RegularExpressions.Regex.Replace(s, "\s+", " "))

@@ -251,13 +251,13 @@ Public Class DescTextTests
         Dim kml As String = Path.Combine(Dir, "myplaces.kml")
         File.WriteAllText(kml, "<kml><Document><name>My Places</name><Folder><name>Directions from Crofton, MD to MARK 1</name>" & vbLf &
             "<Placemark><name>Head north on Main St</name><description><![CDATA[Go 0.4&#160;mi]]></description><Point><coordinates>-76.6,39,0</coordinates></Point></Placemark>" & vbLf &
-            "<Placemark><name>Turn right onto Oak Rd</name><description>Go 1.2 mi</description><Point><coordinates>-76.6,39.1,0</coordinates></Point></Placemark>" & vbLf &
+            "<Placemark><name>Turn right onto Oak Rd</name><Point><coordinates>-76.6,39.1,0</coordinates></Point></Placemark>" & vbLf &
             "<Placemark><name>Route</name><LineString><coordinates>-76.6,39,0 -76.6,39.1,0</coordinates></LineString></Placemark></Folder></Document></kml>" & vbLf)
         Dim lines() As String = Nothing, dirs() As String = Nothing, typ As String = "", err As String = ""
         FTA(kml, lines, typ, err, False)
         ParseGoogleRoute("MARK 1", lines, dirs, err)
         Assert.Equal("", err)
-        Assert.Equal({"TO REACH FROM CROFTON, MD,", "HEAD NORTH ON MAIN ST FOR 0.4 MI,", "TURN RIGHT ONTO OAK RD FOR 1.2 MI TO THE MARK."}, dirs)
+        Assert.Equal({"TO REACH FROM CROFTON, MD,", "HEAD NORTH ON MAIN ST FOR 0.4 MI,", "TURN RIGHT ONTO OAK RD TO THE MARK."}, dirs)
         ParseGoogleRoute("MARK 2", {"<kml><Document><name>My Places</name></Document></kml>"}, dirs, err)
         Assert.Equal("No saved route found for MARK 2!", err)
     End Sub
