@@ -226,6 +226,10 @@ ErrHandler:
         End If
 
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias       'old - very sharp
+        ' Mono draws text on a printer page in points where the page unit is 1/100 inch (text and
+        ' its place came out 100/72 too large), and keeps one Graphics for all pages: each page's
+        ' text is scaled back to 72/100.
+        If Environment.OSVersion.Platform = PlatformID.Unix And Not Me.PrintDocument1.PrintController.IsPreview Then e.Graphics.Transform = New Drawing2D.Matrix(0.72!, 0!, 0!, 0.72!, 0!, 0!)
         If intArrayIndex = 0 And strHeader1 <> "" Then
             'print header, using PF header font, centered on page
             intPWidth = CInt(e.Graphics.MeasureString(strHeader1, PF).Width)    'width of string in pixels

@@ -5,11 +5,20 @@ Imports Xunit
 
 ''' <summary>File > Export, File > Merge and File > Print, run through the program's own routines.</summary>
 Public Class ExportMergePrintTests
+    Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
 
-    Public Sub New()
+    Public Sub New(ByVal srv As NgsServerFixture)
+        BaseUrl = srv.Url
+        gblTimeOut = 30
         UseProgramSupportFiles()
     End Sub
+
+    ''' <summary>The station list line of an SSN, as LoadSSNBox gives it to frmListings.</summary>
+    Private Function ListLine(ByVal ssn As String) As String
+        WinDesc.My.MyProject.Forms.frmDescription.LoadSSNBox()
+        Return WinDesc.My.MyProject.Forms.frmListings.lstChoices.Items.Cast(Of Object).Select(Function(i) i.ToString).First(Function(l) l.StartsWith(ssn))
+    End Function
 
     ''' <summary>A .des with a recovered mark with position and height (SSN 1) and a new mark without
     ''' position (SSN 2); it becomes DesFile and the export file names are set beside it.</summary>
@@ -55,6 +64,35 @@ Public Class ExportMergePrintTests
                 Assert.True(RTrim(RemNull(fi.GetValue(a))) = RTrim(RemNull(fi.GetValue(b))), fi.Name & ": " & fi.GetValue(b))
             Next
         Next
+    End Sub
+
+    <Fact>
+    Public Sub SelectedMarksDFileHoldsOnlyThePickedListLine()
+        Dim des As String = TwoMarks("sel.des"), dsc As String = Path.Combine(Dir, "sel.dsc")
+        ExportDscFile(des, {"", ListLine("0002")}, dsc)
+        Dim t As String = File.ReadAllText(dsc)
+        Assert.Contains("@0002", t)
+        Assert.DoesNotContain("@0001", t)
+    End Sub
+
+    ''' <summary>GPS Project Files: its IDB refresh (GetAllPids and GetPosElevAcc, as Pos and Acc joins
+    ''' them) updates every mark, and the station list it picks from holds horizontal order, vertical
+    ''' order and height code in the columns (57, 59, 61) its constraint lists preselect on.</summary>
+    <Fact>
+    Public Sub GpsExportRefreshesEveryMarkAndListsTheColumnsItPreselectsOn()
+        MakeDes(Path.Combine(Dir, "g.des"), "1|HV0047|TOWER BASE", "2|HW0101|BEACH 1957")
+        Dim st, n As Short, isNew As Boolean, err As String = "", ssns() As String = Nothing, pids() As String = Nothing, lst As String = ""
+        ReadRecord(DesFile, st, 2)
+        Desc.HOrder = "A" : Desc.VOrder = "2" : Desc.OHC = "K"
+        WriteRecord(DesFile, 2, isNew, err)
+        GetAllPids(DesFile, ssns, pids, lst, err, False)
+        GetPosElevAcc(DesFile, pids, lst, n, gblTimeOut, err)
+        Assert.Equal("", err)
+        Assert.Equal(2S, n)
+        Assert.Equal("381952.20000", Trim(Rec(DesFile, 2).Latitude))
+        Assert.Equal("-22.456", Trim(Rec(DesFile, 1).EHt))
+        Dim l As String = ListLine("0002")
+        Assert.Equal("A2K", Mid(l, 57, 1) & Mid(l, 59, 1) & Mid(l, 61, 1))
     End Sub
 
     <Fact>
