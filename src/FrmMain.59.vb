@@ -57,6 +57,35 @@ Partial Friend Class frmMain
 			GoTo ErrHandler
 		End If
 
+		FindRodMarkProblems(S, DestFileName, strErrFile, ErrMsg)
+		If ErrMsg <> "" Then GoTo ErrHandler
+
+		ViewFile(DestFileName, True, 0, ("Rod pipe info"), "N", False, False, False, "txt")
+		ViewFile(strErrFile, True, 0, ("Attribute file"), "N", False, False, False, "txt")
+		Exit Sub
+ErrHandler: 
+		FileClose()
+
+		MsgBox(Err.Description & vbCrLf & ErrMsg, MsgBoxStyle.Exclamation)
+		SaveErrorInfo(Err.Description, ErrMsg, Me.Name, sender.name)
+	End Sub
+	''' <summary>Find > Rod Mark Problems on the files S of the current folder: every rod entry in
+	''' feet is listed in DestFileName (-rp.rpt), and with a PID from its .restart file, in metres,
+	''' in strErrFile (-rp.txt), the form that Import > Mk Attribute File(s) reads.</summary>
+	Friend Sub FindRodMarkProblems(ByVal S() As String, ByRef DestFileName As String, ByRef strErrFile As String, ByRef ErrMsg As String)
+		Dim Answer As String = ""
+		Dim File1 As Integer
+		Dim Length, TotalElevFt As Single
+		Dim X, Y, i As Integer
+		Dim ErrFile As Integer
+		Dim strTemp As String = ""
+		Dim strRestartFile As String = ""
+		Dim strPid As String = ""
+		Dim strOut As String = ""
+		Dim strDesc As String = ""
+		Dim Dirs(0) As String
+		Dim strAnsArray() As String
+
 		' Both output names come from the first three characters of the first file, e.g.
 		' "abc12.dsc" gives "abc-rp.rpt" and "abc-rp.txt".
 		strErrFile = VB.Left(S(0), 3) & "-rp.txt"
@@ -83,7 +112,7 @@ Partial Friend Class frmMain
 				End If
 
 				FTS(S(X), strOut, ErrMsg)
-				If ErrMsg <> "" Then GoTo ErrHandler
+				If ErrMsg <> "" Then Exit Sub
 				strAnsArray = Split(strOut, "@")
 				' Starts at 1, so any text before the first "@" is ignored.
 				For Y = 1 To UBound(strAnsArray)
@@ -146,16 +175,8 @@ Partial Friend Class frmMain
 		' Closed before viewing so both files are complete on disk.
 		FileClose(ErrFile, File1)
 		PB.Visible = False
-
-		ViewFile(DestFileName, True, 0, ("Rod pipe info"), "N", False, False, False, "txt")
-		ViewFile(strErrFile, True, 0, ("Attribute file"), "N", False, False, False, "txt")
-		Exit Sub
-ErrHandler: 
-		FileClose()
-
-		MsgBox(Err.Description & vbCrLf & ErrMsg, MsgBoxStyle.Exclamation)
-		SaveErrorInfo(Err.Description, ErrMsg, Me.Name, sender.name)
 	End Sub
+
 	Private Sub mnuFindDesignationProblems_Click(sender As System.Object, e As System.EventArgs) Handles mnuFindDesignationProblems.Click
 		Dim CurrPid(999) As String
 
@@ -190,31 +211,8 @@ ErrHandler:
 			GoTo ErrHandler
 		End If
 
-		' Checks 1000 consecutive PIDs from the start, e.g. "AB1234" gives AB1234 through AB2233.
-		X = Val(Mid(strStartPid, 3))
-		For i = 0 To 999
-			CurrPid(i) = strPidPrefix & CStr(i + X)
-		Next
-
-		PB.Visible = True
-		PB.Maximum = UBound(CurrPid)
-
-		Call GetIDBDataForAllJson(CurrPid, strOut, 120, ErrMsg, False)
-
+		FindDesignationProblems(strStartPid, ErrMsg)
 		If ErrMsg <> "" Then GoTo ErrHandler
-		For X = LBound(CurrPid) To UBound(CurrPid)
-			strAnsArray = Split(strOut(X), "|")
-			If UBound(strAnsArray) > 4 Then
-				' Only records whose field 2 ends in a space keep a value, taken from field 4; the
-				' blanks are removed below.
-				If VB.Right(strAnsArray(2), 1) = " " Then CurrPid(X) = strAnsArray(4) Else CurrPid(X) = ""
-			End If
-		Next
-
-		If RemDupsAndBlanksInArray(CurrPid, True, False) = True Then
-			ATF("ProbDesigPids.txt", CurrPid, "UNIX", ErrMsg, 0)
-			If ErrMsg <> "" Then GoTo ErrHandler
-		End If
 
 		PB.Visible = False
 		ViewFile(("ProbDesigPids.txt"), True, 0, ("Designations Containing Extra Spaces"), "N", False, False, False, "txt")
@@ -226,6 +224,42 @@ ErrHandler:
 
 		MsgBox(Err.Description & vbCrLf & ErrMsg, MsgBoxStyle.Exclamation)
 		SaveErrorInfo(Err.Description, ErrMsg, Me.Name, sender.name)
+	End Sub
+
+	''' <summary>Find > Designation Problems: of the 1000 PIDs from strStartPid on, those whose
+	''' designation in the IDB ends in a space are written to ProbDesigPids.txt.</summary>
+	Friend Sub FindDesignationProblems(ByVal strStartPid As String, ByRef ErrMsg As String)
+		Dim CurrPid(999) As String
+		Dim X, i As Integer
+		Dim strPidPrefix As String = VB.Left(strStartPid, 2)
+		Dim strOut(0) As String
+		Dim strAnsArray() As String
+
+		' Checks 1000 consecutive PIDs from the start, e.g. "AB1234" gives AB1234 through AB2233.
+		X = Val(Mid(strStartPid, 3))
+		For i = 0 To 999
+			CurrPid(i) = strPidPrefix & Format(i + X, "0000")
+		Next
+
+		PB.Visible = True
+		PB.Maximum = UBound(CurrPid)
+
+		Call GetIDBDataForAllJson(CurrPid, strOut, 120, ErrMsg, False)
+
+		If ErrMsg <> "" Then Exit Sub
+		For X = LBound(CurrPid) To UBound(CurrPid)
+			strAnsArray = Split(strOut(X), "|")
+			If UBound(strAnsArray) > 4 Then
+				' Only records whose field 2 ends in a space keep a value, taken from field 4; the
+				' blanks are removed below.
+				If VB.Right(strAnsArray(2), 1) = " " Then CurrPid(X) = strAnsArray(4) Else CurrPid(X) = ""
+			End If
+		Next
+
+		If RemDupsAndBlanksInArray(CurrPid, True, False) = True Then
+			ATF("ProbDesigPids.txt", CurrPid, "UNIX", ErrMsg, 0)
+		End If
+
 	End Sub
 
 	Private Sub mnuFindResetWOObs_Click(sender As System.Object, e As System.EventArgs) Handles mnuFindResetWOObs.Click

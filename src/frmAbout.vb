@@ -162,17 +162,22 @@ Partial Friend Class frmAbout
             Exit Sub
         End If
 
-        ' This removes the whole key with all subkeys. If the key does not exist, DeleteSubKeyTree
-        ' throws and the error is shown and logged at L0.
-        My.Computer.Registry.CurrentUser.DeleteSubKeyTree("Software\VB and VBA Program Settings\" & My.Application.Info.Title)
-        dlgSplashMsg.lblMsg.Text = "Done!"
-        dlgSplashMsg.Show()
+        ClearRegistrySettings()
 
         Exit Sub
 L0:
         MsgBox(Err.Description)
         SaveErrorInfo(Err.Description, "", Me.Name, "btnClearReg.Click")
         Exit Sub
+    End Sub
+
+    ''' <summary>Clear Registry Settings: every setting of the program is deleted.</summary>
+    Friend Sub ClearRegistrySettings()
+        ' This removes the whole key with all subkeys. If the key does not exist, DeleteSubKeyTree
+        ' throws and the error is shown and logged at the handler's L0.
+        My.Computer.Registry.CurrentUser.DeleteSubKeyTree("Software\VB and VBA Program Settings\" & My.Application.Info.Title)
+        dlgSplashMsg.lblMsg.Text = "Done!"
+        dlgSplashMsg.Show()
     End Sub
 
     Private Sub btnTrouble_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnTrouble.Click

@@ -36,6 +36,45 @@ Partial Friend Class frmMain
             .ShowDialog()
         End With
 
+        If MsgBox("Create New points?", MsgBoxStyle.YesNo, "Import Mark Attribute Files") = MsgBoxResult.Yes Then
+            blnAllowNew = True
+        Else
+            blnAllowNew = False
+        End If
+
+        ImportMkAttribFiles(OFD1.FileNames, blnAllowNew, strReport, strExtent)
+        If strExtent <> "" Then GoTo ERR1
+        MsgBox(strReport)
+        Exit Sub
+ERR1:
+        ' With no arguments, FileClose closes every open file, including the description file.
+        FileClose()
+        PB.Visible = False
+        MsgBox(Err.Description & vbCrLf & strExtent, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, strExtent, Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>Import > Mk Attribute File(s): each PID|Variable|Value line of the files sets the
+    ''' attribute that the file's ending names in the mark of that PID (a new mark when
+    ''' blnAllowNew); strReport counts them. A file that cannot be read stops with strExtent.</summary>
+    Friend Sub ImportMkAttribFiles(ByVal FileNames() As String, ByVal blnAllowNew As Boolean, ByRef strReport As String, ByRef strExtent As String)
+        Dim LineOfData As String = ""
+        Dim LineAry() As String
+        Dim TempAry() As String
+        Dim Ctr As Integer
+        Dim SSNReturn As Short
+        Dim FileNum As Short
+        Dim NewRec As Short
+        Dim CrdRecSize As Short = Len(Desc)
+        Dim NewSSN As Short
+        Dim strCountry As String = ""
+        Dim CurFile As String = ""
+        Dim strO As String = ""
+        Dim strPidList As String = Space(14)
+        Dim strID As String = ""
+        Dim NewPnts As Short
+        Dim UpdatedPnts As Short
+
         'Find out the highest SSN
         SSNReturn = FileLen(DesFile) / CrdRecSize
         FileNum = FreeFile
@@ -56,13 +95,7 @@ Partial Friend Class frmMain
         End If
 
 
-        If MsgBox("Create New points?", MsgBoxStyle.YesNo, "Import Mark Attribute Files") = MsgBoxResult.Yes Then
-            blnAllowNew = True
-        Else
-            blnAllowNew = False
-        End If
-
-        For Each CurFile In OFD1.FileNames
+        For Each CurFile In FileNames
             ' Counts are reset for each file, while strReport collects the totals of all files.
             NewPnts = 0
             UpdatedPnts = 0
@@ -72,7 +105,7 @@ Partial Friend Class frmMain
             sbStatusBar.Items(0).Text = "Importing data from " & CurFile
             ' A non-empty strExtent means the file could not be read, and the import stops.
             FTA(CurFile, LineAry, strO, strExtent, False)
-            If strExtent <> "" Then GoTo ERR1
+            If strExtent <> "" Then Exit Sub
 
             ' The bar counts lines, and PB.Value = Ctr + 1 reaches Maximum on the last line only
             ' if the array starts at 0.
@@ -186,7 +219,7 @@ Partial Friend Class frmMain
                                     If Desc.Pid = TempAry(0) Then
                                         Desc.SurfMkr = TempAry(2)
                                         Select Case Trim(Desc.SurfMkr)
-                                            Case "DA", "DB", "DD", "DE", "DG", "DH", "DJ", "DK", "DM", "Do", "DQ", "DR", "DS", "DT", "DU", "DV", "DW", "DZ"
+                                            Case "DA", "DB", "DD", "DE", "DG", "DH", "DJ", "DK", "DM", "DO", "DQ", "DR", "DS", "DT", "DU", "DV", "DW", "DZ"
                                                 Desc.SurfCat = "D"
                                             Case "F", "I"
                                                 Desc.SurfCat = "R"
@@ -241,7 +274,7 @@ Partial Friend Class frmMain
                                                 Desc.SurfSet = "09"
                                                 Desc.StabOver = "D"
                                                 Desc.SurfSetPhrase = ""
-                                            Case "SIDEWALK", "WALK", "CURB", "APRON", "Step", "GUTTER", "SLAB", "STORM DRAIN", "CATCH BASIN"
+                                            Case "SIDEWALK", "WALK", "CURB", "APRON", "STEP", "GUTTER", "SLAB", "STORM DRAIN", "CATCH BASIN"
                                                 Desc.SurfSet = "31"
                                                 Desc.StabOver = "D"
                                             Case "TREE", "TREE STUMP", "STUMP", "OAK TREE", "OAK TREE ROOT", "MAPLE TREE", "MAPLE TREE ROOT", "WOOD PILIING", "TREE ROOT", "PINE TREE", "SPRUCE TREE", "FIR TREE", "CEDAR TREE", "BIRCH TREE", "LONE PINE TREE", "PINE TREE ROOT"
@@ -272,7 +305,7 @@ Partial Friend Class frmMain
                                     If Desc.Pid = TempAry(0) Then
                                         Desc.UdgMkr = TempAry(2)
                                         Select Case Trim(Desc.UdgMkr)
-                                            Case "DA", "DB", "DD", "DE", "DG", "DH", "DJ", "DK", "DM", "Do", "DQ", "DR", "DS", "DT", "DU", "DV", "DW", "DZ"
+                                            Case "DA", "DB", "DD", "DE", "DG", "DH", "DJ", "DK", "DM", "DO", "DQ", "DR", "DS", "DT", "DU", "DV", "DW", "DZ"
                                                 Desc.UdgCat = "D"
                                             Case "F", "I"
                                                 Desc.UdgCat = "R"
@@ -307,13 +340,5 @@ Partial Friend Class frmMain
             PB.Visible = False
         Next
         FileClose(FileNum) 'Close the file
-        MsgBox(strReport)
-        Exit Sub
-ERR1:
-        ' With no arguments, FileClose closes every open file, including the description file.
-        FileClose()
-        PB.Visible = False
-        MsgBox(Err.Description & vbCrLf & strExtent, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, strExtent, Me.Name, sender.name)
     End Sub
 End Class

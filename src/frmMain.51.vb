@@ -100,11 +100,21 @@ CRASH:
     Private Sub mnuFixMTCat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFixMTCat.Click
         'there was a miss in 53 groom where the MT was categorized as L vs. F
 
+        Dim ChangeIt As Integer
+
         On Error GoTo CRASH
+
+        If Not (File.Exists(DesFile)) Then
+            MsgBox("Please open a .des file!")
+            Exit Sub
+        End If
 
         ' FixMarkCategory has no handler of its own, so its errors land here and the file is
         ' closed.
-        Call FixMarkCategory()
+        Call FixMarkCategory(ChangeIt)
+
+        ' Shown even when the file had one record or none, reporting 0.
+        MsgBox(ChangeIt.ToString & " Categories changed.")
 
         Exit Sub
 CRASH:
@@ -113,15 +123,11 @@ CRASH:
         SaveErrorInfo(Err.Description, "", Me.Name, sender.name)
     End Sub
 
-    Private Sub FixMarkCategory()
+    ''' <summary>Fix Mk Type Cat: the mark type category of records 2 on follows from the
+    ''' mark type; ChangeIt counts the changes.</summary>
+    Friend Sub FixMarkCategory(ByRef ChangeIt As Integer)
         Dim NumDesigns, NumDesBytes, X As Integer
         Dim tFN As Short
-        Dim ChangeIt As Integer
-
-        If Not (File.Exists(DesFile)) Then
-            MsgBox("Please open a .des file!")
-            Exit Sub
-        End If
 
         NumDesBytes = Len(Desc)
 
@@ -213,9 +219,6 @@ CRASH:
 
             FileClose(tFN)
         End If
-
-        ' Shown even when the file had one record or none, reporting 0.
-        MsgBox(ChangeIt.ToString & " Categories changed.")
     End Sub
 
     Private Sub mnuGetEmailsDSWorldUsers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGetEmailsDSWorldUsers.Click, mnuGetEmailsWebUsers.Click, mnuGetPBUsers.Click

@@ -126,7 +126,9 @@ WTF:
         End If
 
         ' Runs whether or not the missing data was fetched.
-        FixMarkCategory()
+        Dim ChangeIt As Integer
+        FixMarkCategory(ChangeIt)
+        MsgBox(ChangeIt.ToString & " Categories changed.")
 
         MsgBox("Done!")
         Exit Sub

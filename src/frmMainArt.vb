@@ -121,131 +121,7 @@ Partial Friend Class frmMain
         If MsgBox("Make changes To Stability?", MsgBoxStyle.YesNo, "Change Stability") = MsgBoxResult.Yes Then
             CloseForm("frmViewIt", "Text")
 
-            ' Txt is not cleared, so the final report holds the proposed list, then a second
-            ' header, then the changes actually written.
-            Txt &= "SSN" & "   " & "DESIGNATION                     " & "SC" & "  " & "SETTING PHRASE                    " & "O" & "  " & "N" & vbCrLf
-
-            ' Reuses file number i, which was released by the FileClose above.
-            FileOpen(i, DesFile, OpenMode.Random, , , RecLength)
-
-            For j = 2 To LastNum
-                FileGet(i, Desc, j)
-
-                TempSurfSet = Fmt(Desc.SurfSet, "00")
-                Stab = Trim$(RemNull(Desc.StabOver))
-
-                If Val(Desc.SurfMkr) Then Continue For
-
-                Select Case TempSurfSet
-                    Case "49", "59"
-                        If Val(Desc.RPDepth) > 3 And Val(Desc.SleeveDepth) > 3 Then
-                            If Stab <> "A" Then
-                                Txt &= Desc.SSNum & "  " _
-                                & Fmt3(Desc.Designation, 30) & "  " _
-                                & Fmt3(Desc.SurfSet, 2) & "  " _
-                                & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
-                                & Stab & "  " _
-                                & "A" & vbCrLf
-                            End If
-                        End If
-                    Case "40", "41", "66"
-                        If Stab <> "A" Then
-                            Txt &= Desc.SSNum & "  " _
-                            & Fmt3(Desc.Designation, 30) & "  " _
-                            & Fmt3(Desc.SurfSet, 2) & "  " _
-                            & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
-                            & Stab & "  " _
-                            & "A" & vbCrLf
-                            Desc.StabOver = "A"
-                            FilePut(i, Desc, j)
-                        End If
-                    Case "36", "37", "38", "39", "46" To "65"
-                        If Stab <> "B" Then
-                            Txt &= Desc.SSNum & "  " _
-                            & Fmt3(Desc.Designation, 30) & "  " _
-                            & Fmt3(Desc.SurfSet, 2) & "  " _
-                            & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
-                            & Stab & "  " _
-                            & "B" & vbCrLf
-                            Desc.StabOver = "B"
-                            FilePut(i, Desc, j)
-                        End If
-                    Case "07", "32", "34", "35", "45", "80"
-                        If Stab <> "C" And Desc.State <> "MI" Then
-                            Txt &= Desc.SSNum & "  " _
-                            & Fmt3(Desc.Designation, 30) & "  " _
-                            & Fmt3(Desc.SurfSet, 2) & "  " _
-                            & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
-                            & Stab & "  " _
-                            & "C" & vbCrLf
-                            Desc.StabOver = "C"
-                            FilePut(i, Desc, j)
-                        End If
-                    Case "00"
-                        If Stab <> " " And Desc.Condition = "Z" Then
-                            Txt &= Desc.SSNum & "  " _
-                            & Fmt3(Desc.Designation, 30) & "  " _
-                            & Fmt3(Desc.SurfSet, 2) & "  " _
-                            & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
-                            & Stab & "   " _
-                            & vbCrLf
-                            Desc.StabOver = " "
-                        Else
-                            If Stab <> "D" Then
-                                Txt &= Desc.SSNum & "  " _
-                                & Fmt3(Desc.Designation, 30) & "  " _
-                                & Fmt3(Desc.SurfSet, 2) & "  " _
-                                & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
-                                & Stab & "  " _
-                                & "D" & vbCrLf
-                                Desc.StabOver = "D"
-                            End If
-                        End If
-                        ' Every "00" record is rewritten here, including those whose code was
-                        ' already D.
-                        FilePut(i, Desc, j)
-                    Case "02", "04", "09", "15", "16", "17", "21", "30", "31", "33"
-                        If Stab <> "D" Then
-                            Txt &= Desc.SSNum & "  " _
-                            & Fmt3(Desc.Designation, 30) & "  " _
-                            & Fmt3(Desc.SurfSet, 2) & "  " _
-                            & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
-                            & Stab & "  " _
-                            & "D" & vbCrLf
-                            Desc.StabOver = "D"
-                            FilePut(i, Desc, j)
-                        End If
-                End Select
-
-                ' These phrase checks run after the Select for every record, whatever its setting,
-                ' and override it: ON BEDROCK forces A, SIPHON forces C and setting 32. They are
-                ' not part of the preview pass, so these rows appear only in the "Stabilities
-                ' Changed" report.
-                If InStr(Desc.SurfSetPhrase, "ON BEDROCK") > 0 Then
-                    Txt &= Desc.SSNum & "  " _
-                    & Fmt3(Desc.Designation, 30) & "  " _
-                    & Fmt3(Desc.SurfSet, 2) & "  " _
-                    & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
-                    & Stab & "  " _
-                    & "A" & vbCrLf
-                    Desc.StabOver = "A"
-                    FilePut(i, Desc, j)
-                ElseIf InStr(Desc.SurfSetPhrase, "SIPHON") > 0 Then
-                    Txt &= Desc.SSNum & "  " _
-                    & Fmt3(Desc.Designation, 30) & "  " _
-                    & Fmt3(Desc.SurfSet, 2) & "  " _
-                    & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
-                    & Stab & "  " _
-                    & "C" & vbCrLf
-                    Desc.StabOver = "C"
-                    Desc.SurfSet = "32"
-                    FilePut(i, Desc, j)
-                End If
-
-            Next
-            FileClose(i)
-            PB.Visible = False
-            ToolStripStatusLabel1.Text = ""
+            ChangeStabCodes(Txt, LastNum)
 
             If strError <> "" Then GoTo ErrorHandler
             ViewFile(Txt, False, 0, "Stabilities Changed", "N", False, False, False, "txt")
@@ -260,6 +136,142 @@ ErrorHandler:
         MsgBox(Err.Description, MsgBoxStyle.Exclamation)
         SaveErrorInfo(Err.Description, "", Me.Name, "mnuChangeStabCodes.click")
         Exit Sub
+    End Sub
+
+    ''' <summary>The write pass of Change > Stability Codes: records 2 to LastNum get the codes
+    ''' proposed, and Txt gets a header and a line for each change written.</summary>
+    Friend Sub ChangeStabCodes(ByRef Txt As String, ByVal LastNum As Integer)
+        Dim i As Short
+        Dim j As Integer
+        Dim RecLength As Integer = Len(Desc)
+        Dim Stab As String = ""
+        Dim TempSurfSet As String = ""
+
+        i = FreeFile()
+        ' Txt is not cleared, so the final report holds the proposed list, then a second
+        ' header, then the changes actually written.
+        Txt &= "SSN" & "   " & "DESIGNATION                     " & "SC" & "  " & "SETTING PHRASE                    " & "O" & "  " & "N" & vbCrLf
+
+        FileOpen(i, DesFile, OpenMode.Random, , , RecLength)
+
+        For j = 2 To LastNum
+            FileGet(i, Desc, j)
+
+            TempSurfSet = Fmt(Desc.SurfSet, "00")
+            Stab = Trim$(RemNull(Desc.StabOver))
+
+            If Val(Desc.SurfMkr) Then Continue For
+
+            Select Case TempSurfSet
+                Case "49", "59"
+                    If Val(Desc.RPDepth) > 3 And Val(Desc.SleeveDepth) > 3 Then
+                        If Stab <> "A" Then
+                            Txt &= Desc.SSNum & "  " _
+                            & Fmt3(Desc.Designation, 30) & "  " _
+                            & Fmt3(Desc.SurfSet, 2) & "  " _
+                            & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
+                            & Stab & "  " _
+                            & "A" & vbCrLf
+                        End If
+                    End If
+                Case "40", "41", "66"
+                    If Stab <> "A" Then
+                        Txt &= Desc.SSNum & "  " _
+                        & Fmt3(Desc.Designation, 30) & "  " _
+                        & Fmt3(Desc.SurfSet, 2) & "  " _
+                        & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
+                        & Stab & "  " _
+                        & "A" & vbCrLf
+                        Desc.StabOver = "A"
+                        FilePut(i, Desc, j)
+                    End If
+                Case "36", "37", "38", "39", "46" To "65"
+                    If Stab <> "B" Then
+                        Txt &= Desc.SSNum & "  " _
+                        & Fmt3(Desc.Designation, 30) & "  " _
+                        & Fmt3(Desc.SurfSet, 2) & "  " _
+                        & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
+                        & Stab & "  " _
+                        & "B" & vbCrLf
+                        Desc.StabOver = "B"
+                        FilePut(i, Desc, j)
+                    End If
+                Case "07", "32", "34", "35", "45", "80"
+                    If Stab <> "C" And Desc.State <> "MI" Then
+                        Txt &= Desc.SSNum & "  " _
+                        & Fmt3(Desc.Designation, 30) & "  " _
+                        & Fmt3(Desc.SurfSet, 2) & "  " _
+                        & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
+                        & Stab & "  " _
+                        & "C" & vbCrLf
+                        Desc.StabOver = "C"
+                        FilePut(i, Desc, j)
+                    End If
+                Case "00"
+                    If Stab <> " " And Desc.Condition = "Z" Then
+                        Txt &= Desc.SSNum & "  " _
+                        & Fmt3(Desc.Designation, 30) & "  " _
+                        & Fmt3(Desc.SurfSet, 2) & "  " _
+                        & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
+                        & Stab & "   " _
+                        & vbCrLf
+                        Desc.StabOver = " "
+                    Else
+                        If Stab <> "D" Then
+                            Txt &= Desc.SSNum & "  " _
+                            & Fmt3(Desc.Designation, 30) & "  " _
+                            & Fmt3(Desc.SurfSet, 2) & "  " _
+                            & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
+                            & Stab & "  " _
+                            & "D" & vbCrLf
+                            Desc.StabOver = "D"
+                        End If
+                    End If
+                    ' Every "00" record is rewritten here, including those whose code was
+                    ' already D.
+                    FilePut(i, Desc, j)
+                Case "02", "04", "09", "15", "16", "17", "21", "30", "31", "33"
+                    If Stab <> "D" Then
+                        Txt &= Desc.SSNum & "  " _
+                        & Fmt3(Desc.Designation, 30) & "  " _
+                        & Fmt3(Desc.SurfSet, 2) & "  " _
+                        & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
+                        & Stab & "  " _
+                        & "D" & vbCrLf
+                        Desc.StabOver = "D"
+                        FilePut(i, Desc, j)
+                    End If
+            End Select
+
+            ' These phrase checks run after the Select for every record, whatever its setting,
+            ' and override it: ON BEDROCK forces A, SIPHON forces C and setting 32. They are
+            ' not part of the preview pass, so these rows appear only in the "Stabilities
+            ' Changed" report.
+            If InStr(Desc.SurfSetPhrase, "ON BEDROCK") > 0 Then
+                Txt &= Desc.SSNum & "  " _
+                & Fmt3(Desc.Designation, 30) & "  " _
+                & Fmt3(Desc.SurfSet, 2) & "  " _
+                & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
+                & Stab & "  " _
+                & "A" & vbCrLf
+                Desc.StabOver = "A"
+                FilePut(i, Desc, j)
+            ElseIf InStr(Desc.SurfSetPhrase, "SIPHON") > 0 Then
+                Txt &= Desc.SSNum & "  " _
+                & Fmt3(Desc.Designation, 30) & "  " _
+                & Fmt3(Desc.SurfSet, 2) & "  " _
+                & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
+                & Stab & "  " _
+                & "C" & vbCrLf
+                Desc.StabOver = "C"
+                Desc.SurfSet = "32"
+                FilePut(i, Desc, j)
+            End If
+
+        Next
+        FileClose(i)
+        PB.Visible = False
+        ToolStripStatusLabel1.Text = ""
     End Sub
 
     Private Sub mnuImpAllMksStCo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImpAllMksStCo.Click

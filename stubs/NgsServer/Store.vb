@@ -118,7 +118,7 @@ Public Module Store
                 m = New Mark
                 Marks.Add(m)
             End If
-            m.F(ln.Substring(0, e).Trim) = ln.Substring(e + 1).Trim
+            m.F(ln.Substring(0, e).Trim) = ln.Substring(e + 1).TrimStart
         Next
         Heights = Table(dir, "heights.txt")
         Recoveries = Table(dir, "recoveries.txt")

@@ -207,4 +207,67 @@ Public Class Issue13Tests
         Run(m, "mnuGetEmailsDSWorldUsers_Click", m.mnuGetEmailsWebUsers, EventArgs.Empty)
         Assert.Equal({"ann@example.com", "zed@example.com"}, Viewer("mnuGetEmailsWebUsers Emails").txtEdit.Lines.Where(Function(l) l <> "").ToArray)
     End Sub
+
+    <Fact>
+    Public Sub StabilityCodesFollowTheSettingClassAndPhrase()
+        MakeDes(Path.Combine(Dir, "stab.des"), "1|AB1001|DEEP ROD", "2|AB1002|BRIDGE", "3|AB1003|PIPE")
+        Edit(1, "SurfMkr=F", "SurfSet=66")
+        Edit(2, "SurfMkr=DD", "SurfSet=38", "StabOver=B")
+        Edit(3, "SurfMkr=DD", "SurfSet=15", "SurfSetPhrase=SIPHON")
+        Dim m As New frmMain, txt As String = ""
+        m.ChangeStabCodes(txt, CInt(FileLen(DesFile) / Len(Desc)))
+        Assert.Equal({"A", "B", "C", "32"}, {Mark(1).StabOver, Mark(2).StabOver, Mark(3).StabOver, Mark(3).SurfSet})
+        Assert.Contains("DEEP ROD", txt)
+        Assert.DoesNotContain("BRIDGE", txt)
+    End Sub
+
+    <Fact>
+    Public Sub MarkTypeCategoryFollowsTheMarkTypeAndAPedestalBecomesAPost()
+        MakeDes(Path.Combine(Dir, "cat.des"), "1|AB1001|DISK", "2|AB1002|PEDESTAL", "3|AB1003|ROD")
+        Edit(1, "SurfMkr=DD", "SurfCat=L")
+        Edit(2, "SurfMkr=U", "SurfSetPhrase=PEDESTAL", "HistoricalText=THE PEDESTAL PROJECTS 30 CM ABOVE THE GROUND. ")
+        Edit(3, "SurfMkr=F")
+        Dim m As New frmMain, n As Integer
+        m.FixMarkCategory(n)
+        Assert.Equal(4, n)
+        Assert.Equal({"D", "O", "R"}, {Mark(1).SurfCat, Mark(2).SurfCat, Mark(3).SurfCat})
+        Assert.Equal({"Z", "07", "P", "30"}, {Trim(Mark(2).SurfMkr), Mark(2).SurfSet, Mark(2).RFP, Trim(Mark(2).RFPHeight)})
+    End Sub
+
+    <Fact>
+    Public Sub AttributeFilesUpdateTheMarkAndAddANewOne()
+        MakeDes(Path.Combine(Dir, "attr.des"), "1|AB1001|ONE")
+        Dim mt As String = Path.Combine(Dir, "job-mt.txt"), ct As String = Path.Combine(Dir, "job-ct.txt")
+        File.WriteAllLines(mt, {"# mark types", "AB1001|MT|do", "AB1009|MT|DB"})
+        File.WriteAllLines(ct, {"AB1001|CT|US||MD|031"})
+        Dim m As New frmMain, rpt As String = "", err As String = ""
+        m.ImportMkAttribFiles({mt, ct}, True, rpt, err)
+        Assert.Equal("", err)
+        Assert.Equal({"DO", "D", "MD", "MONTGOMERY"}, {Trim(Mark(1).SurfMkr), Mark(1).SurfCat, Mark(1).State, Trim(Mark(1).County)})
+        Assert.Equal({"AB1009", "D"}, {Mark(2).Pid, Mark(2).SurfCat})
+        Assert.StartsWith(mt & vbCrLf & "1 Points created" & vbCrLf & "1 Points updated", rpt)
+    End Sub
+
+    <Fact>
+    Public Sub DesignationsEndingInASpaceAreListed()
+        ' HV0044 of the stand-in's marks has a designation that ends in a space.
+        gblAppDataFolder = Dir & "/" : gblTimeOut = 30
+        ChDir(Dir)
+        Dim m As New frmMain, err As String = ""
+        m.FindDesignationProblems("HV0040", err)
+        Assert.Equal("", err)
+        Assert.Equal({"HV0044"}, File.ReadAllLines(Path.Combine(Dir, "ProbDesigPids.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub RodDepthsInFeetAreListedInMetresWithTheRestartFilePid()
+        File.WriteAllText(Path.Combine(Dir, "job1.dsc"), "HEADER@0001" & Space(276) & "  10FT  12FT@0002HV0041" & Space(270) & " 1.5M   2M ")
+        File.WriteAllText(Path.Combine(Dir, "job1.dsc.restart"), "0001  HV0047" & vbCrLf)
+        ChDir(Dir)
+        Dim m As New frmMain, rpt As String = "", att As String = "", err As String = ""
+        m.FindRodMarkProblems({"job1.dsc"}, rpt, att, err)
+        Assert.Equal("", err)
+        Assert.Equal({"HV0047|3.0|3.7"}, File.ReadAllLines(Path.Combine(Dir, att)))
+        Assert.Equal({"job1.dsc", "  0001  HV0047    10FT  12FT"}, File.ReadAllLines(Path.Combine(Dir, rpt)))
+    End Sub
 End Class

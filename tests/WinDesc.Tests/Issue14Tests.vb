@@ -182,4 +182,17 @@ Public Class Issue14Tests
         m.mnuInxQuad_Click(m.mnuInxQuad, EventArgs.Empty)
         Assert.False(CBool(GetSetting(T, "Settings", "InxQuad", "")))
     End Sub
+
+    <Fact>
+    Public Sub ClearRegistrySettingsLeavesNoSettingBehind()
+        SaveSetting(T, "Settings", "AutoClip", "True")
+        SaveSetting(T, "MRU", "File1", Dir & "/a.des")
+        Dim a As New frmAbout
+        a.ClearRegistrySettings()
+        Assert.Equal("gone", GetSetting(T, "Settings", "AutoClip", "gone"))
+        Assert.Null(GetAllSettings(T, "MRU"))
+        Dim d As dlgSplashMsg = WinDesc.My.MyProject.Forms.dlgSplashMsg
+        Assert.Equal("Done!", d.lblMsg.Text)
+        d.Close()
+    End Sub
 End Class
