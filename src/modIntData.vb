@@ -137,7 +137,7 @@ Partial Module modIntData
                     ' The exception text is put into strRXD so that the text tests below also sort
                     ' transport failures, e.g. "The operation has timed out" or "(404) Not Found"
                     ' from a WebException.
-                    strRXD = Err.Description & " -> " & strRXD
+                    strRXD = Replace(Err.Description, "Error: ConnectFailure", "Unable to connect to the remote server") & " -> " & strRXD ' Mono words a refused connection "Error: ConnectFailure"
                     ' Log the error message
                     If i < intRetrys Then
                         ErrLogEntry = ErrLogEntry & strRXD & " Retrying..." & vbCrLf

@@ -210,7 +210,6 @@ Public Class Issue8Tests
         Assert.False(IsWebConnected(BaseUrl))
         Dim ret As String = "", msg As String = ""
         GetIntData(BaseUrl & "/cgi-bin/ds_mark.prl?PidBox=HV0047", ret, 30, 0, msg)
-        ' Mono's "Error: ConnectFailure" text takes the ERROR: branch: the message names the URL.
-        Assert.StartsWith(BaseUrl & "/cgi-bin/ds_mark.prl?PidBox=HV0047" & vbCrLf, msg)
+        Assert.Equal("Unable to connect to the remote server!", msg)
     End Sub
 End Class

@@ -109,4 +109,53 @@ Public Class Issue9R2Tests
         Assert.Equal(37, UBound(d))
         Assert.Equal("", d(2))
     End Sub
+
+    <Fact>
+    Public Sub GetPidsFromRestartFileFillsTheBlankPidOfTheMatchingMark()
+        MakeDes(Path.Combine(Dir, "rs.des"), "1||TOWER BASE", "2||MILL POND")
+        Dim rs As String = Path.Combine(Dir, "p.restart")
+        File.WriteAllLines(rs, {"0001  HV0047  " & "TOWER BASE 2".PadRight(52) & "1001047", "0002  HV0041  " & "MILL POND".PadRight(52) & "1001041"})
+        ' As Tools > Get PIDs from Restart File: SSN 1-4, PID 7-12, designation 15-54, UID 67-74.
+        Dim lines() As String = Nothing, typ As String = "", err As String = "", st As Short, isNew As Boolean
+        FTA(rs, lines, typ, err, False)
+        For Each l As String In lines
+            ReadRecord(DesFile, st, CShort(Val(Left(l, 4))))
+            If st = 0 And Trim(RemNull(Desc.Designation)) = Trim(Mid(l, 15, 40)) Then
+                Desc.Pid = Mid(l, 7, 6) : Desc.UID = Trim(Mid(l, 67, 8))
+                WriteRecord(DesFile, CShort(Val(Left(l, 4))), isNew, err)
+            End If
+        Next
+        ReadRecord(DesFile, st, 1)
+        Assert.Equal("", Trim(RemNull(Desc.Pid)))
+        ReadRecord(DesFile, st, 2)
+        Assert.Equal({"HV0041", "1001041"}, {Desc.Pid, Trim(Desc.UID)})
+    End Sub
+
+    <Fact>
+    Public Sub GetUidsDesignationsFprAndDataForUpdateFromTheIdb()
+        Marks("get.des", "1|HV0047|TOWER|382215.12345", "2|HV0041|MILL POND|382301.33", "3|HW0101|BEACH 1957|381952.2")
+        ' UIDs, FPR and Data for Update: the IDB lines of the file's PIDs, in its order.
+        Dim keys() As String = Nothing, pids() As String = Nothing, extra As String = "", msg As String = ""
+        GetAllPids(DesFile, keys, pids, extra, msg, False)
+        Dim idb() As String = Nothing
+        GetIDBDataForAllJson(pids, idb, gblTimeOut, msg, True)
+        Assert.Equal("", msg)
+        Assert.Equal({"HV0047", "1001047"}, {Split(idb(0), "|")(4), Split(idb(0), "|")(1)})
+        Assert.Equal({"HW0101", "P", "10"}, {Split(idb(2), "|")(4), Split(idb(2), "|")(36), Split(idb(2), "|")(37)})
+        ' FPR without a code in the IDB: the height the recovery text gives, in centimetres.
+        Desc.HistoricalText = "THE DISK PROJECTS 6 INCHES ABOVE THE GROUND."
+        Dim fpr As String = ""
+        GetFPRFromRecHistory(fpr)
+        Assert.Equal("15", fpr)
+        ' Designations: each PID of the records as V4Desc leaves them, looked up alone.
+        Dim st As Short, rec() As String = Nothing
+        ReadRecord(DesFile, st, 1)
+        GetIDBData(V4Desc(Desc).Pid, rec, gblTimeOut, msg)
+        Assert.Equal("TOWER BASE", rec(2))
+        ' Data for Update flags the marks whose PID is in the photo list.
+        Dim photos() As String = Nothing
+        GetIntPhotoListForAll(pids, photos, 30, msg, True, False)
+        Assert.Equal("", msg)
+        Assert.Equal({True, False, True}, pids.Select(Function(p) InStr(Join(photos, " "), p) > 0).ToArray)
+    End Sub
 End Class
