@@ -194,8 +194,8 @@ Err_Renamed:
         St = dlgStCo.cboState.Text
         Co = dlgStCo.cboCounty.Text
         Cursor.Current = Cursors.WaitCursor
-        ' The places file is looked for in three folders in this order; if none exists, the method
-        ' ends without a message.
+        ' The places file is looked for in these folders in this order (the last is the user's
+        ' application-data folder, as on Linux); if none exists, the method ends without a message.
         MyDocsPath = "C:\Documents and Settings\" & GetUserName() & "\Application Data\"
         GEFile = MyDocsPath & "Google\GoogleEarth\myplaces.kml"
         If Not File.Exists(GEFile) Then
@@ -204,6 +204,7 @@ Err_Renamed:
         If Not File.Exists(GEFile) Then
             GEFile = "C:\Users\" & GetUserName() & "\AppData\Roaming\Google\GoogleEarth\myplaces.kml" 'Win 7
         End If
+        If Not File.Exists(GEFile) Then GEFile = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Google", "GoogleEarth", "myplaces.kml")
         RecLen = Len(Desc)
         NumCos = FileLen(DesFile) / RecLen
 
