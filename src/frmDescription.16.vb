@@ -102,7 +102,7 @@ Partial Friend Class frmDescription
     Private Sub cmdOpus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpus.Click
         On Error Resume Next
 
-        Const conWeb As String = "https://www.ngs.noaa.gov/OPUS/getDatasheet.jsp?PID="
+        Dim conWeb As String = BaseUrl & "/OPUS/getDatasheet.jsp?PID="
         Dim newForm As New frmBrowser
         With newForm
             .Name = "frmOPUSBrowser"

@@ -40,7 +40,7 @@ Partial Friend Class frmMain
         Dim GPSStr As String = ""
         Dim VmNum As String = ""
         Dim StartTime As Single
-        Dim LclPhtoPath() As Object
+        Dim LclPhtoPath() As String
 
         On Error GoTo DsplyErr
         If DesFile = "" Then

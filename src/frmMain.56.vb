@@ -6,26 +6,11 @@ Partial Friend Class frmMain
     ''' GFile itself is overwritten; the _Renum.txt file holds only the change count.
     ''' </summary>
     Private Sub mnuRenumGFileUsingBFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRenumGFileUsingBFile.Click
-
-        Dim Barray() As String, Garray() As String, Serfil() As String
-        Dim BSum As Integer, Bnum As Integer, MaxNum As Integer
-        Dim Result As String = ""
-        Dim I As Int32, J As Int32, K As Int32
         Dim Btxt As String = ""
-        Dim BSSN As String = ""
-        Dim BpidNum As String = ""
-        Dim GSSN As String = ""
-        Dim GpidNum As String
         Dim GFile As String = ""
-        Dim S As String = ""
-        Dim FileFormat As String = ""
-        Dim Msg As String = ""
-        Dim ChgNum As Integer = 0
         Dim Path As String = ""
-        Dim RenumFile As String = ""
+        Dim Result As String = ""
 
-        ' Any runtime error, including an index out of range from a malformed record, jumps to
-        ' Err, which closes all open files and restores the cursor.
         On Error GoTo Err
 
         With OFD1
@@ -37,7 +22,6 @@ Partial Friend Class frmMain
             If .ShowDialog = DialogResult.Cancel Then Exit Sub
         End With
         Btxt = OFD1.FileName
-        FTA(OFD1.FileName, Barray, FileFormat, Result, False)
         Path = System.IO.Path.GetDirectoryName(OFD1.FileName) & "\"
         ' Saved before the GFile dialog, so that dialog opens in the BFile's folder.
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", Path)
@@ -51,8 +35,38 @@ Partial Friend Class frmMain
             If .ShowDialog = DialogResult.Cancel Then Exit Sub
         End With
         GFile = OFD1.FileName
+        RenumGFileUsingBFile(Btxt, GFile)
+        Exit Sub
+Err:
+        Cursor.Current = Cursors.Default
+        MsgBox(Err.Description & vbCrLf & Result)
+        SaveErrorInfo(Err.Description, Result, Me.Name, "mnuRenumGFileUsingBFile.Click")
+    End Sub
+
+    ''' <summary>The work of Renumber GFile Using BFile on the chosen BFile and GFile.</summary>
+    Friend Sub RenumGFileUsingBFile(ByVal Btxt As String, ByVal GFile As String)
+
+        Dim Barray() As String, Garray() As String, Serfil() As String
+        Dim BSum As Integer, Bnum As Integer, MaxNum As Integer
+        Dim Result As String = ""
+        Dim I As Int32, J As Int32, K As Int32
+        Dim BSSN As String = ""
+        Dim BpidNum As String = ""
+        Dim GSSN As String = ""
+        Dim GpidNum As String
+        Dim S As String = ""
+        Dim FileFormat As String = ""
+        Dim Msg As String = ""
+        Dim ChgNum As Integer = 0
+        Dim RenumFile As String = ""
+
+        ' Any runtime error, including an index out of range from a malformed record, jumps to
+        ' Err, which closes all open files and restores the cursor.
+        On Error GoTo Err
+
+        FTA(Btxt, Barray, FileFormat, Result, False)
         RenumFile = GFile & "_Renum.txt"
-        FTA(OFD1.FileName, Garray, FileFormat, Result, False)
+        FTA(GFile, Garray, FileFormat, Result, False)
 
         ' MaxNum scans every GFile line, not only C records, so Serfil can be indexed by any
         ' number in columns 2-5 or 6-9.

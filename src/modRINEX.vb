@@ -875,6 +875,52 @@ ErrHandler:
     Public Sub UpdateRinexHeaders(ByRef ErrMsg As String)
         'Used to put information from the receiver/antenna file and the .des file into the header lines of rinex files
 
+        Dim RecAntFilePath As String = ""
+        Dim rinexdir As String = ""
+
+        On Error GoTo ErrHandler
+
+        If DesFile = "" Then
+            MsgBox("Please open a .des file first!")
+            Exit Sub
+        End If
+
+        With frmMain.OFD1
+            .Multiselect = False
+            .FileName = "ReceiverAntenna.dat"
+            .Filter = "ReceiverAntenna.dat|ReceiverAntenna.dat"
+            .Title = "Open ReceiverAntenna Data File"
+            .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastRecAntFolder", SupportFilePath)
+            .DefaultExt = ".dat"
+            .ShowDialog()
+        End With
+
+        RecAntFilePath = frmMain.OFD1.FileName
+        SaveSetting(My.Application.Info.Title, "Settings", "LastRecAntFolder", Path.GetDirectoryName(RecAntFilePath))
+        rinexdir = GetSetting(My.Application.Info.Title, "Settings", "LastRinexDir", "C:\")
+        If Not Directory.Exists(rinexdir) Then rinexdir = "C:\"
+        With frmMain.FBD1
+            .Description = "Select Main RINEX Directory:"
+            .SelectedPath = rinexdir
+            If .ShowDialog() = Windows.Forms.DialogResult.Cancel Then
+                Exit Sub
+            End If
+        End With
+
+        UpdateRinexFolder(RecAntFilePath, frmMain.FBD1.SelectedPath, ErrMsg)
+        If ErrMsg <> "" Then GoTo ErrHandler
+        Exit Sub
+ErrHandler:
+        frmMain.PB.Visible = False
+        frmMain.sbStatusBar.Items(0).Text = ""
+        Cursor.Current = Cursors.Default
+        FileSystem.FileClose()
+        SaveErrorInfo(Err.Description, ErrMsg, "modRINEX.UpdateRinexHeaders", "")
+    End Sub
+
+    ''' <summary>The work of UpdateRinexHeaders on the chosen ReceiverAntenna.dat and RINEX folder;
+    ''' an error ends in the caller's handler.</summary>
+    Friend Sub UpdateRinexFolder(ByVal RecAntFilePath As String, ByVal rinexdir As String, ByRef ErrMsg As String)
         Dim desln As Integer
         Dim desRecNum As Integer
         Dim NumRecs As Integer
@@ -886,8 +932,6 @@ ErrHandler:
         Dim CRLF As String = ""
         Dim LastSeparator As String = ""
         Dim rectype As String = ""
-        Dim RecAntFilePath As String = ""
-        Dim rinexdir As String = ""
         Dim c3LastDateTime As String = ""
         Dim LastAntName As String = ""
         Dim msg As String = "ITEM" & Space(16) & "OLD" & Space(18) & "NEW" & vbCrLf
@@ -924,53 +968,23 @@ ErrHandler:
         ReDim RinexFiles(0)
         ReDim RecAntLines(0)
 
-        On Error GoTo ErrHandler
-
-        If DesFile = "" Then
-            MsgBox("Please open a .des file first!")
-            Exit Sub
-        End If
-
-        With frmMain.OFD1
-            .Multiselect = False
-            .FileName = "ReceiverAntenna.dat"
-            .Filter = "ReceiverAntenna.dat|ReceiverAntenna.dat"
-            .Title = "Open ReceiverAntenna Data File"
-            .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastRecAntFolder", SupportFilePath)
-            .DefaultExt = ".dat"
-            .ShowDialog()
-        End With
-
-        RecAntFilePath = frmMain.OFD1.FileName
-        SaveSetting(My.Application.Info.Title, "Settings", "LastRecAntFolder", Path.GetDirectoryName(RecAntFilePath))
         modFU.FTA(RecAntFilePath, RecAntLines, LastSeparator, ErrMsg, False)
         ' CRLF joins extra header lines into an existing element. It follows the separator
         ' reported for ReceiverAntenna.dat.
         If LastSeparator = "UNIX" Then CRLF = vbLf Else CRLF = vbCrLf
 
-        If ErrMsg <> "" Then GoTo ErrHandler
-
-        rinexdir = GetSetting(My.Application.Info.Title, "Settings", "LastRinexDir", "C:\")
-        If Not Directory.Exists(rinexdir) Then rinexdir = "C:\"
-        With frmMain.FBD1
-            .Description = "Select Main RINEX Directory:"
-            .SelectedPath = rinexdir
-            If .ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-                Exit Sub
-            End If
-        End With
+        If ErrMsg <> "" Then Exit Sub
 
         frmMain.sbStatusBar.Items(0).Text = "Retrieving RINEX Files..."
-        rinexdir = frmMain.FBD1.SelectedPath
         FileIO.FileSystem.CurrentDirectory = rinexdir
         modFU.DirSearch(rinexdir, "*.??o", RinexFiles, ErrMsg)
         If RinexFiles(0) = "" Then ErrMsg = "No RINEX files found!"
 
-        If ErrMsg <> "" Then GoTo ErrHandler
+        If ErrMsg <> "" Then Exit Sub
 
         SaveSetting(My.Application.Info.Title, "Settings", "LastRinexDir", rinexdir)
 
-        If ErrMsg <> "" Then GoTo ErrHandler
+        If ErrMsg <> "" Then Exit Sub
 
         frmMain.sbStatusBar.Items(0).Text = "Updating RINEX Files..."
         Cursor.Current = Cursors.WaitCursor
@@ -1195,15 +1209,6 @@ ErrHandler:
         Cursor.Current = Cursors.Default
 
         modFU.ViewFile(msg, False, 0, "Report", "P", False, False, False, "txt")
-
-        Exit Sub
-ErrHandler:
-        frmMain.PB.Visible = False
-        frmMain.sbStatusBar.Items(0).Text = ""
-        Cursor.Current = Cursors.Default
-        FileSystem.FileClose()
-        frmMain.PB.Visible = False
-        SaveErrorInfo(Err.Description, ErrMsg, "modRINEX.UpdateRinexHeaders", "")
 
     End Sub
 

@@ -3,7 +3,8 @@ Option Explicit On
 Imports System.Text
 
 ''' <summary>The datasheet services: cgi-bin/ds_pids.prl (datasheets of a PID list),
-''' cgi-bin/ds_mark.prl (one PID) and cgi-bin/ds_cors.prl (a CORS site). Datasheets are NGS
+''' cgi-bin/ds_mark.prl (one PID), cgi-bin/ds_cors.prl (a CORS site) and the OPUS datasheet page
+''' OPUS/getDatasheet.jsp. Datasheets are NGS
 ''' datasheet text built from the mark's data: column 1 blank, columns 2-7 the PID, column 8 the
 ''' line type. A PID without a published datasheet gets a " *** " line instead.</summary>
 Public Module Datasheets
@@ -12,6 +13,7 @@ Public Module Datasheets
         Routes.Add("/cgi-bin/ds_pids.prl", AddressOf DsPids)
         Routes.Add("/cgi-bin/ds_mark.prl", AddressOf DsMark)
         Routes.Add("/cgi-bin/ds_cors.prl", AddressOf DsCors)
+        Routes.Add("/OPUS/getDatasheet.jsp", AddressOf OpusSheet)
     End Sub
 
     Private Const Version As String = "PROGRAM = datasheet95, VERSION = 8.12.5.4"
@@ -37,6 +39,11 @@ Public Module Datasheets
 
     Private Function DsMark(ByVal r As Request) As Reply
         Return Reply.Text(Version & vbLf & SheetOrNone(r.Value("PidBox").Trim.ToUpperInvariant) & " *** retrieval complete." & vbLf, "text/plain")
+    End Function
+
+    ''' <summary>The OPUS datasheet page of one PID (OPUS/getDatasheet.jsp?PID=..): the datasheet as a web page.</summary>
+    Private Function OpusSheet(ByVal r As Request) As Reply
+        Return Reply.Text("<HTML><BODY><PRE>" & SheetOrNone(r.Value("PID").Trim.ToUpperInvariant) & "</PRE></BODY></HTML>")
     End Function
 
     Private Function SheetOrNone(ByVal pid As String) As String

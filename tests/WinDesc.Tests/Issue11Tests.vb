@@ -184,3 +184,54 @@ Public Class Issue11CorsTests
         Assert.Equal(30602.016, dist(1), 3)
     End Sub
 End Class
+
+''' <summary>The Aerial View of the neighbors and the editor's OPUS datasheet ("O", W06) on the
+''' stand-in's marks.</summary>
+Public Class Issue11WebTests
+    Implements IClassFixture(Of NgsServerFixture)
+    Private ReadOnly Dir As String = NewDir()
+
+    Public Sub New(ByVal srv As NgsServerFixture)
+        BaseUrl = srv.Url
+        UseProgramSupportFiles()
+    End Sub
+
+    <Fact>
+    Public Sub AerialViewOfNeighborsPlotsAndListsTheMarksAround()
+        Dim err As String = "", isNew As Boolean, st As Short
+        Dim f As String = MakeDes(Path.Combine(Dir, "nbr.des"), "1|HV0047|TOWER BASE", "2|HV0041|MILL POND")
+        For Each p As String() In {({"1", "382215.12345", "0753612.54321"}), ({"2", "382301.33000", "0753501.20000"})}
+            ReadRecord(f, st, CShort(p(0)))
+            Desc.Latitude = p(1) : Desc.Hemi1 = "N" : Desc.Longitude = p(2) : Desc.Hemi2 = "W"
+            WriteRecord(f, CShort(p(0)), isNew, err)
+        Next
+        NbrFile = Path.ChangeExtension(f, ".nbr")
+        Dim m As New frmMain
+        m.mnuAerialViewNeighbors_Click(Nothing, EventArgs.Empty)
+        Dim kml As String = GoogleEarth.OpenedFiles.Last
+        Assert.EndsWith("Neighbors.kml", kml)
+        Dim doc As New XmlDocument
+        doc.Load(kml)
+        Dim ns As New XmlNamespaceManager(doc.NameTable)
+        ns.AddNamespace("k", "http://www.opengis.net/kml/2.2")
+        Dim names As List(Of String) = doc.SelectNodes("//k:Placemark/k:name", ns).Cast(Of XmlNode).Select(Function(n) n.InnerText).ToList
+        Assert.Contains("TOWER BASE RM 1", names)
+        Assert.Contains("MILL POND", names)
+        Assert.Equal(names.Count, names.Distinct.Count)
+        Dim rows() As String = File.ReadAllLines(NbrFile)
+        Assert.Equal(names.Count + 3, rows.Length)
+        Assert.Contains(rows, Function(r) r.StartsWith("HV0048|      |1001048|TOWER BASE RM 1 "))
+    End Sub
+
+    <Fact>
+    Public Sub OpusButtonOpensTheMarksOpusDatasheetAtTheBaseUrl()
+        Dim d As New frmDescription
+        d.txtPid.Text = "HV0047"
+        Run(d, "cmdOpus_Click", d.cmdOpus, EventArgs.Empty)
+        Dim b As frmBrowser = Application.OpenForms.OfType(Of frmBrowser).Last
+        Assert.Equal("frmOPUSBrowser", b.Name)
+        Assert.Equal(BaseUrl & "/OPUS/getDatasheet.jsp?PID=HV0047", b.cboAddress.Text)
+        b.Close()
+        d.Dispose()
+    End Sub
+End Class

@@ -149,4 +149,60 @@ Public Class Issue12Tests
         MoveFiles(main, "*.18o", target, msg)
         Assert.Equal("No *.18o files found!", msg)
     End Sub
+    <Fact>
+    Public Sub RinexHeaderTakesTheNearbyCorsMarkAndTheReceiverRow()
+        ' Update Rinex Headers after its two dialogs: the mark 6 m from APPROX POSITION XYZ gives
+        ' MARKER NAME/NUMBER, the ReceiverAntenna.dat row of receiver 4702 the rest.
+        Dim err As String = "", isNew As Boolean, st As Short
+        Dim f As String = MakeDes(Path.Combine(Dir, "rnx.des"), "1|HV0047|TOWER BASE", "3|JA0134|KENT ARP")
+        ReadRecord(f, st, 3)
+        Desc.Latitude = "390931.00000" : Desc.Hemi1 = "N" : Desc.Longitude = "0753129.00000" : Desc.Hemi2 = "W" : Desc.CORSID = "KNT1"
+        WriteRecord(f, 3, isNew, err)
+        Dim row As String = Space(113)
+        Mid(row, 1) = "ABC" : Mid(row, 5) = "NGS" : Mid(row, 12) = "4702" : Mid(row, 48) = "NETR9"
+        Mid(row, 66) = "5000123456" : Mid(row, 87) = "TRM59800.00     SCIS" : Mid(row, 108) = "1.5230"
+        Dim recAnt As String = Path.Combine(Dir, "ReceiverAntenna.dat")
+        File.WriteAllLines(recAnt, {row})
+        Dim rnx As String = Path.Combine(Dir, "rinex"), obs As String = Path.Combine(rnx, "knt10010.20o")
+        Directory.CreateDirectory(rnx)
+        Dim hdr() As String = {"     2.11           OBSERVATION DATA    G (GPS)             RINEX VERSION / TYPE",
+            "TEQC  2019Feb25                         20200101 00:00:00UTCPGM / RUN BY / DATE",
+            "JDOE                OTHER                                   OBSERVER / AGENCY",
+            "TEMP                                                        MARKER NAME",
+            "9999                                                        MARKER NUMBER",
+            "4702                TRIMBLE NETR5       4.85                REC # / TYPE / VERS",
+            "1234                TRM41249.00     NONE                    ANT # / TYPE",
+            "  1237870.7217 -4795025.1941  4005997.1611                  APPROX POSITION XYZ",
+            "        0.0000        0.0000        0.0000                  ANTENNA: DELTA H/E/N",
+            "  2020     1     1     0     0    0.0000000     GPS         TIME OF FIRST OBS",
+            "  2020     1     1     0    59   30.0000000     GPS         TIME OF LAST OBS",
+            "                                                            END OF HEADER"}
+        File.WriteAllText(obs, String.Join(vbCrLf, hdr) & vbCrLf)
+        UpdateRinexFolder(recAnt, rnx, err)
+        Assert.Equal("", err)
+        Dim lines() As String = File.ReadAllLines(obs)
+        Assert.StartsWith("THE FOLLOWING 5 LINES WERE EDITED BY WINDESC ", lines(2))
+        Assert.Equal("ABC" & Space(17) & "NGS" & Space(17), Left(lines(3), 40))
+        Assert.Equal("KNT1" & Space(56) & "MARKER NAME", lines(4))
+        Assert.Equal("0003" & Space(56) & "MARKER NUMBER", lines(5))
+        Assert.Equal("4702" & Space(16) & "NETR9" & Space(15) & "4.85", Left(lines(6), 44))
+        Assert.Equal("5000123456" & Space(10) & "TRM59800.00     SCIS", Left(lines(7), 40))
+        Assert.Equal("        1.5230", Left(lines(9), 14))
+    End Sub
+
+    <Fact>
+    Public Sub GFileStationsFollowTheBFileNumbersOfTheirSerials()
+        ' Renumber GFile Using BFile after its two dialogs: serials 0101/0202 are numbers 10/20 in
+        ' the BFile, so the C record 0001-0002 carrying them becomes 0010-0020.
+        Dim b As String = Path.Combine(Dir, "job.bfl"), g As String = Path.Combine(Dir, "job.gfl")
+        File.WriteAllLines(b, {"000010*25*0010      0101", "000020*25*0020      0202"})
+        Dim c As String = "C00010002" & Space(55) & "0101" & Space(6) & "0202"
+        File.WriteAllLines(g, {"B first line", c})
+        Dim m As New frmMain
+        m.RenumGFileUsingBFile(b, g)
+        Dim lines() As String = File.ReadAllLines(g)
+        Assert.Equal("B first line", lines(0))
+        Assert.Equal("C00100020" & Mid(c, 10), lines(1))
+        Assert.Contains("2 C Records changed", File.ReadAllText(g & "_Renum.txt"))
+    End Sub
 End Class
