@@ -151,19 +151,13 @@ Err:
     ''' one the Serfil file lists for that number. Nothing is written to disk.
     ''' </summary>
     Private Sub mnuRecBGSFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRecBGSFiles.Click
-        Dim Barray() As String, Garray() As String, Serfil() As String, SerfilPIDList() As String
         Dim Result As String = ""
         Dim BFile As String = ""
-        Dim FileFormat As String = ""
         Dim GFile As String = ""
         Dim SerfilFile As String = ""
         Dim Path As String = ""
-        Dim S As String = ""
-        Dim BVal As Integer = 0
 
         On Error GoTo Err
-
-        Dim J As Int32, K As Int32
 
         With OFD1
             .Filter = "All Files (*.*)|*.*"
@@ -174,18 +168,8 @@ Err:
             If .ShowDialog = DialogResult.Cancel Then Exit Sub
         End With
         BFile = OFD1.FileName
-        FTA(OFD1.FileName, Barray, FileFormat, Result, False)
         Path = System.IO.Path.GetDirectoryName(OFD1.FileName) & "\"
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", Path)
-
-        ' BVal ends as the largest number in the BFile *25* records and GFile C records, so
-        ' SerfilPIDList covers every index checked below.
-        For J = LBound(Barray) To UBound(Barray)
-            If Mid(Barray(J), 7, 4) = "*25*" Then
-                K = Val(Mid$(Barray(J), 11, 4))
-                If K > BVal Then BVal = K
-            End If
-        Next J
 
         With OFD1
             .Filter = "All Files (*.*)|*.*"
@@ -196,7 +180,48 @@ Err:
             If .ShowDialog = DialogResult.Cancel Then Exit Sub
         End With
         GFile = OFD1.FileName
-        FTA(OFD1.FileName, Garray, FileFormat, Result, False)
+
+        With OFD1
+            .Filter = "All Files (*.*)|*.*"
+            .Title = "Open Serfil"
+            .Multiselect = False
+            .FileName = ""
+            .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "c:\")
+            If .ShowDialog = DialogResult.Cancel Then Exit Sub
+        End With
+        SerfilFile = OFD1.FileName
+        ReconcileBGSFiles(BFile, GFile, SerfilFile)
+        Exit Sub
+Err:
+        Cursor.Current = Cursors.Default
+        MsgBox(Err.Description & vbCrLf & Result)
+        SaveErrorInfo(Err.Description, Result, Me.Name, "mnuRecBGSFiles.Click")
+    End Sub
+
+    ''' <summary>The work of Reconcile B/G/Ser Files on the chosen BFile, GFile and Serfil.</summary>
+    Friend Sub ReconcileBGSFiles(ByVal BFile As String, ByVal GFile As String, ByVal SerfilFile As String)
+        Dim Barray() As String, Garray() As String, Serfil() As String, SerfilPIDList() As String
+        Dim Result As String = ""
+        Dim FileFormat As String = ""
+        Dim S As String = ""
+        Dim BVal As Integer = 0
+
+        On Error GoTo Err
+
+        Dim J As Int32, K As Int32
+
+        FTA(BFile, Barray, FileFormat, Result, False)
+
+        ' BVal ends as the largest number in the BFile *25* records and GFile C records, so
+        ' SerfilPIDList covers every index checked below.
+        For J = LBound(Barray) To UBound(Barray)
+            If Mid(Barray(J), 7, 4) = "*25*" Then
+                K = Val(Mid$(Barray(J), 11, 4))
+                If K > BVal Then BVal = K
+            End If
+        Next J
+
+        FTA(GFile, Garray, FileFormat, Result, False)
 
         For J = LBound(Garray) To UBound(Garray)
             If Strings.Left(Garray(J), 1) = "C" Then
@@ -209,16 +234,7 @@ Err:
             End If
         Next J
 
-        With OFD1
-            .Filter = "All Files (*.*)|*.*"
-            .Title = "Open Serfil"
-            .Multiselect = False
-            .FileName = ""
-            .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "c:\")
-            If .ShowDialog = DialogResult.Cancel Then Exit Sub
-        End With
-        SerfilFile = OFD1.FileName
-        FTA(OFD1.FileName, Serfil, FileFormat, Result, False)
+        FTA(SerfilFile, Serfil, FileFormat, Result, False)
 
         ReDim SerfilPIDList(BVal)
         ' Serfil lines hold the serial in columns 1-4 and the number in columns 8-11, the layout

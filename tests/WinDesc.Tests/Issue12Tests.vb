@@ -205,4 +205,20 @@ Public Class Issue12Tests
         Assert.Equal("C00100020" & Mid(c, 10), lines(1))
         Assert.Contains("2 C Records changed", File.ReadAllText(g & "_Renum.txt"))
     End Sub
+    <Fact>
+    Public Sub ReconcileListsNumbersWhoseSerialDiffersFromTheSerfil()
+        ' Reconcile B/G/Ser Files after its three dialogs: the Serfil lists serial 0202 as number
+        ' 21, so number 20 of the BFile and of the GFile's C record are mismatches.
+        Dim b As String = Path.Combine(Dir, "rec.bfl"), g As String = Path.Combine(Dir, "rec.gfl"), ser As String = Path.Combine(Dir, "rec.ser")
+        File.WriteAllLines(b, {"000010*25*0010      0101", "000020*25*0020      0202"})
+        File.WriteAllLines(g, {"C00100020" & Space(55) & "0101" & Space(6) & "0202"})
+        File.WriteAllLines(ser, {"0101   0010 ONE", "0202   0021 TWO"})
+        Dim m As New frmMain
+        m.ReconcileBGSFiles(b, g, ser)
+        Dim v As frmEdit = Application.OpenForms.OfType(Of frmEdit).Last(Function(f) f.Text = "Mismatches Found")
+        Dim lines() As String = v.txtEdit.Lines.Where(Function(l) l.Trim <> "").ToArray
+        Assert.Equal({"Bfile/Serfil mismatch - BFile SSN: 0020  Bfile record number: 2",
+                      "GFile/Serfil mismatch - GFile SSN: 0020  Gfile record number: 1"}, lines)
+        v.Close()
+    End Sub
 End Class
