@@ -186,7 +186,7 @@ ErrHndlr:
                     Exit Sub
                 End If
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-                sPg = "http://www.ngs.noaa.gov/cgi-bin/ds_mark.prl?PidBox=" & sPid
+                sPg = BaseUrl & "/cgi-bin/ds_mark.prl?PidBox=" & sPid
                 Call GetIntData(sPg, sHTMLString, gblTimeOut, 3, sErrMsg)
                 If sErrMsg <> "" Then
                     MsgBox(sErrMsg, MsgBoxStyle.Critical, My.Application.Info.Title)

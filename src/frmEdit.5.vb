@@ -471,7 +471,7 @@ ErrHandler:
 
             If ErrStr <> "" Then GoTo ErrHandler
             ' The PID goes into the query string only after isValidPID has accepted it.
-            frmBrowser.StartingAddress = "https://www.ngs.noaa.gov/OPUS/getDatasheet.jsp?PID=" & PidStr & "&style=modern"
+            frmBrowser.StartingAddress = BaseUrl & "/OPUS/getDatasheet.jsp?PID=" & PidStr & "&style=modern"
             frmBrowser.Show()
         Else
             MsgBox("Invalid PID.", vbExclamation)

@@ -159,3 +159,23 @@ Public Class Issue9R2Tests
         Assert.Equal({True, False, True}, pids.Select(Function(p) InStr(Join(photos, " "), p) > 0).ToArray)
     End Sub
 End Class
+
+''' <summary>The text window's F7: the mark's datasheet text from the NGS service, in the viewer.</summary>
+Public Class DescTextDatasheetTests
+    Implements IClassFixture(Of NgsServerFixture)
+
+    Public Sub New(ByVal srv As NgsServerFixture)
+        BaseUrl = srv.Url
+        gblTimeOut = 30
+        UseProgramSupportFiles()
+    End Sub
+
+    <Fact>
+    Public Sub F7ShowsTheDescriptionLinesOfTheDatasheet()
+        WinDesc.My.MyProject.Forms.frmDescription.txtPid.Text = "HV0047"
+        Run(New frmDescText, "frmDescText_KeyDown", Nothing, New KeyEventArgs(Keys.F7))
+        Dim v As frmEdit = Application.OpenForms.OfType(Of frmEdit).Last(Function(f) f.Text = "View Datasheet")
+        Assert.StartsWith("DESCRIBED BY ", v.txtEdit.Text)
+        v.Close()
+    End Sub
+End Class
