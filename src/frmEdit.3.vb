@@ -572,7 +572,7 @@ ErrHandler:
         FileOpen(iFile, gblAppDataFolder & "PFile.tmp", OpenMode.Output)
         Print(iFile, strPrintText)
         FileClose(iFile)
-        PrintFile(gblAppDataFolder & "Pfile.tmp")
+        PrintFile(gblAppDataFolder & "PFile.tmp")
         Return
 
 ErrHandler:
@@ -640,7 +640,7 @@ ErrHandler:
         FileOpen(iFile, gblAppDataFolder & "PFile.tmp", OpenMode.Output)
         Print(iFile, strPrintText)
         FileClose(iFile)
-        PrintFile(gblAppDataFolder & "Pfile.tmp")
+        PrintFile(gblAppDataFolder & "PFile.tmp")
         Return
 
 ErrHandler:

@@ -26,6 +26,25 @@ Public Class EditViewTests
         Return f
     End Function
 
+    ''' <summary>The site with accuracies, heights, e-mails and texts for the listings and quality checks:
+    ''' 0003 has an e-mail off its agency's domain; 0005 repeats its history, which has a blank condition
+    ''' code, "MARK IS " alone on a line and a handheld position; 0007 is adjusted with no text.</summary>
+    Private Function CheckedSite() As String
+        Dim f As String = Site()
+        Dim st As Short, err As String = ""
+        For Each s As Short In {3S, 5S, 7S}
+            ReadRecord(f, st, s)
+            Desc.SurfMkr = If(s = 5, "3", "")
+            Desc.NRANorth = "1.2" : Desc.NRAEast = "1.4" : Desc.OHt = CStr(10 + s) & ".123"
+            Desc.SubmitEmail = If(s = 3, "someone@gmail.com", "a@noaa.gov") : Desc.RcvrAgcySymbol = "NGS"
+            Desc.HSource = If(s = 7, "A", "")
+            Desc.DescriptiveText = If(s = 5, "THE MARK IS 3 M NORTH OF THE ROAD AND 2 M EAST.", "SHORT")
+            Desc.HistoricalText = Choose(s \ 2, "X", "THE MARK IS 3 M NORTH OF THE ROAD AND 2 M EAST." & vbCrLf & "-----" & vbCrLf & "Cond: * RECOVERED 1990" & vbCrLf & "MARK IS " & vbCrLf & "HH POS N38 05 12.3 W076 00 01.2", "-" & vbCrLf & vbCrLf).ToString
+            WriteRecord(f, s, False, err)
+        Next
+        Return f
+    End Function
+
     Private Function Viewer(ByVal caption As String) As frmEdit
         Return Application.OpenForms.OfType(Of frmEdit).Last(Function(v) v.Text = caption)
     End Function
@@ -182,6 +201,53 @@ Public Class EditViewTests
         Assert.Equal(11, v.txtEdit.SelectionStart)
         v.mnuSaveFile_Click(Nothing, EventArgs.Empty)
         Assert.Equal("GAMMA" & vbCrLf & "BETA" & vbCrLf & "ALPHA" & vbCrLf, File.ReadAllText(f))
+        v.Close()
+    End Sub
+
+    <Theory>
+    <InlineData("mnuViewAccuracies_Click", "Accuracies", "357", "0003  AA0003  1.2     1.4")>
+    <InlineData("mnuOrthoDynGrav_Click", "Orthometric, Dynamic, Geoid Heights and Gravity", "357", "17.123")>
+    <InlineData("mnuChkEmailRec_Click", "Recovering Agency / Email Mismatch", "3", "someone@gmail.com")>
+    <InlineData("mnuListBlankCondCodes_Click", "Blank Condition Codes", "5", "0005 AA0005 FIVE")>
+    <InlineData("mnuListExistTxToFmt_Click", "Pids Needing Formatting", "5", "AA0005")>
+    <InlineData("mnuListHHPosInHText_Click", "HH Positions In Historical Text", "5", "AA0005|FIVE|N380512.3|W0760001.2|HH2")>
+    <InlineData("mnuFindHzNoText_Click", "Adjusted Horizontal Stations With No Text", "7", "0007  AA0007")>
+    <InlineData("mnuHzMksNoSetDate_Click", "Stations with no setting date", "7", "0007  SEVEN")>
+    <InlineData("mnuLIstNRLandmarks_Click", "Non-recovered Landmark Stations", "5", "0005  FIVE")>
+    <InlineData("NRPidsToolStripMenuItem_Click", "Non-recovered PIDs", "5", "AA0005")>
+    Public Sub ListingNamesItsMarks(ByVal handler As String, ByVal caption As String, ByVal marks As String, ByVal line As String)
+        CheckedSite()
+        Run(New frmMain, handler, New ToolStripMenuItem, EventArgs.Empty)
+        Dim report As String = Viewer(caption).txtEdit.Text
+        Assert.Equal(marks, String.Concat("357".Where(Function(c) report.Contains("000" & c))))
+        Assert.Contains(line, report)
+    End Sub
+
+    <Fact>
+    Public Sub ReportAfterADestroyedOneIsNamed()
+        Dim rpt As String = ""
+        CheckIfAlreadyDestroyed({"AA0003|19900101|G", "AA0005|19900101|X", "AA0005|20010101|G", "AA0007|19900101|X"}, rpt)
+        Assert.Equal("AA0005 Previous destroyed report" & vbNewLine, rpt)
+    End Sub
+
+    <Fact>
+    Public Sub PlaceNameRowTakesProvinceAndPosition()
+        Dim st As String = "", err As String = "", lat As String = "", lon As String = ""
+        GetState(UCase("québec"), st, err)
+        RadToDMS(DegToRad(45.7804), lat, 4, 0, False, False)
+        RadToDMS(DegToRad(74.0036), lon, 4, 0, False, True)
+        Assert.Equal("PQ", st)
+        Assert.Equal("4546490740013", lat & lon)
+    End Sub
+
+    <Fact>
+    Public Sub ViewerSortsOnTheChosenColumn()
+        ViewFile("0003  AA0009" & vbCrLf & "0005  AA0001" & vbCrLf & "0007  AA0005", False, 0, "Sort Test", "N", False, False, False, "txt")
+        Dim v As frmEdit = Viewer("Sort Test")
+        Dim arrSort() As String = Split(v.txtEdit.Text, vbLf)
+        SortStringList(arrSort, 7)
+        v.txtEdit.Text = Join(arrSort, vbLf)
+        Assert.Equal({"0005  AA0001", "0007  AA0005", "0003  AA0009"}, v.txtEdit.Lines.Select(Function(l) Trim(l.Replace(vbCr, ""))).ToArray)
         v.Close()
     End Sub
 
