@@ -5,10 +5,14 @@ Imports Xunit
 
 ''' <summary>The jobs of the Edit and View menus and the text viewer, run through the program's own code.</summary>
 Public Class EditViewTests
+    Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
 
-    Public Sub New()
+    Public Sub New(ByVal srv As NgsServerFixture)
         UseProgramSupportFiles()
+        BaseUrl = srv.Url
+        gblTimeOut = 30
+        gblAppDataFolder = Dir & "\"
     End Sub
 
     ''' <summary>Three marks 0003, 0005 (not recovered) and 0007 along a meridian, with a setting code.</summary>
@@ -207,6 +211,11 @@ Public Class EditViewTests
     <Theory>
     <InlineData("mnuViewAccuracies_Click", "Accuracies", "357", "0003  AA0003  1.2     1.4")>
     <InlineData("mnuOrthoDynGrav_Click", "Orthometric, Dynamic, Geoid Heights and Gravity", "357", "17.123")>
+    <InlineData("mnulistNAD27Positions_Click", "NAD 27/83 Positions", "357", "380700.00000  0760000.00000")>
+    <InlineData("mnuNGSToolsListStatesAndCounties_Click", "States and Counties", "357", "0005 AA0005 FIVE")>
+    <InlineData("mnuListUIDsAndPIDs_Click", "PIDs and UIDs", "357", "0007 AA0007 00000000 SEVEN")>
+    <InlineData("mnuListMkAttrFromFile_Click", "Mark Attributes From File", "357", "99")>
+    <InlineData("mnuListDiskPosMeth_Click", "Disk type and pos method", "357", "FIVE                            3")>
     <InlineData("mnuChkEmailRec_Click", "Recovering Agency / Email Mismatch", "3", "someone@gmail.com")>
     <InlineData("mnuListBlankCondCodes_Click", "Blank Condition Codes", "5", "0005 AA0005 FIVE")>
     <InlineData("mnuListExistTxToFmt_Click", "Pids Needing Formatting", "5", "AA0005")>
@@ -221,6 +230,20 @@ Public Class EditViewTests
         Dim report As String = Viewer(caption).txtEdit.Text
         Assert.Equal(marks, String.Concat("357".Where(Function(c) report.Contains("000" & c))))
         Assert.Contains(line, report)
+    End Sub
+
+    <Fact>
+    Public Sub IdbListingsReadTheServersMarks()
+        Dim f As String = MakeDes(Path.Combine(Dir, "net.des"), "3|HV0047|ONE", "5|HV0048|TWO")
+        Dim st As Short, err As String = ""
+        ReadRecord(f, st, 3)
+        Desc.RcvrDate = "20200612"
+        WriteRecord(f, 3, False, err)
+        Dim m As New frmMain
+        Run(m, "mnuListMkAttrFromIDB_Click", m.mnuListMkAttrFromIDB, EventArgs.Empty)
+        Run(m, "mnuTimeInterval_Click", m.mnuTimeInterval, EventArgs.Empty)
+        Assert.Contains("0005  HV0048  MD  WICOMICO", Viewer("Mark Attributes From NGS IDB").txtEdit.Text)
+        Assert.Contains("0003  HV0047  ONE                             20100612       20200612 10.00", Viewer("Recovery Time Intervals").txtEdit.Text)
     End Sub
 
     <Fact>
