@@ -248,7 +248,7 @@ ErrHandler:
         End If
 
         intPLeft = intXMargin           'left start position for printing
-        If intPHeight = 0 Then intPHeight = CInt(e.Graphics.MeasureString(arrPrint(1), PF).Height)   'if headers aren't printed, height not ck to get val
+        If intPHeight = 0 Then intPHeight = CInt(e.Graphics.MeasureString(arrPrint(0), PF).Height)   'if headers aren't printed, height not ck to get val
 
         ' The loop runs from the start line to intMaxLines inclusive, so a page without headers
         ' holds intMaxLines + 1 lines.

@@ -275,6 +275,17 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub OneSelectedLinePrintsOnOnePage()
+        Dim m As New frmMain
+        m.arrPrint = {"0003  HV0047  ONE"}
+        m.PF = New System.Drawing.Font("Courier New", 12.0!)
+        SetField(m, "intMaxLines", 50S)
+        m.PrintDocument1.PrintController = New System.Drawing.Printing.PreviewPrintController
+        m.PrintDocument1.Print()
+        Assert.Equal(1S, CShort(m.GetType().GetField("intPgNum", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(m)))
+    End Sub
+
+    <Fact>
     Public Sub ViewerReopensWhereItWasLeft()
         gblMonitors = Screen.AllScreens.Length
         Dim f As New frmEdit With {.Name = "frmViewItTest"}
