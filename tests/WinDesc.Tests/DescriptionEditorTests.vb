@@ -83,6 +83,34 @@ Public Class DescriptionEditorTests
     End Sub
 
     <Fact>
+    Public Sub SaveRefusedByACheckLeavesTheRecordUnsaved()
+        ' A refused heading (empty designation, bad PID, setting code not allowed for the type)
+        ' reaches the save only through CheckHeading's message box; the refusal below it is the
+        ' same for the position check, whose blank latitude refuses without a message.
+        Dim d As frmDescription = OpenEditorOnMark1()
+        Pos.Hide()
+        d.cboDRCode.Text = "D"
+        d.txtDesignation.Text = "FIRST MARK RENAMED"
+        d.cboState.Text = "MD"
+        d.cboCounty.Text = "MONTGOMERY"
+        d.cboSurfCat.Text = "D"
+        d.cboSurfType.Text = "DD"
+        d.cboSurfMag.Text = "M"
+        d.cboStabOver.Text = "C"
+        d.cboSurfSet.Text = "7"
+        Pos.txtLatitude.Text = ""
+        Txt.txtViewFile.Text = "THE MARK IS SET IN A CONCRETE POST."
+        d.cmdSave_Click(d.cmdSave, EventArgs.Empty)
+
+        Dim st As Short
+        ReadRecord(DesFile, st, 1)
+        Assert.Equal("FIRST MARK", Trim(Desc.Designation))
+        Assert.True(Pos.Visible)
+        Assert.True(CBool(d.GetType().GetField("blnErrors", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(d)))
+        Assert.Equal("FIRST MARK RENAMED", d.txtDesignation.Text)
+    End Sub
+
+    <Fact>
     Public Sub CarryStartsANewMarkWithTheCurrentFields()
         Dim d As frmDescription = OpenEditorOnMark1()
         d.cboState.Text = "MD"
