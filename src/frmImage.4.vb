@@ -447,6 +447,11 @@ ErrorHandler:
         ' Val gives 0 for Cancel or non-numeric text.
         intThick = Val(InputBox("Enter number of pixels:", "Mirror Edges", "100"))
         Me.TopMost = True
+        MirrorEdges(intThick)
+    End Sub
+
+    ''' <summary>Widens the photo by intThick on every side with mirror images of its edges.</summary>
+    Friend Sub MirrorEdges(ByVal intThick As Integer)
         Try
             If intThick < m_PicHt Then
                 Dim Bitmap As Bitmap
@@ -457,22 +462,30 @@ ErrorHandler:
                 Graphic1.DrawImage(Picture2.Image, intThick, intThick)                                                      'Populate with original source
 
                 Dim RectangleFrame1 As Rectangle
+                ' Mono's GDI+ flips only when both source sizes are negative (one negative size
+                ' reads forward or nothing) and leaves a bitmap as it is on a plain flip
+                ' (RotateNoneFlipX/Y), so the bands come from copies flipped by a transposition
+                ' (Rotate90FlipX) and a quarter turn.
+                Dim FlipY As New Bitmap(Picture2.Image), FlipX As New Bitmap(Picture2.Image)
+                FlipY.RotateFlip(RotateFlipType.Rotate90FlipX) : FlipY.RotateFlip(RotateFlipType.Rotate270FlipNone)
+                FlipX.RotateFlip(RotateFlipType.Rotate90FlipX) : FlipX.RotateFlip(RotateFlipType.Rotate90FlipNone)
                 'Again follow this rule: reflect pixels within the image; copy pixels from image edges into the expansion.
                 RectangleFrame1 = New Rectangle(intThick, 1, m_PicWd, intThick)
-                ' A negative source height makes DrawImage read upward from row intThick, so the
-                ' top band is a mirror image of the photo's first intThick rows.
-                Graphic1.DrawImage(Picture2.Image, RectangleFrame1, 0, intThick, m_PicWd, -intThick, GraphicsUnit.Pixel) 'top 
+                ' The last intThick rows of the upside-down copy are the photo's first intThick
+                ' rows mirrored, so the top band is a mirror image of the photo's top.
+                Graphic1.DrawImage(FlipY, RectangleFrame1, 0, m_PicHt - intThick, m_PicWd, intThick, GraphicsUnit.Pixel) 'top 
 
                 RectangleFrame1 = New Rectangle(intThick, m_PicHt + intThick - 1, m_PicWd, intThick)
-                Graphic1.DrawImage(Picture2.Image, RectangleFrame1, 0, m_PicHt, m_PicWd, -intThick, GraphicsUnit.Pixel) 'bottom
+                Graphic1.DrawImage(FlipY, RectangleFrame1, 0, 0, m_PicWd, intThick, GraphicsUnit.Pixel) 'bottom
 
                 RectangleFrame1 = New Rectangle(0, intThick, intThick, m_PicHt)
-                ' A negative source width flips horizontally, so the left band mirrors the photo's
-                ' first intThick columns.
-                Graphic1.DrawImage(Picture2.Image, RectangleFrame1, intThick, 0, -intThick, m_PicHt, GraphicsUnit.Pixel) 'left
+                ' Likewise the left band mirrors the photo's first intThick columns.
+                Graphic1.DrawImage(FlipX, RectangleFrame1, m_PicWd - intThick, 0, intThick, m_PicHt, GraphicsUnit.Pixel) 'left
 
                 RectangleFrame1 = New Rectangle(m_PicWd + intThick - 1, intThick, intThick, m_PicHt)
-                Graphic1.DrawImage(Picture2.Image, RectangleFrame1, m_PicWd, 0, -intThick, m_PicHt, GraphicsUnit.Pixel) 'right
+                Graphic1.DrawImage(FlipX, RectangleFrame1, 0, 0, intThick, m_PicHt, GraphicsUnit.Pixel) 'right
+                FlipY.Dispose()
+                FlipX.Dispose()
 
                 'The corners above (top left, top right, bottom, left, bottom right) were stretched, but need to be flips
                 'Two corners will be "inverted" and flipped,two typically rotated

@@ -1238,7 +1238,7 @@ ERR_TRAP:
 
         Next
         'check for web connection
-        If IsWebConnected("https://www.google.com") = False Then
+        If IsWebConnected(BaseUrl) = False Then
             ErrMsg = "Unable to connect to NGS!"
             FileIO.FileSystem.CurrentDirectory = strOldDir
             Exit Sub
@@ -1308,7 +1308,7 @@ ERR_TRAP:
 
                 ' A matching name pre-checks column 0 and marks "*", offering the local copy for
                 ' deletion.
-                If UCase(arrFileList(intCount)) = strSName Then
+                If UCase(arrFileList(intCount)) = UCase(strSName) Then
                     strResp = "*"
                     ChkVar = True
                 Else
@@ -1316,9 +1316,12 @@ ERR_TRAP:
                     ChkVar = False
                 End If
 
-                frmDataGridView.DGV.Rows.Add(ChkVar, Image.FromFile(My.Application.Info.DirectoryPath & "\1photo.png"),
+                ' libgdiplus opens the file itself, past MONO_IOMAP, so the "\" path is made a full path.
+                ' The grid has seven columns: the framework drops an eighth value (strResp), Mono
+                ' refuses the row, so seven are passed.
+                frmDataGridView.DGV.Rows.Add(ChkVar, Image.FromFile(Path.GetFullPath(My.Application.Info.DirectoryPath & "\1photo.png")),
                                              arrFileList(intCount), False,
-                                             Image.FromFile(My.Application.Info.DirectoryPath & "\1photo.png"), strSName, strPDate, strResp)
+                                             Image.FromFile(Path.GetFullPath(My.Application.Info.DirectoryPath & "\1photo.png")), strSName, strPDate)
                 'add if present on server
                 If arrExistList(intCount) <> " " Then
                     Print(intX, Fmt3(arrFileList(intCount), 40) & "  " & Fmt3(strSName, 40))

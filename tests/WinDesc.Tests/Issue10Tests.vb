@@ -20,7 +20,8 @@ Public Class Issue10Tests
     End Sub
 
     ''' <summary>A JPEG of two colours (left half red, right half blue); with exifDate
-    ''' ("yyyy:MM:dd HH:mm:ss") an EXIF block with that DateTimeOriginal is put after SOI.</summary>
+    ''' ("yyyy:MM:dd HH:mm:ss") an EXIF block with that DateTimeOriginal and the GPS position
+    ''' N 38 48 37.08, W 76 52 14.52 is put after SOI.</summary>
     Private Function Jpeg(ByVal name As String, Optional ByVal w As Integer = 64, Optional ByVal h As Integer = 64,
                           Optional ByVal exifDate As String = "") As String
         Dim f As String = Path.Combine(Dir, name), ms As New MemoryStream
@@ -33,11 +34,17 @@ Public Class Issue10Tests
         End Using
         Dim jpg As New List(Of Byte)(ms.ToArray)
         If exifDate <> "" Then
-            ' TIFF (little-endian): IFD0 with the Exif IFD pointer (0x8769) at 8, the Exif IFD with
-            ' DateTimeOriginal (0x9003, ASCII 20) at 26, the date text at 44.
+            ' TIFF (little-endian): IFD0 with the Exif (0x8769) and GPS (0x8825) IFD pointers at 8,
+            ' the Exif IFD with DateTimeOriginal (0x9003, ASCII 20) at 38, the GPS IFD (latitude and
+            ' longitude with their N/W refs) at 56, the latitude and longitude rationals at 110 and
+            ' 134, the date text at 158.
             Dim t As New List(Of Byte)(System.Text.Encoding.ASCII.GetBytes("II*" & Chr(0)))
-            For Each v As Integer() In {({8, 4}), ({1, 2}), ({&H8769, 2}), ({4, 2}), ({1, 4}), ({26, 4}), ({0, 4}),
-                                        ({1, 2}), ({&H9003, 2}), ({2, 2}), ({20, 4}), ({44, 4}), ({0, 4})}
+            For Each v As Integer() In {({8, 4}), ({2, 2}), ({&H8769, 2}), ({4, 2}), ({1, 4}), ({38, 4}), ({&H8825, 2}), ({4, 2}), ({1, 4}), ({56, 4}), ({0, 4}),
+                                        ({1, 2}), ({&H9003, 2}), ({2, 2}), ({20, 4}), ({158, 4}), ({0, 4}),
+                                        ({4, 2}), ({1, 2}), ({2, 2}), ({2, 4}), ({78, 4}), ({2, 2}), ({5, 2}), ({3, 4}), ({110, 4}),
+                                        ({3, 2}), ({2, 2}), ({2, 4}), ({87, 4}), ({4, 2}), ({5, 2}), ({3, 4}), ({134, 4}), ({0, 4}),
+                                        ({38, 4}), ({1, 4}), ({48, 4}), ({1, 4}), ({3708, 4}), ({100, 4}),
+                                        ({76, 4}), ({1, 4}), ({52, 4}), ({1, 4}), ({1452, 4}), ({100, 4})}
                 t.AddRange(BitConverter.GetBytes(v(0)).Take(v(1)))
             Next
             t.AddRange(System.Text.Encoding.ASCII.GetBytes(exifDate & Chr(0)))
@@ -103,6 +110,120 @@ Public Class Issue10Tests
         Assert.Equal("", err)
         Assert.True(File.Exists(Path.Combine(Dir, "HW0101-BEACH_1957-1N-19990815.jpg")))
         Assert.Equal(640, Fm.frmImage.Picture2.Image.Width)
+        Fm.frmImage.Close()
+    End Sub
+    <Fact>
+    Public Sub AutoLabelWritesTheNameFieldsUnderThePhoto()
+        ' J44: Tools > AutoLabel Photos labels each photo with the fields ParsePhotoName reads.
+        Dim f As String = Jpeg("HV0047-TOWER_BASE-1N-20100612.jpg", 320, 240)
+        Dim a As String = "", b As String = "", c As String = "", d As String = ""
+        ParsePhotoName(f, a, b, c, d)
+        Assert.True(InsertLabel(f, b & ", " & a & ", " & c & ", " & d))
+        Using img As New Bitmap(f)
+            Assert.Equal(240, img.Height)
+            Assert.True(img.GetPixel(1, 235).G > 200)
+            Assert.True(img.GetPixel(1, 10).G < 50)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PhotoAttributesReadTheExifPositionAndDate()
+        ' J44: View > Photo > Attributes takes latitude, longitude and date taken from these lines.
+        Dim s As String = "", err As String = ""
+        GetExif(Jpeg("x.jpg", exifDate:="2021:05:06 10:20:30"), s, err)
+        Dim l() As String = Split(s, vbCrLf)
+        Assert.Equal("", err)
+        Assert.Equal({"384837.08000", "0765214.52000", "2021/05/06 10:20:30"}, {Mid(l(2), 31), Mid(l(4), 31), Mid(l(35), 31)})
+    End Sub
+
+    <Fact>
+    Public Sub ListOnHardDriveNamesEachMarksPhotos()
+        ' J45: View > Photo > List on Hard Drive lists the photo folder's .jpg files by mark.
+        MakeDes(Path.Combine(Dir, "l.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
+        Jpeg("AB1234-ALPHA-1N-20200101.jpg")
+        Jpeg("stray.jpg")
+        gblPhotoDir = ""
+        Dim err As String = ""
+        ListAllPhotos(True, err)
+        Assert.Equal("", err)
+        Dim v As Windows.Forms.Form = Windows.Forms.Application.OpenForms("frmViewIt")
+        Dim t As String = CType(v, frmEdit).txtEdit.Text
+        v.Close()
+        Assert.Contains("AB1234-ALPHA-1N-20200101.jpg", t)
+        Assert.Contains("AB1235 BRAVO", t)
+        Assert.Contains("  stray.jpg", t)
+    End Sub
+
+    <Fact>
+    Public Sub SelectAllChecksOnlyPhotosOnTheServer()
+        ' J45: in the grid of WebTools > List Photos on Server and Hard Drive, rows as
+        ' ListPhotosHDIDB adds them (local, server name), Select All ticks the server delete box.
+        Dim icon As String = Path.GetFullPath(WinDesc.My.MyProject.Application.Info.DirectoryPath & "\1photo.png")
+        Fm.frmDataGridView.DGV.Rows.Clear()
+        Fm.frmDataGridView.DGV.Rows.Add(False, Image.FromFile(icon), "HV0047-A-1-20100612.jpg", False, Image.FromFile(icon), "HV0047-A-1-20100612.jpg", "")
+        Fm.frmDataGridView.DGV.Rows.Add(False, Image.FromFile(icon), "HV0047-A-2-20100612.jpg", False, Image.FromFile(icon), "", "")
+        Run(Fm.frmDataGridView, "btnSelect_Click", Nothing, EventArgs.Empty)
+        Assert.Equal({True, False}, {Fm.frmDataGridView.DGV.Rows(0).Cells(3).Value, Fm.frmDataGridView.DGV.Rows(1).Cells(3).Value})
+        Fm.frmDataGridView.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeleteOnServerIsRefusedToOtherUsers()
+        ' J45 and frmImage File > Delete From Server / Move Photo: only the named photo loaders
+        ' may delete, and the stand-in's photo stays.
+        Dim resp As String = "", err As String = "", lst() As String = {""}
+        DelPhotoOnServer("HV0047", "HV0047-TOWER_BASE-2H-20100612.jpg", resp, err)
+        Assert.Equal("You don't have permission to delete a photo!", err)
+        GetIntPhotoListForAll({"HV0047"}, lst, 60, err, False, True)
+        Assert.Contains("HV0047-TOWER_BASE-2H-20100612.jpg", lst)
+    End Sub
+
+    <Fact>
+    Public Sub RenameGivesTheStandardSpellingAndRereadsTheName()
+        ' frmImage File > Rename: FixPicName spells the typed name, the file is renamed in its
+        ' folder and the photo fields are read again from the new name.
+        Dim f As String = Jpeg("AB1234-ALPHA-1-20200101.jpg"), b As Boolean, a As String = ""
+        Fm.frmImage.PicFName = f
+        Dim n As String = Path.GetDirectoryName(f) & "\" & FixPicName("ab1234-alpha two-3n-20210304.JPG")
+        Rename(f, n)
+        GetPhotodataFromFilename(n, Fm.frmImage.PicPid, Fm.frmImage.picDesig, Fm.frmImage.PicNumber, Fm.frmImage.PicDirection, Fm.frmImage.PicDate, a, a, a, a, a, a, a, b, a, a, a, a, a)
+        Assert.True(File.Exists(Path.Combine(Dir, "AB1234-ALPHA_TWO-3N-20210304.jpg")))
+        Assert.Equal({"AB1234", "ALPHA TWO", "3", "N", "20210304"}, {Fm.frmImage.PicPid, Fm.frmImage.picDesig, Fm.frmImage.PicNumber, Fm.frmImage.PicDirection, Fm.frmImage.PicDate})
+    End Sub
+
+    <Fact>
+    Public Sub PrintScalesThePhotoToThePage()
+        ' frmImage File > Print: the page shows the photo scaled to the page width.
+        Jpeg("AB1234-ALPHA-1-20200101.jpg", 200, 100)
+        Fm.frmImage.PicFName = Path.Combine(Dir, "AB1234-ALPHA-1-20200101.jpg")
+        Fm.frmImage.LoadPic()
+        Dim pc As New Printing.PreviewPrintController
+        Fm.frmImage.prntDoc.PrintController = pc
+        Fm.frmImage.prntDoc.Print()
+        Using pg As New Bitmap(pc.GetPreviewPageInfo()(0).Image)
+            Assert.True(pg.GetPixel(pg.Width \ 4, pg.Width \ 8).R > 200)
+            Assert.True(pg.GetPixel(pg.Width * 3 \ 4, pg.Width \ 8).B > 200)
+            Assert.True(pg.GetPixel(pg.Width \ 2, pg.Width * 3 \ 4).G > 200)
+        End Using
+        Fm.frmImage.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MirrorFramesThePhotoWithItsMirroredEdges()
+        ' frmImage Edit > Mirror, 40 pixels on a 64-pixel photo (red left, blue right half): each
+        ' band is its edge flipped, so the outer 8 columns of the left band are blue, of the right red.
+        Jpeg("AB1234-ALPHA-1-20200101.jpg", 64, 64)
+        Fm.frmImage.PicFName = Path.Combine(Dir, "AB1234-ALPHA-1-20200101.jpg")
+        Fm.frmImage.LoadPic()
+        Fm.frmImage.MirrorEdges(40)
+        Dim b As Bitmap = CType(Fm.frmImage.Picture2.Image, Bitmap)
+        Assert.Equal(New Size(144, 144), b.Size)
+        ' x, y, 1 = red / 0 = blue: left band, right band, top, bottom, top left corner.
+        For Each p As Integer() In {({3, 70, 0}), ({30, 70, 1}), ({110, 70, 0}), ({140, 70, 1}), ({50, 5, 1}),
+                                    ({100, 5, 0}), ({50, 140, 1}), ({100, 140, 0}), ({3, 3, 0})}
+            Dim c As Color = b.GetPixel(p(0), p(1))
+            Assert.True(If(p(2) = 1, c.R > 200 And c.B < 60, c.B > 200 And c.R < 60), p(0) & "," & p(1) & ": " & c.ToString)
+        Next
         Fm.frmImage.Close()
     End Sub
 End Class
