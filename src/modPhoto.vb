@@ -1388,7 +1388,8 @@ ERR_TRAP:
                 For Each objDRG In frmDataGridView.DGV.Rows
                     If objDRG.Cells(0).Value = True Then
                         ' all of these are delete check marks but not actual photos on the server
-                        FileIO.FileSystem.DeleteFile(objDRG.Cells(2).Value,
+                        ' (My.Computer's FileSystem: Mono's own deletes the file outright, past the bin)
+                        My.Computer.FileSystem.DeleteFile(objDRG.Cells(2).Value,
                                                                         FileIO.UIOption.OnlyErrorDialogs,
                                                                         FileIO.RecycleOption.SendToRecycleBin)
                         DelCount += 1

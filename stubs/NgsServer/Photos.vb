@@ -6,7 +6,8 @@ Imports System.IO
 
 ''' <summary>The photo services of the NGS image server (hosts.md 2.D): cgi-bin/get_image.prl
 ''' (PROCESSING=list: the HTML list of a PID's photos; PROCESSING=get_image: one photo as JPEG)
-''' and ImageTools/DeleteImage and ImageTools/RenameImage (maintenance, replying "Success").
+''' and ImageTools/DeleteImage and ImageTools/RenameImage (maintenance, replying "Sucess" to a delete,
+''' the spelling ListPhotosHDIDB counts, and "Success" to a rename).
 ''' The photos are the rows of photos.txt; each photo's JPEG is drawn here (640 x 480, grey, with
 ''' its file name), and delete/rename change the list for the rest of the server's run.</summary>
 Public Module Photos
@@ -56,7 +57,7 @@ Public Module Photos
         SyncLock Store.Photos
             Store.Photos.Remove(ph)
         End SyncLock
-        Return Reply.Text("Success" & vbLf, "text/plain")
+        Return Reply.Text("Sucess" & vbLf, "text/plain")
     End Function
 
     ''' <summary>p = PID, o = old file name, n = new file name.</summary>
