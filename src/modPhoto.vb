@@ -1306,8 +1306,7 @@ ERR_TRAP:
                 End If
 
 
-                ' A matching name pre-checks column 0 and marks "*", offering the local copy for
-                ' deletion.
+                ' A matching name pre-checks column 0, offering the local copy for deletion.
                 If UCase(arrFileList(intCount)) = UCase(strSName) Then
                     strResp = "*"
                     ChkVar = True

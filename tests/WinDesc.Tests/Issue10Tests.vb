@@ -146,7 +146,7 @@ Public Class Issue10Tests
         Dim err As String = ""
         ListAllPhotos(True, err)
         Assert.Equal("", err)
-        Dim v As Windows.Forms.Form = Windows.Forms.Application.OpenForms("frmViewIt")
+        Dim v As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Last(Function(x) x.Name = "frmViewIt")
         Dim t As String = CType(v, frmEdit).txtEdit.Text
         v.Close()
         Assert.Contains("AB1234-ALPHA-1N-20200101.jpg", t)
