@@ -1238,7 +1238,7 @@ ERR_TRAP:
 
         Next
         'check for web connection
-        If IsWebConnected("https://www.google.com") = False Then
+        If IsWebConnected(BaseUrl) = False Then
             ErrMsg = "Unable to connect to NGS!"
             FileIO.FileSystem.CurrentDirectory = strOldDir
             Exit Sub
@@ -1306,9 +1306,8 @@ ERR_TRAP:
                 End If
 
 
-                ' A matching name pre-checks column 0 and marks "*", offering the local copy for
-                ' deletion.
-                If UCase(arrFileList(intCount)) = strSName Then
+                ' A matching name pre-checks column 0, offering the local copy for deletion.
+                If UCase(arrFileList(intCount)) = UCase(strSName) Then
                     strResp = "*"
                     ChkVar = True
                 Else
@@ -1316,9 +1315,12 @@ ERR_TRAP:
                     ChkVar = False
                 End If
 
-                frmDataGridView.DGV.Rows.Add(ChkVar, Image.FromFile(My.Application.Info.DirectoryPath & "\1photo.png"),
+                ' libgdiplus opens the file itself, past MONO_IOMAP, so the "\" path is made a full path.
+                ' The grid has seven columns: the framework drops an eighth value (strResp), Mono
+                ' refuses the row, so seven are passed.
+                frmDataGridView.DGV.Rows.Add(ChkVar, Image.FromFile(Path.GetFullPath(My.Application.Info.DirectoryPath & "\1photo.png")),
                                              arrFileList(intCount), False,
-                                             Image.FromFile(My.Application.Info.DirectoryPath & "\1photo.png"), strSName, strPDate, strResp)
+                                             Image.FromFile(Path.GetFullPath(My.Application.Info.DirectoryPath & "\1photo.png")), strSName, strPDate)
                 'add if present on server
                 If arrExistList(intCount) <> " " Then
                     Print(intX, Fmt3(arrFileList(intCount), 40) & "  " & Fmt3(strSName, 40))
@@ -1385,7 +1387,8 @@ ERR_TRAP:
                 For Each objDRG In frmDataGridView.DGV.Rows
                     If objDRG.Cells(0).Value = True Then
                         ' all of these are delete check marks but not actual photos on the server
-                        FileIO.FileSystem.DeleteFile(objDRG.Cells(2).Value,
+                        ' (My.Computer's FileSystem: Mono's own deletes the file outright, past the bin)
+                        My.Computer.FileSystem.DeleteFile(objDRG.Cells(2).Value,
                                                                         FileIO.UIOption.OnlyErrorDialogs,
                                                                         FileIO.RecycleOption.SendToRecycleBin)
                         DelCount += 1
