@@ -29,6 +29,8 @@ Namespace My
         ' Mono leaves the owner of a modal dialog disabled when the dialog ends with Hide(), as
         ' the program's dialogs do: once no modal form is showing, the forms are enabled again;
         ' while one still shows (a dialog opened from a modal dialog, e.g. About), the last one is.
+        ' Mono also centres a dialog taller than its owner above the screen's top edge (Windows
+        ' keeps it on the screen), hiding the top of frmListings' pick lists: it is moved down.
         Private Sub EnableAfterModal(ByVal sender As Object, ByVal e As Global.System.EventArgs)
             Dim forms As Global.System.Windows.Forms.FormCollection = Global.System.Windows.Forms.Application.OpenForms
             Dim top As Global.System.Windows.Forms.Form = Nothing
@@ -37,6 +39,7 @@ Namespace My
             Next
             If top IsNot Nothing Then
                 If Not top.Enabled Then top.Enabled = True
+                If top.Top < 0 Then top.Top = 0
                 Exit Sub
             End If
             For Each f As Global.System.Windows.Forms.Form In forms
