@@ -73,6 +73,14 @@ Public Class ImportTests
     End Sub
 
     <Fact>
+    Public Sub J02_OpenedDscIsWrittenWithBlanksNotNulls()
+        Dim f As String = Path.Combine(Dir, "blank.des"), err As String = ""
+        ImportDFile(Dsc("in.dsc", "0003|AB1234|ONE|385212.34567|0770123.45678|TEXT."), f, True, err)
+        Assert.Equal("", err)
+        Assert.DoesNotContain(CByte(0), File.ReadAllBytes(f))
+    End Sub
+
+    <Fact>
     Public Sub J02_CorruptedDesIsReportedAndRepaired()
         Dim f As String = Des("1|AA0001|ONE", "2|AA0002|TWO")
         Dim err As String = "", n As Integer, names As String = ""
