@@ -70,7 +70,7 @@ Partial Friend Class frmMain
                 Print(posfileb, ("*" & cPreiousHorzOrder & "*GEODDESC"))
                 Print(posfilen, ("*" & cPreiousHorzOrder & "*HZTLOBS "))
                 Print(posfileb, (Trim(Mid(Desc.DescriptiveText, 53, 6)))) 'ssnum
-                PrintLine(posfilen, (Trim(Mid(Desc.DescriptiveText, 53, 6)))) 'ssnum
+                Print(posfilen, (Trim(Mid(Desc.DescriptiveText, 53, 6)))) 'ssnum
                 Print(posfileb, TAB(25), (Trim(Mid(Desc.DescriptiveText, 59, 80)))) 'designation
                 Print(posfilen, TAB(25), (Trim(Mid(Desc.DescriptiveText, 59, 80)))) 'designation
                 PrintLine(posfileb, TAB(73), Date.Today.ToString("yyyyMMdd"))     'date
@@ -82,7 +82,7 @@ Partial Friend Class frmMain
                 Print(posfileb, (Mid(Desc.DescriptiveText, 35, 1))) 'datum
                 Print(posfilen, (Mid(Desc.DescriptiveText, 35, 1))) 'datum
                 Print(posfileb, (Mid(Desc.DescriptiveText, 38, 7))) 'epoch
-                PrintLine(posfilen, (Mid(Desc.DescriptiveText, 38, 7))) 'epoch
+                Print(posfilen, (Mid(Desc.DescriptiveText, 38, 7))) 'epoch
                 PrintLine(posfileb, TAB(19), (Trim(Mid(Desc.DescriptiveText, 46, 4)))) 'ellipsoid
                 PrintLine(posfilen, TAB(19), (Trim(Mid(Desc.DescriptiveText, 46, 4)))) 'ellipsoid
                 ls = ls + 10
