@@ -7,11 +7,14 @@ Imports System.Text
 ''' or a box (1=MINMAX&amp;2=LAT&amp;3=LON&amp;4=LAT&amp;5=LON&amp;6=TYPE), one fixed-column line a mark
 ''' (the DSDATA list layout: "|....|", PID at 7-12, latitude at 42-54, designation at 78-127).
 ''' TYPE is a control type and stability: X-0 any, H-.. horizontal control (adjusted position),
-''' V-.. vertical control (adjusted height), COR a CORS; -0 any stability, -A..-D that stability.</summary>
+''' V-.. vertical control (adjusted height), COR a CORS; -0 any stability, -A..-D that stability.
+''' retrieveMarkData/marks_by_county?state=ST&amp;county=FIPS: that county's marks as table rows
+''' (PID, designation, latitude, longitude, marker, setting, stamping, condition).</summary>
 Public Module MarkLists
 
     Public Sub Register()
         Routes.Add("/cgi-bin/get_mark_list.prl", AddressOf MarkList)
+        Routes.Add("/retrieveMarkData/marks_by_county", AddressOf CountyRows)
     End Sub
 
     Private Function MarkList(ByVal r As Request) As Reply
@@ -50,6 +53,17 @@ Public Module MarkLists
         Next
         If n = 0 Then sb.Append(" No Stations Found." & vbLf)
         Return Reply.Text(sb.ToString, "text/plain")
+    End Function
+
+    Private Function CountyRows(ByVal r As Request) As Reply
+        Dim st As String = r.Value("state").Trim.ToUpperInvariant, fips As String = r.Value("county").Trim
+        Dim sb As New StringBuilder
+        For Each m As Mark In Store.Marks.Where(Function(x) x("STATE") = st And x.Fips = fips)
+            sb.Append("<TR><TD>" & String.Join("<TD>", {m.Pid, m("DESIGNATION"), m("NAD_83_LAT"), m("NAD_83_LON"),
+                      m("MARKER_TYPE"), m("SETTING_CODE"), m("STAMPING"), m.Field("CONDITION")}) & vbLf)
+        Next
+        If sb.Length = 0 Then sb.Append("No Stations Found." & vbLf)
+        Return Reply.Text("<TABLE>" & vbLf & sb.ToString & "</TABLE>" & vbLf)
     End Function
 
     Private Function TypeFits(ByVal m As Mark, ByVal typ As String) As Boolean
