@@ -126,7 +126,8 @@ ErrHand:
 
         strFileName = strAppServer & "Google\GoogleEarth\myplaces.kml"
 
-        ' myplaces.kml is looked for in the application-data folder, then LocalLow, then Roaming.
+        ' myplaces.kml is looked for in the application-data folder, then LocalLow, then Roaming,
+        ' then the user's application-data folder (as on Linux).
         ' If none exists, the command ends without a message.
         If Not File.Exists(strFileName) Then
             strFileName = "C:\Users\" & GetUserName() & "\AppData\LocalLow\Google\GoogleEarth\myplaces.kml"
@@ -134,6 +135,7 @@ ErrHand:
         If Not File.Exists(strFileName) Then
             strFileName = "C:\Users\" & GetUserName() & "\AppData\Roaming\Google\GoogleEarth\myplaces.kml"
         End If
+        If Not File.Exists(strFileName) Then strFileName = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Google", "GoogleEarth", "myplaces.kml")
         If Not File.Exists(strFileName) Then
             Exit Sub
         End If
@@ -193,13 +195,13 @@ ErrHand:
 
         If strTemp <> "" Then GoTo ErrHand
 
-        ' strJsonMark, strVData and strDescPages are indexed like strPID1, so all three fetches
-        ' must keep its order and length.
+        ' strJsonMark and strVData are indexed like strPID1, so both fetches must keep its order
+        ' and length; strDescPages holds one record per recovery, and each mark takes its own.
         For int1 = LBound(strPID1) To UBound(strPID1)
 
             Call ClearDescVariable()
 
-            LoadDescFromIDB(strJsonMark(int1), strVData(int1), strDescPages(int1), True, True, True, True, strTemp)
+            LoadDescFromIDB(strJsonMark(int1), strVData(int1), Join(Filter(strDescPages, strPID1(int1) & "|"), vbCrLf), True, True, True, True, strTemp)
 
             Desc.DRCode = "R"
             Desc.RecCode = "M"
