@@ -147,6 +147,7 @@ Friend Class frmSpellIt
         End Select
 
         If Len(sWordToFix) = 0 Then Exit Sub
+        lStart = lStart + Len(sWordToFix) - Len(LTrim(sWordToFix))
         sWordToFix = LTrim(sWordToFix)
 
         For lCtr = 0 To UBound(sAlready)

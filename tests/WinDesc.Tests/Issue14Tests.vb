@@ -45,6 +45,18 @@ Public Class Issue14Tests
         Assert.Contains("NORHT               NORTH", File.ReadAllLines(Dir & "/Abbreviations.txt"))
     End Sub
     <Fact>
+    Public Sub SpellCheckChangesOnlyTheWordAfterAPeriodAndSpace()
+        ' The word after ". " was taken with its leading space, so Change ate the space and left a letter.
+        Dim f As frmSpellIt = SpellForm("NORTH OF THE STATION. RECIEVED WITH THE DISK.")
+        f.cmdStart.PerformClick()
+        Assert.Equal("RECIEVED", f.lblFind.Text)
+        f.lstCorrect.SelectedItem = "RECEIVED"
+        f.cmdChange.PerformClick()
+        Assert.Equal("NORTH OF THE STATION. RECEIVED WITH THE DISK.", CStr(f.Tag))
+        f.blnMultiDesc = False
+        f.Close()
+    End Sub
+    <Fact>
     Public Sub SpellCheckSkipsUserWordsAndIgnoredWordsAndSavesAddedOnes()
         Dim f As frmSpellIt = SpellForm("SET IN A MONEL ROD NEAR THE TRANSFORMR AND THE WELLHED.")
         f.cmdStart.PerformClick()
