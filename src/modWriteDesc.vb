@@ -248,7 +248,7 @@ Public Module modWriteDesc
 
     ''' <summary>The record with each member blank-padded to its width. Mono's FilePut writes an empty
     ''' member as NUL bytes where the framework writes blanks; WriteRecord writes blanks.</summary>
-    Private Function Padded(ByVal d As DescRecord) As DescRecord
+    Friend Function Padded(ByVal d As DescRecord) As DescRecord
         Dim o As ValueType = d
         For Each f As Reflection.FieldInfo In GetType(DescRecord).GetFields()
             Dim n As Integer = CType(f.GetCustomAttributes(GetType(VBFixedStringAttribute), False)(0), VBFixedStringAttribute).Length

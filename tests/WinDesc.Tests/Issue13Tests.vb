@@ -246,6 +246,7 @@ Public Class Issue13Tests
         Assert.Equal({"DO", "D", "MD", "MONTGOMERY"}, {Trim(Mark(1).SurfMkr), Mark(1).SurfCat, Mark(1).State, Trim(Mark(1).County)})
         Assert.Equal({"AB1009", "D"}, {Mark(2).Pid, Mark(2).SurfCat})
         Assert.StartsWith(mt & vbCrLf & "1 Points created" & vbCrLf & "1 Points updated", rpt)
+        Assert.DoesNotContain(vbNullChar, File.ReadAllText(DesFile))
     End Sub
 
     <Fact>
