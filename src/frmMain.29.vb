@@ -118,9 +118,9 @@ Fmt3(Desc.Stamping, 30) _
             Neighbors = Split(Txt, vbCrLf)
             For i = LBound(Neighbors) To UBound(Neighbors)
                 Pt = Split(Neighbors(i), "|")
-                ' Only rows with exactly 18 fields are reformatted. Other lines pass through
-                ' unchanged, and blank ones are dropped later.
-                If UBound(Pt) = 17 Then
+                ' Only neighbor rows (17 fields, led by a "|") are reformatted. Other lines pass
+                ' through unchanged, and blank ones are dropped later.
+                If UBound(Pt) = 16 Then
                     ' Field 15 starts with a hemisphere letter. Dropping it and adding "-" for "S"
                     ' gives a signed latitude for DMSToRad.
                     Nlat = Mid(Pt(15), 2)
