@@ -125,6 +125,16 @@ Public Class DescriptionEditorTests
     End Sub
 
     <Fact>
+    Public Sub MarkChosenFromTheListIsLoadedWhenTheListCloses()
+        Dim d As frmDescription = OpenEditorOnMark1()
+        d.cboSSN.SelectedIndex = 1
+        d.cboSSN.Focus()
+        Run(d, "cboDropDownClosed", d.cboSSN, EventArgs.Empty)
+        Assert.Equal("SECOND MARK", d.txtDesignation.Text)
+        Assert.False(d.cboSSN.Focused)
+    End Sub
+
+    <Fact>
     Public Sub DeletedMarkLeavesTheListAndTheFile()
         Dim d As frmDescription = OpenEditorOnMark1()
         Dim before As Long = FileLen(DesFile), status As String = ""
