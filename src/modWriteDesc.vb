@@ -201,8 +201,8 @@ Public Module modWriteDesc
 
     Public Const enmNGS As Integer = 3
 
-    ''' <summary>Filters a typed key: 1 digits; 2 and 9 digits and "."; 3 upper-case letters and
-    ''' digits; 4 upper-case letters and blanks; 6 Y or N; 7 compass letters; 8 digits, ".", "-"
+    ''' <summary>Filters a typed key: 1 digits; 2 and 9 digits and "."; 3 upper-case letters,
+    ''' digits and blanks; 4 upper-case letters and blanks; 6 Y or N; 7 compass letters; 8 digits, ".", "-"
     ''' and blanks. Enter moves to the next field.</summary>
     Public Sub CheckKeyPress(ByVal e As KeyPressEventArgs, ByVal intMode As Integer)
         Dim c As Char = e.KeyChar
@@ -216,7 +216,7 @@ Public Module modWriteDesc
             Select Case intMode
                 Case 1 : ok = Char.IsDigit(c)
                 Case 2, 9 : ok = Char.IsDigit(c) Or c = "."c
-                Case 3 : ok = (c >= "A"c And c <= "Z"c) Or Char.IsDigit(c)
+                Case 3 : ok = (c >= "A"c And c <= "Z"c) Or Char.IsDigit(c) Or c = " "c
                 Case 4 : ok = (c >= "A"c And c <= "Z"c) Or c = " "c
                 Case 6 : ok = c = "Y"c Or c = "N"c
                 Case 7 : ok = "NSEW".Contains(c)

@@ -172,6 +172,16 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub TownNameTakesABlankAndUpperCase()
+        Dim e As New KeyPressEventArgs(" "c)
+        Run(New frmTwnsEdit, "frmTwnsEdit_KeyPress", Nothing, e)
+        Assert.False(e.Handled)
+        e = New KeyPressEventArgs("p"c)
+        Run(New frmTwnsEdit, "frmTwnsEdit_KeyPress", Nothing, e)
+        Assert.Equal("P"c, e.KeyChar)
+    End Sub
+
+    <Fact>
     Public Sub RecordIndexListsEveryMark()
         Site()
         Dim m As New frmMain
