@@ -102,7 +102,7 @@ Partial Friend Class frmDescription
         'disable error checking
         On Error Resume Next
         ' Closing a list moves focus to the next control, just as pressing Tab would.
-        ' (A key sent while the list closes never reaches the form on Mono: focus is moved as Tab moves it.)
+        ' (Mono sends keys to the window the window manager names active, so without one they are lost.)
         Me.SelectNextControl(sender, True, True, True, True)
     End Sub
     Private Sub cbo_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtQuad.DoubleClick, txtDateRec.DoubleClick, txtRecCOP.DoubleClick, txtSetCOP.DoubleClick, txtDateSet.DoubleClick, txtUdgSetDate.DoubleClick, txtPid.DoubleClick
