@@ -63,11 +63,6 @@ Friend Class frmListings
 		LoadFormLocationSize(Me)
 	End Sub
 	
-	Private Sub frmListings_Shown(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Shown
-		' Mono centres the list on its owner after Load and lets a tall one start above the screen.
-		If Me.Top < 0 Then Me.Top = 0
-	End Sub
-	
 	
 	Public Sub SizeForm()
 		Dim Cnt As Integer
