@@ -330,7 +330,7 @@ ERR1:
                                         End Select
                                     End If
                             End Select
-                            FilePut(FileNum, Padded(Desc), NewRec) ' blanks, not NUL bytes, in a new point's empty fields (Mono)
+                            FilePut(FileNum, Desc, NewRec)
                         End If
                     End If
                     PB.Value = Ctr + 1

@@ -98,7 +98,7 @@ Public Module modFileIO
         If s > 0 Then
             If Not Map.TryGetValue(s, i) Then i = Math.Max(CInt(LOF(fn) \ Len(Desc)), 1) + 1 : Map(s) = i
         End If
-        FilePut(fn, Padded(d), i)
+        FilePut(fn, d, i)
     End Sub
 
     ''' <summary>Parses D-file text: Hdr gets the project header (SSN 0000), Marks one record per "@".</summary>

@@ -246,9 +246,23 @@ Public Module modWriteDesc
         Return CType(o, DescRecord)
     End Function
 
-    ''' <summary>The record with each member blank-padded to its width. Mono's FilePut writes an empty
-    ''' member as NUL bytes where the framework writes blanks; WriteRecord and PutDesc write blanks.</summary>
-    Friend Function Padded(ByVal d As DescRecord) As DescRecord
+    ''' <summary>FilePut of a description record writes it blank-padded: Mono's FilePut writes an empty
+    ''' member as NUL bytes where the framework writes blanks (Trim then leaves the NULs). Every other
+    ''' FilePut is the Visual Basic runtime's.</summary>
+    Public Sub FilePut(ByVal FileNumber As Integer, ByVal Value As DescRecord, Optional ByVal RecordNumber As Long = -1)
+        Global.Microsoft.VisualBasic.FileSystem.FilePut(FileNumber, Padded(Value), RecordNumber)
+    End Sub
+
+    Public Sub FilePut(ByVal FileNumber As Integer, ByVal Value As String, Optional ByVal RecordNumber As Long = -1, Optional ByVal StringIsFixedLength As Boolean = False)
+        Global.Microsoft.VisualBasic.FileSystem.FilePut(FileNumber, Value, RecordNumber, StringIsFixedLength)
+    End Sub
+
+    Public Sub FilePut(ByVal FileNumber As Integer, ByVal Value As Array, Optional ByVal RecordNumber As Long = -1)
+        Global.Microsoft.VisualBasic.FileSystem.FilePut(FileNumber, Value, RecordNumber)
+    End Sub
+
+    ''' <summary>The record with each member blank-padded to its width.</summary>
+    Private Function Padded(ByVal d As DescRecord) As DescRecord
         Dim o As ValueType = d
         For Each f As Reflection.FieldInfo In GetType(DescRecord).GetFields()
             Dim n As Integer = CType(f.GetCustomAttributes(GetType(VBFixedStringAttribute), False)(0), VBFixedStringAttribute).Length
@@ -329,7 +343,7 @@ Public Module modWriteDesc
             Dim i As Integer = FindSSN(fn, nSSN)
             NewRec = (i = 0)
             If i = 0 Then i = RecCount(fn) + 1
-            FilePut(fn, Padded(Desc), i)
+            FilePut(fn, Desc, i)
             RecordNumber(nSSN) = i
         Catch ex As Exception
             ErrMsg = ex.Message
@@ -346,7 +360,7 @@ Public Module modWriteDesc
             fn = OpenDes(FileName)
             Dim i As Integer = FindSSN(fn, nSSN)
             If i > 1 Then
-                FilePut(fn, Padded(BlankRecord()), i)
+                FilePut(fn, BlankRecord(), i)
                 RecordNumber(nSSN) = 0
             Else
                 ErrMsg = "SSN " & nSSN.ToString("0000") & " not found."
