@@ -1473,7 +1473,8 @@ ErrEnd:
         Dim MM, BSP As Int16
 
         For MM = LBound(arrFile) To UBound(arrFile)
-            BSP = InStrRev(arrFile(MM), "\")
+            ' Mono's Directory.GetFiles joins folder and name with "/" (e.g. "photos\/a.jpg").
+            BSP = InStrRev(Replace(arrFile(MM), "/", "\"), "\")
             If BSP > 0 Then
                 arrFile(MM) = Microsoft.VisualBasic.Mid(arrFile(MM), BSP + 1)
             End If

@@ -155,6 +155,18 @@ Public Class Issue10Tests
     End Sub
 
     <Fact>
+    Public Sub DeletePhotosAlreadyLoadedDeletesOnlyTheServersPhotos()
+        ' J45: WebTools > Delete Photos Already Loaded deletes the local photos the server lists.
+        Jpeg("HW0101-BEACH_1957-1N-19990815.jpg")
+        Jpeg("HW0101-BEACH_1957-3E-19990815.jpg")
+        Dim err As String = ""
+        DelPhotosAlreadyLoaded(Path.Combine(Dir, "d.rpt"), Dir & "\", err)
+        Assert.Equal("", err)
+        Assert.False(File.Exists(Path.Combine(Dir, "HW0101-BEACH_1957-1N-19990815.jpg")))
+        Assert.True(File.Exists(Path.Combine(Dir, "HW0101-BEACH_1957-3E-19990815.jpg")))
+    End Sub
+
+    <Fact>
     Public Sub SelectAllChecksOnlyPhotosOnTheServer()
         ' J45: in the grid of WebTools > List Photos on Server and Hard Drive, rows as
         ' ListPhotosHDIDB adds them (local, server name), Select All ticks the server delete box.
