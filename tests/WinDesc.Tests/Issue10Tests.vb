@@ -127,6 +127,18 @@ Public Class Issue10Tests
     End Sub
 
     <Fact>
+    Public Sub CheckPhotosForLoadingPassesOnlyALabeledPhoto()
+        ' J44: NGS Tools > Check Photos for Loading checks each photo GetFileList finds in the folder.
+        InsertLabel(Jpeg("HV0047-TOWER_BASE-1-20100612.jpg", 320, 240), "TOWER BASE, HV0047, 1, 20100612")
+        Jpeg("HV0047-TOWER_BASE-2-20100612.jpg", 320, 240)
+        Dim lst(0) As String, n As Integer, err As String = "", r1 As String = "", r2 As String = ""
+        GetFileList(Dir, "jpg", lst, n, False, err)
+        isPhotoReadyToLoad(lst(0), r1)
+        isPhotoReadyToLoad(lst(1), r2)
+        Assert.Equal({"", "Label ht <> 20 or 40 pixels or photo not labeled!"}, {r1, r2})
+    End Sub
+
+    <Fact>
     Public Sub PhotoAttributesReadTheExifPositionAndDate()
         ' J44: View > Photo > Attributes takes latitude, longitude and date taken from these lines.
         Dim s As String = "", err As String = ""
