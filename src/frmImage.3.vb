@@ -306,6 +306,11 @@ Partial Friend Class frmImage
         Dim AO As Rectangle
         AO = New Rectangle(0, 0, m_PicWd, m_PicHt)
         Dim imageAttributes As ImageAttributes
+        ' Mono's GDI+ wraps a colour taken below 0 (5 - 13 gives 249) where the framework's stops at
+        ' 0, so darkening lightens the photo's negative (drawn with Negative before and after).
+        Dim Negative As New ImageAttributes()
+        Negative.SetColorMatrix(New ColorMatrix({New Single() {-1, 0, 0, 0, 0}, New Single() {0, -1, 0, 0, 0}, New Single() {0, 0, -1, 0, 0}, New Single() {0, 0, 0, 1, 0}, New Single() {1, 1, 1, 0, 1}}))
+        If Brightness < 0 Then g.DrawImage(Picture2.Image, AO, 0, 0, m_PicWd, m_PicHt, GraphicsUnit.Pixel, Negative)
 
         Dim colormatrixelements As Single()()
         ' The last row adds Brightness to R, G and B as a fraction of full scale, so 0.05 is about
@@ -314,7 +319,7 @@ Partial Friend Class frmImage
                                               New Single() {0, 1, 0, 0, 0},
                                               New Single() {0, 0, 1, 0, 0},
                                               New Single() {0, 0, 0, 1, 0},
-                                              New Single() {Brightness, Brightness, Brightness, 0, 1}}
+                                              New Single() {Math.Abs(Brightness), Math.Abs(Brightness), Math.Abs(Brightness), 0, 1}}
         Dim cMatrix As New ColorMatrix(colormatrixelements)
 
         'create the image attributes object
@@ -325,6 +330,7 @@ Partial Friend Class frmImage
 
         'Draw the new bitmap
         g.DrawImage(Picture2.Image, AO, 0, 0, m_PicWd, m_PicHt, GraphicsUnit.Pixel, imageAttributes)
+        If Brightness < 0 Then g.DrawImage(Picture2.Image, AO, 0, 0, m_PicWd, m_PicHt, GraphicsUnit.Pixel, Negative)
         Picture2.Refresh()
 
         g.Dispose()

@@ -233,6 +233,18 @@ Public Class Issue10Tests
     End Sub
 
     <Fact>
+    Public Sub DarkerPhotoStopsAtBlack()
+        ' frmImage Edit > Brightness > Decrease: red (255, 0, 0) loses 13 levels of red, green stays 0.
+        Jpeg("AB1234-ALPHA-1-20200101.jpg")
+        Fm.frmImage.PicFName = Path.Combine(Dir, "AB1234-ALPHA-1-20200101.jpg")
+        Fm.frmImage.LoadPic()
+        Fm.frmImage.mnuBrightDown_Click(Nothing, EventArgs.Empty)
+        Dim c As Color = CType(Fm.frmImage.Picture2.Image, Bitmap).GetPixel(5, 30)
+        Assert.True(c.R > 230 And c.R < 250 And c.G < 5, c.ToString)
+        Fm.frmImage.Close()
+    End Sub
+
+    <Fact>
     Public Sub MirrorFramesThePhotoWithItsMirroredEdges()
         ' frmImage Edit > Mirror, 40 pixels on a 64-pixel photo (red left, blue right half): each
         ' band is its edge flipped, so the outer 8 columns of the left band are blue, of the right red.
