@@ -353,7 +353,9 @@ Partial Friend Class frmImage
         FullRec = New Rectangle(0, 0, Picture2.Width, Picture2.Height)
 
         'draw original image (not elegant to draw twice...)
-        g.DrawImage(Picture2.Image, FullRec)
+        ' From a copy: Mono's GDI+ drawing a bitmap scaled onto itself reads pixels it has already
+        ' drawn, so the photo's left edge was smeared over the whole photo.
+        g.DrawImage(New Bitmap(Picture2.Image), FullRec)
 
         Dim colormatrix1 As Single()()
         colormatrix1 = {New Single() {c, 0, 0, 0, 0},

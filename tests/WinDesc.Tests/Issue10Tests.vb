@@ -245,6 +245,20 @@ Public Class Issue10Tests
     End Sub
 
     <Fact>
+    Public Sub MoreContrastKeepsThePhotosHalves()
+        ' frmImage Edit > Contrast > Increase on the shown photo (red left, blue right half): the
+        ' right half stays blue.
+        Jpeg("AB1234-ALPHA-1-20200101.jpg", 450, 470)
+        Fm.frmImage.PicFName = Path.Combine(Dir, "AB1234-ALPHA-1-20200101.jpg")
+        Fm.frmImage.LoadPic()
+        Fm.frmImage.Show()
+        Fm.frmImage.mnuIncContrast_Click(Nothing, EventArgs.Empty)
+        Dim c As Color = CType(Fm.frmImage.Picture2.Image, Bitmap).GetPixel(400, 100)
+        Fm.frmImage.Close()
+        Assert.True(c.B > 200 And c.R < 60, c.ToString)
+    End Sub
+
+    <Fact>
     Public Sub MirrorFramesThePhotoWithItsMirroredEdges()
         ' frmImage Edit > Mirror, 40 pixels on a 64-pixel photo (red left, blue right half): each
         ' band is its edge flipped, so the outer 8 columns of the left band are blue, of the right red.
