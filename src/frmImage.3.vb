@@ -349,13 +349,12 @@ Partial Friend Class frmImage
 
         Dim FullRec As Rectangle
         Dim imageattributes As ImageAttributes
-        ' This rectangle uses the PictureBox size, not the picture size.
-        FullRec = New Rectangle(0, 0, Picture2.Width, Picture2.Height)
+        ' The picture's own size (the PictureBox's, which its docking makes differ, stretched the
+        ' photo on every step).
+        FullRec = New Rectangle(0, 0, m_PicWd, m_PicHt)
 
         'draw original image (not elegant to draw twice...)
-        ' From a copy: Mono's GDI+ drawing a bitmap scaled onto itself reads pixels it has already
-        ' drawn, so the photo's left edge was smeared over the whole photo.
-        g.DrawImage(New Bitmap(Picture2.Image), FullRec)
+        g.DrawImage(Picture2.Image, FullRec)
 
         Dim colormatrix1 As Single()()
         colormatrix1 = {New Single() {c, 0, 0, 0, 0},
@@ -370,7 +369,7 @@ Partial Friend Class frmImage
         imageattributes.SetColorMatrix(cMatrix, ColorMatrixFlag.Default, ColorAdjustType.Bitmap)
 
 
-        g.DrawImage(Picture2.Image, FullRec, 0, 0, Picture2.Width, Picture2.Height, GraphicsUnit.Pixel, imageattributes)
+        g.DrawImage(Picture2.Image, FullRec, 0, 0, m_PicWd, m_PicHt, GraphicsUnit.Pixel, imageattributes)
 
 
         Picture2.Refresh()

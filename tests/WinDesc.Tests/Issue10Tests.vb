@@ -246,16 +246,17 @@ Public Class Issue10Tests
 
     <Fact>
     Public Sub MoreContrastKeepsThePhotosHalves()
-        ' frmImage Edit > Contrast > Increase on the shown photo (red left, blue right half): the
-        ' right half stays blue.
-        Jpeg("AB1234-ALPHA-1-20200101.jpg", 450, 470)
+        ' frmImage Edit > Contrast > Increase on the shown photo (red left, blue right half from
+        ' column 224): the right half stays blue from its first columns on.
+        Jpeg("AB1234-ALPHA-1-20200101.jpg", 448, 470)
         Fm.frmImage.PicFName = Path.Combine(Dir, "AB1234-ALPHA-1-20200101.jpg")
         Fm.frmImage.LoadPic()
         Fm.frmImage.Show()
         Fm.frmImage.mnuIncContrast_Click(Nothing, EventArgs.Empty)
-        Dim c As Color = CType(Fm.frmImage.Picture2.Image, Bitmap).GetPixel(400, 100)
+        Dim b As Bitmap = CType(Fm.frmImage.Picture2.Image, Bitmap)
+        Dim c() As Color = {b.GetPixel(226, 100), b.GetPixel(400, 100)}
         Fm.frmImage.Close()
-        Assert.True(c.B > 200 And c.R < 60, c.ToString)
+        Assert.True(c(0).B > 200 And c(0).R < 60 And c(1).B > 200 And c(1).R < 60, c(0).ToString & c(1).ToString)
     End Sub
 
     <Fact>
