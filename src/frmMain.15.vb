@@ -429,11 +429,11 @@ ErrHand:
 
         For x = LBound(sResp) To UBound(sResp)
             ts = Split(sResp(x), "|")
-            ' Only responses with exactly five fields are used. Field 1 is the PID and field 4 is
-            ' the photo URL.
+            ' Only responses with exactly five fields ("PID||date||file name") are used. Field 0
+            ' is the PID and field 4 the photo's file name.
             If UBound(ts) = 4 Then
                 sPhotoUrl = ts(4)
-                sPID = ts(1)
+                sPID = ts(0)
                 Call GetIntPhotoFile(sPID, gblPhotoDir, gblPhotoDir, sPhotoUrl, sErrMsg)
                 PB.Value = x + 1
             End If
