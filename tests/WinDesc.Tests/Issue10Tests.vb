@@ -127,6 +127,18 @@ Public Class Issue10Tests
     End Sub
 
     <Fact>
+    Public Sub CheckPhotosForLoadingPassesOnlyALabeledPhoto()
+        ' J44: NGS Tools > Check Photos for Loading checks each photo GetFileList finds in the folder.
+        InsertLabel(Jpeg("HV0047-TOWER_BASE-1-20100612.jpg", 320, 240), "TOWER BASE, HV0047, 1, 20100612")
+        Jpeg("HV0047-TOWER_BASE-2-20100612.jpg", 320, 240)
+        Dim lst(0) As String, n As Integer, err As String = "", r1 As String = "", r2 As String = ""
+        GetFileList(Dir, "jpg", lst, n, False, err)
+        isPhotoReadyToLoad(lst(0), r1)
+        isPhotoReadyToLoad(lst(1), r2)
+        Assert.Equal({"", "Label ht <> 20 or 40 pixels or photo not labeled!"}, {r1, r2})
+    End Sub
+
+    <Fact>
     Public Sub PhotoAttributesReadTheExifPositionAndDate()
         ' J44: View > Photo > Attributes takes latitude, longitude and date taken from these lines.
         Dim s As String = "", err As String = ""
@@ -152,6 +164,18 @@ Public Class Issue10Tests
         Assert.Contains("AB1234-ALPHA-1N-20200101.jpg", t)
         Assert.Contains("AB1235 BRAVO", t)
         Assert.Contains("  stray.jpg", t)
+    End Sub
+
+    <Fact>
+    Public Sub DeletePhotosAlreadyLoadedDeletesOnlyTheServersPhotos()
+        ' J45: WebTools > Delete Photos Already Loaded deletes the local photos the server lists.
+        Jpeg("HW0101-BEACH_1957-1N-19990815.jpg")
+        Jpeg("HW0101-BEACH_1957-3E-19990815.jpg")
+        Dim err As String = ""
+        DelPhotosAlreadyLoaded(Path.Combine(Dir, "d.rpt"), Dir & "\", err)
+        Assert.Equal("", err)
+        Assert.False(File.Exists(Path.Combine(Dir, "HW0101-BEACH_1957-1N-19990815.jpg")))
+        Assert.True(File.Exists(Path.Combine(Dir, "HW0101-BEACH_1957-3E-19990815.jpg")))
     End Sub
 
     <Fact>
@@ -206,6 +230,33 @@ Public Class Issue10Tests
             Assert.True(pg.GetPixel(pg.Width \ 2, pg.Width * 3 \ 4).G > 200)
         End Using
         Fm.frmImage.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DarkerPhotoStopsAtBlack()
+        ' frmImage Edit > Brightness > Decrease: red (255, 0, 0) loses 13 levels of red, green stays 0.
+        Jpeg("AB1234-ALPHA-1-20200101.jpg")
+        Fm.frmImage.PicFName = Path.Combine(Dir, "AB1234-ALPHA-1-20200101.jpg")
+        Fm.frmImage.LoadPic()
+        Fm.frmImage.mnuBrightDown_Click(Nothing, EventArgs.Empty)
+        Dim c As Color = CType(Fm.frmImage.Picture2.Image, Bitmap).GetPixel(5, 30)
+        Assert.True(c.R > 230 And c.R < 250 And c.G < 5, c.ToString)
+        Fm.frmImage.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MoreContrastKeepsThePhotosHalves()
+        ' frmImage Edit > Contrast > Increase on the shown photo (red left, blue right half from
+        ' column 224): the right half stays blue from its first columns on.
+        Jpeg("AB1234-ALPHA-1-20200101.jpg", 448, 470)
+        Fm.frmImage.PicFName = Path.Combine(Dir, "AB1234-ALPHA-1-20200101.jpg")
+        Fm.frmImage.LoadPic()
+        Fm.frmImage.Show()
+        Fm.frmImage.mnuIncContrast_Click(Nothing, EventArgs.Empty)
+        Dim b As Bitmap = CType(Fm.frmImage.Picture2.Image, Bitmap)
+        Dim c() As Color = {b.GetPixel(226, 100), b.GetPixel(400, 100)}
+        Fm.frmImage.Close()
+        Assert.True(c(0).B > 200 And c(0).R < 60 And c(1).B > 200 And c(1).R < 60, c(0).ToString & c(1).ToString)
     End Sub
 
     <Fact>
