@@ -112,6 +112,21 @@ Public Class Issue10Tests
         Assert.Equal(640, Fm.frmImage.Picture2.Image.Width)
         Fm.frmImage.Close()
     End Sub
+
+    <Fact>
+    Public Sub PhotosFromTheIDBDownloadsEachListedPhotoByItsPid()
+        ' J45: DevTools > Get > Photos From the IDB downloads each "PID||date||file name" line of
+        ' the photo list by its PID (field 0) and file name (field 4).
+        Dim lst() As String = {""}, err As String = ""
+        GetIntPhotoListForAll({"HV0047", "HW0101"}, lst, 60, err, True, False)
+        For Each l As String In lst
+            Dim ts() As String = Split(l, "|")
+            If UBound(ts) = 4 Then GetIntPhotoFile(ts(0), Dir & "\", Dir & "\", ts(4), err)
+        Next
+        Assert.Equal("", err)
+        Assert.Equal(3, Directory.GetFiles(Dir, "*.jpg").Length)
+    End Sub
+
     <Fact>
     Public Sub AutoLabelWritesTheNameFieldsUnderThePhoto()
         ' J44: Tools > AutoLabel Photos labels each photo with the fields ParsePhotoName reads.
