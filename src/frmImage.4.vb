@@ -113,6 +113,7 @@ ErrorHandler:
         ' InputBox returns "" for Cancel as well as for empty text; either leaves the image and
         ' draw mode unchanged.
         If m_Label = "" Then Exit Sub
+        m_BufferBitmap = m_Bitmap
         SaveSnapshot()
         m_Drawing = True
         Me.Text = "Place VM# Label"
