@@ -135,24 +135,7 @@ Error_Handler:
 
 	Public Sub mnuImportOPUS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuImportOPUS.Click
 
-		Dim ArraySplitCounter As Integer
-		Dim pidtobefound As Short
-		Dim AllFiles(0) As String
-		Dim ErrLocationVariable As String = ""
-		Dim FileName As String = ""
-		Dim CurrentOpusDir As String = ""
-		Dim TempString As String = ""
-		Dim iEndOfLine As Short
-		Dim iStart As Integer
-		Dim LastError As String = ""
-		Dim NoGoodPID As Boolean
-		Dim NoGoodFileName As Boolean
 		Dim x As String = ""
-		Dim OneLine As String = ""
-		Dim ExtraOneLine As String = ""
-		Dim ExtraDescCounter As Integer
-		Dim AllSSNsFileCount As Short
-		Dim SSNsFileNum As Short
 		Dim TempHighSSN As String = ""
 
 		On Error GoTo Error_Handler
@@ -171,9 +154,45 @@ Error_Handler:
 		GetHighestSSN(TempHighSSN)
 		If TempHighSSN <> "" Then GoTo Error_Handler
 
-		For Each FileName In OFD1.FileNames
+		ImportOpusFiles(OFD1.FileNames, TempHighSSN)
+
+		' The station list is refreshed before the error check, so records already written still
+		' show.
+		frmDescription.LoadSSNBox()
+
+		If TempHighSSN <> "" Then GoTo Error_Handler
+		MsgBox("Import complete.")
+		Exit Sub
+Error_Handler:
+		FileClose()
+		MsgBox(Err.Description & vbCrLf & TempHighSSN, MsgBoxStyle.Exclamation)
+		SaveErrorInfo(Err.Description, TempHighSSN, Me.Name, sender.name)
+	End Sub
+
+	''' <summary>The work of Import > OPUS on the chosen .xml files: each NEW or RECOVERY mark block
+	''' becomes a record after the highest SSN; an error comes back in TempHighSSN.</summary>
+	Friend Sub ImportOpusFiles(ByVal FileNames() As String, ByRef TempHighSSN As String)
+		Dim ArraySplitCounter As Integer
+		Dim pidtobefound As Short
+		Dim AllFiles(0) As String
+		Dim ErrLocationVariable As String = ""
+		Dim FileName As String = ""
+		Dim CurrentOpusDir As String = ""
+		Dim TempString As String = ""
+		Dim iEndOfLine As Short
+		Dim iStart As Integer
+		Dim LastError As String = ""
+		Dim NoGoodPID As Boolean
+		Dim NoGoodFileName As Boolean
+		Dim OneLine As String = ""
+		Dim ExtraOneLine As String = ""
+		Dim ExtraDescCounter As Integer
+		Dim AllSSNsFileCount As Short
+		Dim SSNsFileNum As Short
+
+		For Each FileName In FileNames
 			Call FTA(FileName, AllFiles, ErrLocationVariable, TempHighSSN, False)
-			If TempHighSSN <> "" Then GoTo Error_Handler
+			If TempHighSSN <> "" Then Exit Sub
 
 			For ArraySplitCounter = LBound(AllFiles) To UBound(AllFiles)
 				' Trimming and upper-casing make tag matches ignore case and indentation, and
@@ -249,18 +268,6 @@ Error_Handler:
 				End If
 			Next ArraySplitCounter
 		Next
-
-		' The station list is refreshed before the error check, so records already written still
-		' show.
-		frmDescription.LoadSSNBox()
-
-		If TempHighSSN <> "" Then GoTo Error_Handler
-		MsgBox("Import complete.")
-		Exit Sub
-Error_Handler:
-		FileClose()
-		MsgBox(Err.Description & vbCrLf & TempHighSSN, MsgBoxStyle.Exclamation)
-		SaveErrorInfo(Err.Description, TempHighSSN, Me.Name, sender.name)
 	End Sub
 
 End Class

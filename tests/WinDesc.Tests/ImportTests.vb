@@ -256,4 +256,22 @@ Public Class ImportTests
         Assert.NotEqual("", err)
         Assert.Equal(before, File.ReadAllBytes(f))
     End Sub
+    <Fact>
+    Public Sub J10_OpusNewAndRecoveryBlocksBecomeRecordsAfterTheHighestSsn()
+        Des("0001|AB0001|FIRST")
+        Dim x As String = Text("opus.xml", "<MARK_METADATA TYPE=""NEW"">", "  <designation>opus one</designation>",
+            "  <MONUMENT_TYPE CODE=""D"">", "  <SETTING CODE=""7"">", "  <description>THE MARK IS 2 M N OF A POLE.</description>",
+            "</MARK_METADATA>", "<MARK_METADATA TYPE=""RECOVERY"">", "  <PID>HV0047</PID>", "  <designation>tower base</designation>",
+            "</MARK_METADATA>")
+        Dim err As String = ""
+        GetHighestSSN(err)
+        Dim args() As Object = {New String() {x}, err}
+        Run(New frmMain, "ImportOpusFiles", args)
+        Assert.Equal("", args(1))
+        Dim st As Short
+        ReadRecord(DesFile, st, 2)
+        Assert.Equal({"OPUS ONE", "D", "07", "D", "THE MARK IS 2 M N OF A POLE."}, {Trim(Desc.Designation), Desc.SurfCat, Desc.SurfSet, Desc.DRCode, Trim(Desc.DescriptiveText)})
+        ReadRecord(DesFile, st, 3)
+        Assert.Equal({"TOWER BASE", "HV0047", "R", "M"}, {Trim(Desc.Designation), Desc.Pid, Desc.DRCode, Desc.RecCode})
+    End Sub
 End Class
