@@ -15,20 +15,13 @@ Partial Friend Class frmMain
 	Public Sub mnuImportFromDes_Click(sender As Object, e As EventArgs) Handles mnuImportFromDes.Click
 
 		Dim AllFiles() As String
-		Dim AllFilesCount As Integer
 		Dim TempHighSSN As String = ""
 		Dim i As Short
-		Dim FileNum As Short
-		Dim DesLength As Integer
 		Dim ListHeight As Integer
-		Dim iEndOfLine As Short
-		Dim Okay As Boolean
 		Dim j As Short
 		Dim Thing As Object
 		Dim TextLine As Object
 		Dim FileName As String = ""
-		Dim RecordNum As Integer
-		Dim Staff As Object
 
 		On Error GoTo Error_Handler
 
@@ -42,42 +35,8 @@ Partial Friend Class frmMain
 
 		FileName = OFD1.FileName
 
-		DesLength = Len([Desc])
-		' Record 1 is never listed; descriptions start at record 2, so a 512-byte file of 128-byte
-		' records gives a count of 4 and lists records 2 to 4.
-		AllFilesCount = (FileLen(FileName) / DesLength)
-
-		' TempHighSSN carries error text here as well as from the helper calls, and any non-empty
-		' value sends control to the handler.
-		If AllFilesCount < 2 Then
-			TempHighSSN = "File contains no descriptions!"
-			GoTo Error_Handler
-		Else
-			' Indexes 0 and 1 stay empty and are skipped when the list is filled.
-			ReDim AllFiles(AllFilesCount)
-		End If
-
-		FileNum = FreeFile()
-		FileOpen(FileNum, FileName, OpenMode.Random, , , Len([Desc]))
-
-		For RecordNum = 2 To AllFilesCount
-			FileGet(FileNum, Desc2, RecordNum)
-			' Line format is SSNum, Designation, four-digit record number and text length,
-			' separated by single spaces; the selection code reads fields back by character
-			' position.
-			AllFiles(RecordNum) = Desc2.SSNum & " " & Desc2.Designation & " " & RecordNum.ToString("0000") & " " & Len(Trim(Desc2.DescriptiveText)).ToString
-		Next RecordNum
-
-		FileClose(FileNum)
-
-		' sort the ssnums:
-		If mnuBySSN.Checked = True Then
-			' Sort column 1 orders by SSNum, and column 6 starts just after a four-character SSNum
-			' and its space.
-			SortStringList(AllFiles, 1)
-		Else
-			SortStringList(AllFiles, 6)
-		End If
+		AllFiles = ListDesRecords(FileName, TempHighSSN)
+		If TempHighSSN <> "" Then GoTo Error_Handler
 
 		' Bring up list of stations from header file.
 		frmListings.lstChoices.Items.Clear()
@@ -106,21 +65,7 @@ Partial Friend Class frmMain
 		' An empty Tag ends the import without writing anything.
 		If frmListings.Tag = "" Then Exit Sub
 
-		FileOpen(FileNum, FileName, OpenMode.Random, , , Len([Desc]))
-		For Each Staff In frmListings.lstChoices.SelectedItems
-			' Position 57 assumes SSNum and Designation plus their two spaces fill exactly 56
-			' characters, so changing either field width or the list format breaks the record
-			' lookup.
-			RecordNum = Val(Mid(Staff.ToString, 57, 4))
-			iEndOfLine = Val(VB.Left(Staff.ToString, 4))
-			FileGet(FileNum, Desc, RecordNum)
-			WriteRecord(DesFile, iEndOfLine, Okay, TempHighSSN)
-			If TempHighSSN <> "" Then GoTo Error_Handler
-			j = j + 1
-		Next Staff
-		FileClose(FileNum)
-		' Reindexing runs once, after all selected records are written.
-		ReIndex(DesFile, TempHighSSN)
+		j = ImportDesRecords(FileName, frmListings.lstChoices.SelectedItems, TempHighSSN)
 		If TempHighSSN <> "" Then GoTo Error_Handler
 
 		frmDescription.LoadSSNBox()
@@ -132,6 +77,84 @@ Error_Handler:
 		MsgBox(Err.Description & vbCrLf & TempHighSSN, MsgBoxStyle.Exclamation)
 		SaveErrorInfo(Err.Description, TempHighSSN, Me.Name, sender.name)
 	End Sub
+
+	''' <summary>Import > From Another .des File: the list of FileName's marks, one line each
+	''' (SSN, designation, record number, text length), sorted as the menu sets; an error comes back
+	''' in TempHighSSN.</summary>
+	Friend Function ListDesRecords(ByVal FileName As String, ByRef TempHighSSN As String) As String()
+		Dim AllFiles() As String = Nothing
+		Dim AllFilesCount As Integer
+		Dim FileNum As Short
+		Dim DesLength As Integer
+		Dim RecordNum As Integer
+
+		DesLength = Len([Desc])
+		' Record 1 is never listed; descriptions start at record 2, so a 512-byte file of 128-byte
+		' records gives a count of 4 and lists records 2 to 4.
+		AllFilesCount = (FileLen(FileName) / DesLength)
+
+		' TempHighSSN carries error text here as well as from the helper calls, and any non-empty
+		' value sends control to the handler.
+		If AllFilesCount < 2 Then
+			TempHighSSN = "File contains no descriptions!"
+			Return AllFiles
+		Else
+			' Indexes 0 and 1 stay empty and are skipped when the list is filled.
+			ReDim AllFiles(AllFilesCount)
+		End If
+
+		FileNum = FreeFile()
+		FileOpen(FileNum, FileName, OpenMode.Random, , , Len([Desc]))
+
+		For RecordNum = 2 To AllFilesCount
+			FileGet(FileNum, Desc2, RecordNum)
+			' Line format is SSNum, Designation, four-digit record number and text length,
+			' separated by single spaces; the selection code reads fields back by character
+			' position.
+			AllFiles(RecordNum) = Desc2.SSNum & " " & Desc2.Designation & " " & RecordNum.ToString("0000") & " " & Len(Trim(Desc2.DescriptiveText)).ToString
+		Next RecordNum
+
+		FileClose(FileNum)
+
+		' sort the ssnums:
+		If mnuBySSN.Checked = True Then
+			' Sort column 1 orders by SSNum, and column 6 starts just after a four-character SSNum
+			' and its space.
+			SortStringList(AllFiles, 1)
+		Else
+			SortStringList(AllFiles, 6)
+		End If
+		Return AllFiles
+	End Function
+
+	''' <summary>Import > From Another .des File: the picked lines' records of FileName are written
+	''' to DesFile under their SSNs; returns how many; an error comes back in TempHighSSN.</summary>
+	Friend Function ImportDesRecords(ByVal FileName As String, ByVal Picks As IEnumerable, ByRef TempHighSSN As String) As Short
+		Dim FileNum As Short = FreeFile()
+		Dim RecordNum As Integer
+		Dim iEndOfLine As Short
+		Dim Okay As Boolean
+		Dim j As Short
+		Dim Staff As Object
+
+		FileOpen(FileNum, FileName, OpenMode.Random, , , Len([Desc]))
+		For Each Staff In Picks
+			' Position 57 assumes SSNum and Designation plus their two spaces fill exactly 56
+			' characters, so changing either field width or the list format breaks the record
+			' lookup.
+			RecordNum = Val(Mid(Staff.ToString, 57, 4))
+			iEndOfLine = Val(VB.Left(Staff.ToString, 4))
+			FileGet(FileNum, Desc, RecordNum)
+			WriteRecord(DesFile, iEndOfLine, Okay, TempHighSSN)
+			If TempHighSSN <> "" Then Return j
+			j = j + 1
+		Next Staff
+		FileClose(FileNum)
+		' Reindexing runs once, after all selected records are written.
+		ReIndex(DesFile, TempHighSSN)
+		If TempHighSSN <> "" Then Return j
+		Return j
+	End Function
 
 	Public Sub mnuImportOPUS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuImportOPUS.Click
 

@@ -274,4 +274,17 @@ Public Class ImportTests
         ReadRecord(DesFile, st, 3)
         Assert.Equal({"TOWER BASE", "HV0047", "R", "M"}, {Trim(Desc.Designation), Desc.Pid, Desc.DRCode, Desc.RecCode})
     End Sub
+    <Fact>
+    Public Sub J12_PickedMarkOfAnotherDesIsCopiedUnderItsSsn()
+        Dim other As String = MakeDes(Path.Combine(Dir, "other.des"), "0003|AB0003|OTHER THREE", "0007|AB0007|OTHER SEVEN")
+        Des("0003|XY0003|OLD THREE", "0005|XY0005|FIVE")
+        Dim m As New frmMain
+        Dim args() As Object = {other, ""}
+        Dim list() As String = CType(Run(m, "ListDesRecords", args), String()).Where(Function(l) Trim(l) <> "").ToArray
+        Assert.Equal(2, list.Length)
+        args = {other, list.Where(Function(l) l.StartsWith("0007")).ToArray, ""}
+        Assert.Equal(1S, CShort(Run(m, "ImportDesRecords", args)))
+        Assert.Equal("", args(2))
+        Assert.Equal({"OLD THREE", "FIVE", "OTHER SEVEN"}, {Mark(3), Mark(5), Mark(7)})
+    End Sub
 End Class
