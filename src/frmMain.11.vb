@@ -5,8 +5,39 @@ Partial Friend Class frmMain
 
     ' Create formatted ASCII File from description data
     Public Sub mnuAscii_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAscii.Click
-        Dim HistText, Lst As String
+        Dim Lst As String
         Lst = ""
+
+        Dim IncludeHeader As Boolean
+        Dim IncludeHistText As Boolean
+        On Error GoTo Err_Handler:
+        If MsgBox("Include mark header info?", MsgBoxStyle.YesNo) = vbYes Then IncludeHeader = True
+        If MsgBox("Include historical text?" & vbCrLf & "(Historical text must be in .des file)", MsgBoxStyle.YesNo) = vbYes Then IncludeHistText = True
+
+        Cursor.Current = Cursors.WaitCursor
+        WriteAsciiFile(IncludeHeader, IncludeHistText, Lst)
+        ' On this path Err.Description may be empty. The message then shows only Lst.
+        If Lst <> "" Then GoTo Err_Handler 'Error occurred
+        Cursor.Current = Cursors.Default
+        PB.Visible = False
+        MsgBox("File " & AscFile & " created!")
+        Exit Sub
+Err_Handler:
+        PB.Visible = False
+        Cursor.Current = Cursors.Default
+        ' Called with no arguments, FileClose closes every file opened with FileOpen, whichever
+        ' step failed.
+        FileClose()
+        MsgBox(Lst & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)
+
+        SaveErrorInfo(Err.Description, Lst, Me.Name, sender.name)
+        Exit Sub
+    End Sub 'End AsciiOutput
+
+    ''' <summary>The work of Export > Ascii File of Text: writes AscFile from DesFile (project text, then
+    ''' each mark with optional header and historical text); a ReIndex error comes back in Lst.</summary>
+    Friend Sub WriteAsciiFile(ByVal IncludeHeader As Boolean, ByVal IncludeHistText As Boolean, ByRef Lst As String)
+        Dim HistText As String
         Dim DescLast As String = "" ' Used for CC
         Dim X, Y As Short 'Used for CC
         Dim FNUM, ANUM As Short
@@ -19,18 +50,10 @@ Partial Friend Class frmMain
         Dim DescLength As Integer
         Dim CurrentSSN As Short
 
-        Dim IncludeHeader As Boolean
-        Dim IncludeHistText As Boolean
-        On Error GoTo Err_Handler:
-        If MsgBox("Include mark header info?", MsgBoxStyle.YesNo) = vbYes Then IncludeHeader = True
-        If MsgBox("Include historical text?" & vbCrLf & "(Historical text must be in .des file)", MsgBoxStyle.YesNo) = vbYes Then IncludeHistText = True
-
-        Cursor.Current = Cursors.WaitCursor
         ' ReIndex must run before any RecordNumber lookup. It reports failure by filling Lst, not
         ' by raising an error.
         ReIndex(DesFile, Lst)
-        ' On this path Err.Description may be empty. The message then shows only Lst.
-        If Lst <> "" Then GoTo Err_Handler 'Error occurred
+        If Lst <> "" Then Exit Sub 'Error occurred
         DescLength = Len(Desc)
         ' Integer division rounds the record count, then subtracts one. For example, a file of 10
         ' records gives 9. This value becomes the progress bar maximum.
@@ -274,21 +297,7 @@ SkipRecovText:
 DontPrint:
         Next
         FileClose(FNUM, ANUM)
-        Cursor.Current = Cursors.Default
-        PB.Visible = False
-        MsgBox("File " & AscFile & " created!")
-        Exit Sub
-Err_Handler:
-        PB.Visible = False
-        Cursor.Current = Cursors.Default
-        ' Called with no arguments, FileClose closes every file opened with FileOpen, whichever
-        ' step failed.
-        FileClose()
-        MsgBox(Lst & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)
-
-        SaveErrorInfo(Err.Description, Lst, Me.Name, sender.name)
-        Exit Sub
-    End Sub 'End AsciiOutput
+    End Sub
 
     Public Sub mnuBFilebyDesig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBFilebyDesig.Click
         Dim CurrentSSN, X, Y As Integer

@@ -199,4 +199,22 @@ Public Class ExportMergePrintTests
         Assert.Equal(76.7534294, mxLon, 6)
         Assert.Equal("W", ew)
     End Sub
+
+    ''' <summary>Ascii File of Text: each mark under its SSN and designation, its text under the
+    ''' heading of its kind, wrapped at 78 columns and broken where the text has line breaks.</summary>
+    <Fact>
+    Public Sub J19_AsciiFileHoldsEachMarkWithItsTextUnderItsHeading()
+        Dim des As String = TwoMarks("t.des"), lst As String = "", st As Short, isNew As Boolean
+        ReadRecord(des, st, 1)
+        Desc.DescriptiveText = String.Join(" ", Enumerable.Repeat("WORD", 20))
+        WriteRecord(des, 1, isNew, lst)
+        AscFile = Path.Combine(Dir, "t_t.txt")
+        Dim m As New frmMain
+        m.WriteAsciiFile(False, False, lst)
+        Assert.Equal("", lst)
+        Dim l() As String = File.ReadAllLines(AscFile).Skip(3).ToArray
+        Assert.Equal({"SSN: 0001  SMITH", "", Space(32) & "RECOVERY TEXT", "", String.Join(" ", Enumerable.Repeat("WORD", 15)), "WORD WORD WORD WORD WORD",
+            "", "", "SSN: 0002  JONES", "", Space(30) & "DESCRIPTIVE TEXT", "", "THE MARK IS 1 KM NORTH OF TOWN.", "IT IS A DISK.", "SET IN ROCK."}, l)
+    End Sub
+
 End Class
