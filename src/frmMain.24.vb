@@ -7,11 +7,44 @@ Partial Friend Class frmMain
     ''' counter, starting at 10 and stepping by 10.
     ''' </summary>
     Public Sub mnuExportBbk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExportBBK.Click
+        Dim ReIndexFile As String
+        Dim extinfo As String
+
+        On Error GoTo ErrorRoutine
+
+        frmDataSet.ShowDialog()
+
+        Cursor.Current = Cursors.WaitCursor
+
+
+        ExportGeoddescFiles(ReIndexFile)
+        If ReIndexFile <> "" Then
+            GoTo ErrorRoutine
+        End If
+        Cursor.Current = Cursors.Default
+
+        MsgBox("Blue Book File Complete!")
+
+        If ReIndexFile <> "" Then
+            GoTo ErrorRoutine
+        End If
+        Exit Sub
+
+ErrorRoutine:
+        ' FileClose with no arguments closes every file opened with FileOpen, whatever the point
+        ' of failure.
+        FileClose()
+        Cursor.Current = Cursors.Default
+        MsgBox(Err.Description & vbCrLf & ReIndexFile, MsgBoxStyle.Exclamation)
+        Call SaveErrorInfo(Err.Description, ReIndexFile, Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of Export > GEODDESC (.ha) after the project data window: writes <name>_ha.txt
+    ''' and <name>pos.txt from DesFile; a ReIndex error comes back in ReIndexFile.</summary>
+    Friend Sub ExportGeoddescFiles(ByRef ReIndexFile As String)
         Dim Blk, PosFile As String
         Dim intFile As Short
-        Dim ReIndexFile As String
         Dim posfilen As Short, posfileb As Short
-        Dim extinfo As String
         Dim rnum As Integer
         Dim cPreiousHorzOrder As String
         Dim ilen As Integer
@@ -23,13 +56,6 @@ Partial Friend Class frmMain
         Dim AgencySymbolGroup As String
         Dim AgencyGroup As String
         Dim LastChr As String
-
-        On Error GoTo ErrorRoutine
-
-        frmDataSet.ShowDialog()
-
-        Cursor.Current = Cursors.WaitCursor
-
 
         ' Drops the last four characters of DesFile, so "job.dat" gives "job_ha.txt", "job.inx"
         ' and "jobpos.txt". This assumes a dot plus a three-letter extension.
@@ -49,7 +75,7 @@ Partial Friend Class frmMain
         ' routine then shows that text.
         ReIndex(DesFile, ReIndexFile)
         If ReIndexFile <> "" Then
-            GoTo ErrorRoutine
+            Exit Sub
         End If
         ' The record length equals Len(Desc), so each FileGet fills the whole structure.
         FileOpen(intFile, DesFile, OpenMode.Random, , , ilen)
@@ -377,22 +403,6 @@ Partial Friend Class frmMain
         ' The position file's closing record has no sequence number.
         PrintLine(posfilen, ("*" & cPreiousHorzOrder & "*")) 'line
         FileClose(intFile, posfileb, posfilen)
-        Cursor.Current = Cursors.Default
-
-        MsgBox("Blue Book File Complete!")
-
-        If ReIndexFile <> "" Then
-            GoTo ErrorRoutine
-        End If
-        Exit Sub
-
-ErrorRoutine:
-        ' FileClose with no arguments closes every file opened with FileOpen, whatever the point
-        ' of failure.
-        FileClose()
-        Cursor.Current = Cursors.Default
-        MsgBox(Err.Description & vbCrLf & ReIndexFile, MsgBoxStyle.Exclamation)
-        Call SaveErrorInfo(Err.Description, ReIndexFile, Me.Name, sender.name)
     End Sub
 
 End Class

@@ -217,4 +217,30 @@ Public Class ExportMergePrintTests
             "", "", "SSN: 0002  JONES", "", Space(30) & "DESCRIPTIVE TEXT", "", "THE MARK IS 1 KM NORTH OF TOWN.", "IT IS A DISK.", "SET IN ROCK."}, l)
     End Sub
 
+    ''' <summary>GEODDESC (.ha): the project records from the header as the project data window
+    ''' leaves it, each mark's *10*..*30* records, and a *80* position record for a W (DGPS) mark.</summary>
+    <Fact>
+    Public Sub J22_GeoddescFileHoldsTheProjectAndMarkRecords()
+        Dim des As String = TwoMarks("h.des"), err As String = "", st As Short, isNew As Boolean
+        ReadRecord(des, st, 0)
+        Desc.DescriptiveText = Space(34) & "83 2010.00 GR80AAMNGS   " & Fmt3("NATIONAL GEODETIC SURVEY", 80) & "A" & Fmt3("TEST PROJECT", 71) & "FIRST COMMENT"
+        WriteRecord(des, 0, isNew, err)
+        ReadRecord(des, st, 1)
+        Desc.HTech = "W" : Desc.SurfSet = "08"
+        WriteRecord(des, 1, isNew, err)
+        Dim m As New frmMain
+        m.ExportGeoddescFiles(err)
+        Assert.Equal("", err)
+        Dim l() As String = File.ReadAllLines(Path.Combine(Dir, "h_ha.txt"))
+        Assert.StartsWith("000010*AA*GEODDESCNGS   NATIONAL GEODETIC SURVEY ", l(0))
+        Assert.Equal({"000020*00*82010.00GR80", "000030*01*TEST PROJECT", "000040*02*FIRST COMMENT"}, l.Skip(1).Take(3).ToArray)
+        Assert.Equal("000050*10*0001R N391234W0764512123.4M         MDHOWARD                  AB1234", l(4))
+        Assert.StartsWith("000080*26*07/", l(7))
+        Assert.Equal("000110*30*RECOVERED AS DESCRIBED.", l(10))
+        Assert.Equal({"000170*30*SET IN ROCK.", "000170*AA*"}, l.Skip(16).ToArray)
+        Dim p() As String = File.ReadAllLines(Path.Combine(Dir, "hpos.txt"))
+        Assert.Equal("000080*80*0001SMITH                         39123456   N076451234   W         4B", p(7))
+        Assert.Equal("*AA*", p(8))
+    End Sub
+
 End Class
