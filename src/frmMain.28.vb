@@ -25,14 +25,31 @@ Partial Class frmMain
 
         'Writes Bureau Handheld (BH1 format)
 
+        On Error GoTo SaveError
+
+        ExportHandHeld()
+
+        MsgBox("Export complete!")
+
+        Exit Sub
+
+SaveError:
+        ' FileClose with no arguments closes every open file, including the output file if it was
+        ' already opened.
+        FileClose()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, "", Name, sender.name)
+
+    End Sub
+    ''' <summary>The work of Export > HandHeld Pos (hh.txt): writes <name>-hh.txt (BH1 format) from
+    ''' DesFile.</summary>
+    Friend Sub ExportHandHeld()
         Dim FileNumIn, FileNumOut As Short, Agency As String = ""
         Dim MarksToExport, RecMax, I As Integer, ExpFileName As String = ""
         Dim DefaultMonAgcy As String = ""
         Dim PID As String = ""
         Dim Desig As String = ""
         Dim LatOut, LngOut As String
-
-        On Error GoTo SaveError
 
         ' Drops the last four characters of the file name. For example, "job.des" becomes
         ' "job-hh.txt".
@@ -151,18 +168,6 @@ Partial Class frmMain
         Next
 
         FileClose(FileNumIn, FileNumOut)
-
-        MsgBox("Export complete!")
-
-        Exit Sub
-
-SaveError:
-        ' FileClose with no arguments closes every open file, including the output file if it was
-        ' already opened.
-        FileClose()
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, "", Name, sender.name)
-
     End Sub
     Sub mnuHelpAbout_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuHelpAbout.Click
 

@@ -243,4 +243,11 @@ Public Class ExportMergePrintTests
         Assert.Equal("*AA*", p(8))
     End Sub
 
+    <Fact>
+    Public Sub J24_HandHeldFileHoldsOnlyTheMarkWithPidAndGpsPosition()
+        TwoMarks("hh.des")
+        Dim m As New frmMain
+        m.ExportHandHeld()
+        Assert.Equal({"AB1234|SMITH|N391234.56|W0764512.34|HH1|NGS"}, File.ReadAllLines(Path.Combine(Dir, "hh-hh.txt")))
+    End Sub
 End Class
