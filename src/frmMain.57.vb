@@ -224,8 +224,7 @@ ErrHandler:
 
     Private Sub mnuDelNoLoad_Click(sender As Object, e As EventArgs) Handles mnuDelNoLoad.Click
 
-        Dim i As Short, Msg As Short, NumDescriptions As Short
-        Dim j As Short, DescLinesRead As Integer, DescLen As Integer
+        Dim Msg As Short, NumDescriptions As Short
 
         On Error GoTo ErrHandler
 
@@ -237,23 +236,7 @@ ErrHandler:
 
         Cursor.Current = Cursors.WaitCursor
 
-        'open des file
-        DescLen = Len(Desc)
-        DescLinesRead = FileLen(DesFile) / DescLen
-
-        j = FreeFile()
-        FileOpen(j, DesFile, OpenMode.Random, RecordLength:=DescLen)
-        For i = 2 To DescLinesRead
-            FileGet(j, Desc, i)
-            If Desc.LoadThisDesc = "N" Then
-                ' The record is blanked and written back in place rather than removed, so the file
-                ' keeps its length until the compress step below runs.
-                ClearDescVariable()
-                NumDescriptions = NumDescriptions + 1
-                FilePut(j, Desc, i)
-            End If
-        Next i
-        FileClose(j)
+        NumDescriptions = DeleteNoLoadRecords()
 
         ' This count is taken before compression. NumDescriptions is a Short, so more than 32767
         ' deletions raises an overflow and goes to the handler.
@@ -276,6 +259,33 @@ ErrHandler:
         SaveErrorInfo(Err.Description, "", Me.Name, "mnuDelNoLoad.click")
 
     End Sub
+
+    ''' <summary>The work of Remove > Delete Desc Marked No Load: blanks each record after the first
+    ''' that is marked 'no load' (LoadThisDesc "N"); returns how many were blanked.</summary>
+    Friend Function DeleteNoLoadRecords() As Short
+        Dim i As Short, NumDescriptions As Short
+        Dim j As Short, DescLinesRead As Integer, DescLen As Integer
+
+        'open des file
+        DescLen = Len(Desc)
+        DescLinesRead = FileLen(DesFile) / DescLen
+
+        j = FreeFile()
+        FileOpen(j, DesFile, OpenMode.Random, RecordLength:=DescLen)
+        For i = 2 To DescLinesRead
+            FileGet(j, Desc, i)
+            If Desc.LoadThisDesc = "N" Then
+                ' The record is blanked and written back in place rather than removed, so the file
+                ' keeps its length until the compress step below runs.
+                ClearDescVariable()
+                NumDescriptions = NumDescriptions + 1
+                FilePut(j, Desc, i)
+            End If
+        Next i
+        FileClose(j)
+
+        Return NumDescriptions
+    End Function
 
     Private Sub mnuScanIDB_Click(sender As Object, e As EventArgs) Handles mnuScanIDB.Click
 

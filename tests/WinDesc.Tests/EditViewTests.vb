@@ -296,6 +296,18 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub NoLoadMarksAreBlanked()
+        Dim f As String = Site()
+        Dim st As Short, err As String = ""
+        ReadRecord(f, st, 5)
+        Desc.LoadThisDesc = "N"
+        WriteRecord(f, 5, False, err)
+        Assert.Equal(1S, New frmMain().DeleteNoLoadRecords())
+        Assert.Equal("", Designation(5))
+        Assert.Equal("SEVEN", Designation(7))
+    End Sub
+
+    <Fact>
     Public Sub ViewerReopensWhereItWasLeft()
         gblMonitors = Screen.AllScreens.Length
         Dim f As New frmEdit With {.Name = "frmViewItTest"}
