@@ -43,24 +43,7 @@ Partial Friend Class frmMain
         ViewFile(ChgLog, False, 0, "Proposed Changes", "P", False, False, False, "txt")
         frmEdit.Refresh()
         If MsgBox("Make changes to designations?", vbYesNo, "Remove Year and Agency") = vbYes Then
-            ' The log is restarted so the saved report lists only the changes that were actually
-            ' written.
-            CloseForm("frmViewIt", "Text") : ChgLog = "SSN   Yr Set  Agency  Original Designation                               New Designation" & vbCrLf
-            FileOpen(FNum, DesFile, OpenMode.Random, , , Y)
-            For I = 2 To X
-                ' Clearing first keeps fields from the previous record out of this one.
-                ClearDescVariable()
-                FileGet(FNum, Desc, I)
-                County = Trim(RemNull(Desc.County)) : Designation = Trim(RemNull(Desc.Designation)) : Agency = Trim(RemNull(Desc.MonAgcySymbol))
-                YrSet = Strings.Left(Desc.MonDate, 4) : MonStamping = Trim(RemNull(Desc.Stamping))
-                NewDes = ShortDesi(Designation, YrSet, County, Agency, MonStamping, Mark, False, False)
-                If Designation <> NewDes Then
-                    ChgLog = ChgLog & Desc.SSNum & "  " & Fmt3(Desc.MonDate, 4) & "  " & Fmt3(Desc.MonAgcySymbol, 6) & "  " & Fmt3(Designation, 50) & "  " & Fmt3(NewDes, 50) & vbCrLf
-                    Desc.Designation = NewDes : FilePut(FNum, Desc, I)
-                End If
-            Next
-            FileClose(FNum) : frmDescription.LoadSSNBox() : PB.Visible = False : ToolStripStatusLabel1.Text = ""
-            STF(NewFile, ChgLog, AllAgency)
+            ChangeDesignations(FNum, X, Y, Mark, NewFile, AllAgency)
             If AllAgency <> "" Then GoTo ErrHand 'Save file - ChgLog
             ViewFile(NewFile, True, 0, "Designations Changed", "P", False, False, False, "txt")
         End If
@@ -72,6 +55,35 @@ ErrHand:
         FileClose() : PB.Visible = False : ToolStripStatusLabel1.Text = ""
         MsgBox(Err.Description & vbCrLf & AllAgency, vbExclamation)
         SaveErrorInfo(Err.Description, AllAgency, Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of Remove > Agency and Yr Set From Designation once confirmed: shortens each
+    ''' designation (ShortDesi) in records 2 to X of the open .des and saves the list of changes as
+    ''' NewFile; an error comes back in AllAgency.</summary>
+    Friend Sub ChangeDesignations(ByVal FNum As Short, ByVal X As Integer, ByVal Y As Integer, ByVal Mark As String, ByVal NewFile As String, ByRef AllAgency As String)
+        Dim NewDes, County, Designation As String
+        Dim ChgLog As String
+        Dim Agency, MonStamping, YrSet As String
+        Dim I As Integer
+
+        ' The log is restarted so the saved report lists only the changes that were actually
+        ' written.
+        CloseForm("frmViewIt", "Text") : ChgLog = "SSN   Yr Set  Agency  Original Designation                               New Designation" & vbCrLf
+        FileOpen(FNum, DesFile, OpenMode.Random, , , Y)
+        For I = 2 To X
+            ' Clearing first keeps fields from the previous record out of this one.
+            ClearDescVariable()
+            FileGet(FNum, Desc, I)
+            County = Trim(RemNull(Desc.County)) : Designation = Trim(RemNull(Desc.Designation)) : Agency = Trim(RemNull(Desc.MonAgcySymbol))
+            YrSet = Strings.Left(Desc.MonDate, 4) : MonStamping = Trim(RemNull(Desc.Stamping))
+            NewDes = ShortDesi(Designation, YrSet, County, Agency, MonStamping, Mark, False, False)
+            If Designation <> NewDes Then
+                ChgLog = ChgLog & Desc.SSNum & "  " & Fmt3(Desc.MonDate, 4) & "  " & Fmt3(Desc.MonAgcySymbol, 6) & "  " & Fmt3(Designation, 50) & "  " & Fmt3(NewDes, 50) & vbCrLf
+                Desc.Designation = NewDes : FilePut(FNum, Desc, I)
+            End If
+        Next
+        FileClose(FNum) : frmDescription.LoadSSNBox() : PB.Visible = False : ToolStripStatusLabel1.Text = ""
+        STF(NewFile, ChgLog, AllAgency)
     End Sub
 
     Private Sub mnuRemHistTextForAll_Click(sender As Object, e As EventArgs) Handles mnuRemHistTextForAll.Click

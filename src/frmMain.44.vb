@@ -191,11 +191,7 @@ WarningErrorHandler:
     <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoOptimization)>
     Private Sub mnuDelAllCurText_Click(sender As Object, e As EventArgs) Handles mnuDelAllCurText.Click
 
-        Dim DescRecordLength As Integer 'To hold the length of one .DES file record.
-        Dim NumRecs As Integer 'The number of description records in the .des file.
         Dim Response As Short
-        Dim i As Integer 'Counter.
-        Dim fn As Short 'to hold the file number of the .DES file.
         Dim Count As Short 'A count of the number of non-blank descriptions deleted.
 
         On Error GoTo WarningErrorHandler
@@ -205,6 +201,34 @@ WarningErrorHandler:
         "Continue?", CType(vbYesNo + vbQuestion + vbCritical, _
         MsgBoxStyle), "Delete Current Text")
         If Response = vbNo Then Exit Sub
+
+        Count = DeleteAllCurrentText()
+
+        MsgBox(Count.ToString & " Descriptive texts deleted!")
+
+        Exit Sub
+
+        'Come here if there is a problem.
+WarningErrorHandler:
+
+        ' FileClose with no argument closes every file opened with FileOpen, including fn.
+        FileClose() 'Just incase.
+
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+
+        SaveErrorInfo(Err.Description, "", Me.Name, _
+               sender.name) 'Inputs error and project info.
+        Exit Sub
+    End Sub
+
+    ''' <summary>The work of Edit > Delete All Current Text: blanks the descriptive text of each record
+    ''' after the first; returns how many records had text.</summary>
+    Friend Function DeleteAllCurrentText() As Short
+        Dim DescRecordLength As Integer 'To hold the length of one .DES file record.
+        Dim NumRecs As Integer 'The number of description records in the .des file.
+        Dim i As Integer 'Counter.
+        Dim fn As Short 'to hold the file number of the .DES file.
+        Dim Count As Short 'A count of the number of non-blank descriptions deleted.
 
         'Get record length for Des File.
         DescRecordLength = Len(Desc)
@@ -237,37 +261,43 @@ WarningErrorHandler:
 
         FileClose(fn)
 
-        MsgBox(Count.ToString & " Descriptive texts deleted!")
-
-        Exit Sub
-
-        'Come here if there is a problem.
-WarningErrorHandler:
-
-        ' FileClose with no argument closes every file opened with FileOpen, including fn.
-        FileClose() 'Just incase.
-
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-
-        SaveErrorInfo(Err.Description, "", Me.Name, _
-               sender.name) 'Inputs error and project info.
-        Exit Sub
-    End Sub
+        Return Count
+    End Function
 
     <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoOptimization)>
     Private Sub mnuRemoveAliases_Click(ByVal sender As Object, ByVal E As System.EventArgs) Handles _
     mnuRemoveAlias.Click
         ' removes all aliases in the current des file
 
-        Dim Fn As Short
-        Dim NumRecs As Integer
-        Dim BLen As Integer
-        Dim x As Integer
         Dim count As Integer
 
         On Error GoTo WarningErrorHandler
 
         If Not File.Exists(DesFile) Then MsgBox("Please open a .des file!") : Exit Sub
+
+        count = RemoveAllAliases()
+
+        MsgBox(count.ToString & " Aliases removed.")
+        Exit Sub
+
+WarningErrorHandler:
+
+        FileClose()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+
+        SaveErrorInfo(Err.Description, "", Me.Name, _
+               sender.name) 'Inputs error and project info.
+
+    End Sub
+
+    ''' <summary>The work of Remove > Alias: blanks the alias of each record after the first; returns
+    ''' how many records had one.</summary>
+    Friend Function RemoveAllAliases() As Integer
+        Dim Fn As Short
+        Dim NumRecs As Integer
+        Dim BLen As Integer
+        Dim x As Integer
+        Dim count As Integer
 
         'Get file length.
         BLen = Len(Desc)
@@ -300,18 +330,8 @@ WarningErrorHandler:
             FileClose(Fn)
         End If
 
-        MsgBox(count.ToString & " Aliases removed.")
-        Exit Sub
-
-WarningErrorHandler:
-
-        FileClose()
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-
-        SaveErrorInfo(Err.Description, "", Me.Name, _
-               sender.name) 'Inputs error and project info.
-
-    End Sub
+        Return count
+    End Function
 
     <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoOptimization)>
     Private Sub mnuNGSToolsListStatesAndCounties_Click(sender As Object, e As EventArgs) Handles mnuNGSToolsListStatesAndCounties.Click
@@ -444,14 +464,33 @@ WarningErrorHandler:
     Private Sub mnuRemOrigSetData_Click(sender As Object, e As EventArgs) Handles mnuRemOrigSetData.Click
         ' removes the original monumentation set data (agency, date and COP)
 
-        Dim fnum As Short
-        Dim numrecs As Integer
-        Dim dlen As Integer
-        Dim rnum As Integer
         Dim strList As String = ""
 
 
         On Error GoTo WarningErrorHandler
+
+        RemoveOriginalSettingData()
+
+        MsgBox("Done.")
+        Exit Sub
+
+WarningErrorHandler:
+
+        FileClose()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+
+        SaveErrorInfo(Err.Description, "", Me.Name, _
+                    sender.name) 'Inputs error and project info.
+
+    End Sub
+
+    ''' <summary>The work of Remove > Original Setting Data: blanks the setting agency, date and COP
+    ''' of each record after the first.</summary>
+    Friend Sub RemoveOriginalSettingData()
+        Dim fnum As Short
+        Dim numrecs As Integer
+        Dim dlen As Integer
+        Dim rnum As Integer
 
         ' Get file length.
         dlen = Len(Desc)
@@ -475,18 +514,6 @@ WarningErrorHandler:
 
         ' With no argument this closes every file opened with FileOpen, not just fnum.
         FileClose()
-
-        MsgBox("Done.")
-        Exit Sub
-
-WarningErrorHandler:
-
-        FileClose()
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-
-        SaveErrorInfo(Err.Description, "", Me.Name, _
-                    sender.name) 'Inputs error and project info.
-
     End Sub
 
 End Class

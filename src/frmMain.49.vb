@@ -341,12 +341,35 @@ ErrHandler:
     End Sub
     Private Sub MnuRemSetClassForLandmks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRemSetClassForLandmks.Click
         Dim sline As String = ""
-        Dim RecNum, NumRecs, RecLen As Integer, FinNum As Short
         Dim i As Integer
 
         On Error GoTo ErrHandler
 
         Cursor.Current = Cursors.WaitCursor
+
+        i = RemoveSettingClassForLandmarks()
+
+        Cursor.Current = Cursors.Default
+        PB.Visible = False
+        sbStatusBar.Items(0).Text = "Done."
+
+        MsgBox(i.ToString & " Removed")
+        Exit Sub
+
+ErrHandler:
+        FileClose()
+        Cursor.Current = Cursors.Default
+        PB.Visible = False
+        MsgBox(Err.Description & vbCrLf & sline, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, "", Me.Name, sender.name) 'always log the error
+
+    End Sub
+
+    ''' <summary>The work of Remove > Setting Class for Landmarks: blanks the setting class and its
+    ''' phrase of each landmark (marker code above 0); returns how many had a setting class.</summary>
+    Friend Function RemoveSettingClassForLandmarks() As Integer
+        Dim RecNum, NumRecs, RecLen As Integer, FinNum As Short
+        Dim i As Integer
 
         RecLen = Len(Desc) 'only have to do once
         NumRecs = CInt(FileLen(DesFile) / RecLen)
@@ -384,20 +407,8 @@ ErrHandler:
 
         '****close the file in use
         FileClose()
-        Cursor.Current = Cursors.Default
-        PB.Visible = False
-        sbStatusBar.Items(0).Text = "Done."
 
-        MsgBox(i.ToString & " Removed")
-        Exit Sub
-
-ErrHandler:
-        FileClose()
-        Cursor.Current = Cursors.Default
-        PB.Visible = False
-        MsgBox(Err.Description & vbCrLf & sline, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, "", Me.Name, sender.name) 'always log the error
-
-    End Sub
+        Return i
+    End Function
 
 End Class

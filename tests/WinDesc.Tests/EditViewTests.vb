@@ -308,6 +308,34 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub RemovalsBlankTheirFields()
+        Dim f As String = CheckedSite()
+        Dim st As Short, err As String = ""
+        For Each s As Short In {3S, 5S, 7S}
+            ReadRecord(f, st, s)
+            Desc.Alias_Renamed = If(s = 3, "OLD NAME", "")
+            Desc.MonAgcySymbol = "USGS" : Desc.MonDate = "19340615" : Desc.MonCOP = "XX" : Desc.County = "FREDERICK"
+            If s = 7 Then Desc.Designation = "K 123 USGS 1934"
+            WriteRecord(f, s, False, err)
+        Next
+        Dim m As New frmMain, rpt As String = Path.Combine(Dir, "site-chgdes.rpt")
+        Assert.Equal(3S, m.DeleteAllCurrentText())
+        Assert.Equal(1, m.RemoveAllAliases())
+        Assert.Equal(1, m.RemoveSettingClassForLandmarks())
+        m.ChangeDesignations(FreeFile(), CInt(FileLen(f) / Len(Desc)), Len(Desc), "", rpt, err)
+        m.RemoveOriginalSettingData()
+        Assert.Equal("", err)
+        Assert.Contains("K 123 USGS 1934", File.ReadAllText(rpt))
+        Assert.Equal("K 123", Designation(7))
+        Assert.Equal("99", Trim(RemNull(Desc.SurfSet)))
+        Assert.Equal("", Trim(RemNull(Desc.DescriptiveText & Desc.MonAgcySymbol & Desc.MonDate & Desc.MonCOP)))
+        ReadRecord(f, st, 5)
+        Assert.Equal("", Trim(RemNull(Desc.SurfSet)))
+        ReadRecord(f, st, 3)
+        Assert.Equal("", Trim(RemNull(Desc.Alias_Renamed)))
+    End Sub
+
+    <Fact>
     Public Sub ViewerReopensWhereItWasLeft()
         gblMonitors = Screen.AllScreens.Length
         Dim f As New frmEdit With {.Name = "frmViewItTest"}
