@@ -377,14 +377,8 @@ ErrHand:
 
     Private Sub mnuFindWordHistText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFindWordHistText.Click
         On Error GoTo ErrHand
-        Dim FSize As Integer
-        Dim TotalFiles As Integer
-        Dim TmpFnum As Integer
-        Dim cnt As Integer
         Dim Msg As String = ""
-        Dim sReport As String = ""
         Dim SearchWord As String = ""
-        Dim Tstr As String = ""
 
         If Not File.Exists(DesFile) Then
             MsgBox("Please open a .des file!")
@@ -398,6 +392,27 @@ ErrHand:
         ' InStr compares the strings as given, so the word is upper-cased to match upper-case
         ' text.
         SearchWord = UCase(SearchWord)
+
+        ListWordInHistText(SearchWord)
+        Exit Sub
+
+ErrHand:
+        FileClose()
+        PB.Visible = False
+        MsgBox(Err.Description & vbNewLine & Msg, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, "", Me.Name, "mnuListHHPosInHText.Click")
+        Exit Sub
+    End Sub
+
+    ''' <summary>The work of NGS Tools > List > Word in Historical Text for the word asked: the marks
+    ''' whose historical text holds it, in a text viewer.</summary>
+    Friend Sub ListWordInHistText(ByVal SearchWord As String)
+        Dim FSize As Integer
+        Dim TotalFiles As Integer
+        Dim TmpFnum As Integer
+        Dim cnt As Integer
+        Dim sReport As String = ""
+        Dim Tstr As String = ""
 
         FSize = Len(Desc)
         TotalFiles = FileLen(DesFile) / FSize
@@ -422,14 +437,6 @@ ErrHand:
             PB.Visible = False
             Call ViewFile(sReport, False, 0, "Word In Historical Text", "N", False, False, False, "txt")
         End If
-        Exit Sub
-
-ErrHand:
-        FileClose()
-        PB.Visible = False
-        MsgBox(Err.Description & vbNewLine & Msg, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, "", Me.Name, "mnuListHHPosInHText.Click")
-        Exit Sub
     End Sub
 
 End Class

@@ -336,6 +336,15 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub WordInHistoryListsItsMarks()
+        CheckedSite()
+        Call New frmMain().ListWordInHistText("RECOVERED")
+        Dim report As String = Viewer("Word In Historical Text").txtEdit.Text
+        Assert.Equal("5", String.Concat("357".Where(Function(c) report.Contains("000" & c))))
+        Assert.Contains("AA0005  FIVE", report)
+    End Sub
+
+    <Fact>
     Public Sub ViewerReopensWhereItWasLeft()
         gblMonitors = Screen.AllScreens.Length
         Dim f As New frmEdit With {.Name = "frmViewItTest"}
