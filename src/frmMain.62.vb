@@ -180,19 +180,11 @@ WTF1:
     End Sub
 
     Private Sub mnuCheckNewText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCheckNewText.Click
-        Dim I As Integer
-        Dim ArrayC() As String
         Dim RC As Integer
         Dim LD As Integer
-        Dim Fi As Short
-        Dim X As Integer
-        Dim HText As String
-        Dim DText As String
         Dim Tstr As String
         Dim TstrPID As String
 
-        HText = ""
-        DText = ""
         Tstr = ""
         TstrPID = ""
 
@@ -210,6 +202,33 @@ WTF1:
         If RC = 1 Then
             Exit Sub
         End If
+
+        TstrPID = ListHistoryDuplications(RC, LD)
+
+        ViewFile(TstrPID, False, 1, "History Duplications:", "P", False, False, False, "txt")
+        Exit Sub
+
+WTF:
+
+        FileClose()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, "", Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of Check for history duplications: records 2 to RC (of length LD) whose
+    ''' descriptive text equals a segment of their historical text, one line each.</summary>
+    Friend Function ListHistoryDuplications(ByVal RC As Integer, ByVal LD As Integer) As String
+        Dim I As Integer
+        Dim ArrayC() As String
+        Dim Fi As Short
+        Dim X As Integer
+        Dim HText As String
+        Dim DText As String
+        Dim TstrPID As String
+
+        HText = ""
+        DText = ""
+        TstrPID = ""
 
         Fi = FreeFile()
         FileOpen(Fi, DesFile, OpenMode.Random, OpenAccess.ReadWrite, , LD)
@@ -253,15 +272,8 @@ WTF1:
 
         FileClose(Fi)
 
-        ViewFile(TstrPID, False, 1, "History Duplications:", "P", False, False, False, "txt")
-        Exit Sub
-
-WTF:
-
-        FileClose()
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, "", Me.Name, sender.name)
-    End Sub
+        Return TstrPID
+    End Function
 
     Private Sub ForAllPidsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ForAllPidsToolStripMenuItem.Click
         Dim I3 As Integer

@@ -345,6 +345,12 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub HistoryDuplicationIsListed()
+        Dim f As String = CheckedSite()
+        Assert.Equal("0005 AA0005 FIVE" & vbNewLine, New frmMain().ListHistoryDuplications(CInt(FileLen(f) / Len(Desc)), Len(Desc)))
+    End Sub
+
+    <Fact>
     Public Sub ViewerReopensWhereItWasLeft()
         gblMonitors = Screen.AllScreens.Length
         Dim f As New frmEdit With {.Name = "frmViewItTest"}
