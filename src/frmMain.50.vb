@@ -304,12 +304,6 @@ ErrHandler:
 
     Private Sub mnuListRecByAgcy_Click(sender As System.Object, e As System.EventArgs) Handles mnuListRecByAgcy.Click
         'list recoveries by agency
-        Dim BB1() As String
-        Dim F As Short
-        Dim R As Integer
-        Dim RecLen As Integer
-        Dim X As Integer
-        Dim Rpt As String = ""
         Dim Agency As String = ""
 
         On Error GoTo ErrHandler
@@ -322,6 +316,25 @@ ErrHandler:
             MsgBox("Please open a .des file!")
             Exit Sub
         End If
+
+        ListRecoveriesByAgency(Agency)
+        Exit Sub
+
+ErrHandler:
+        FileClose()
+        MsgBox(Err.Description, vbExclamation)
+        SaveErrorInfo(Err.Description, "", Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of NGS Tools > List > Recoveries by Agency for the agency asked: the records it
+    ''' recovered, with their e-mail addresses, in a text viewer.</summary>
+    Friend Sub ListRecoveriesByAgency(ByVal Agency As String)
+        Dim BB1() As String
+        Dim F As Short
+        Dim R As Integer
+        Dim RecLen As Integer
+        Dim X As Integer
+        Dim Rpt As String = ""
 
         RecLen = Len(Desc)
         R = CInt(FileLen(DesFile) / RecLen)
@@ -346,12 +359,6 @@ ErrHandler:
             ViewFile(Rpt, False, 0, "Recoveries by Agency", "N", False, False, False, "txt")
 
         End If
-        Exit Sub
-
-ErrHandler:
-        FileClose()
-        MsgBox(Err.Description, vbExclamation)
-        SaveErrorInfo(Err.Description, "", Me.Name, sender.name)
     End Sub
 
 End Class

@@ -351,6 +351,19 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub RecoveriesOfTheAgencyAreListed()
+        Dim f As String = CheckedSite()
+        Dim st As Short, err As String = ""
+        ReadRecord(f, st, 5)
+        Desc.RcvrAgcySymbol = "USGS"
+        WriteRecord(f, 5, False, err)
+        Call New frmMain().ListRecoveriesByAgency("NGS")
+        Dim report As String = Viewer("Recoveries by Agency").txtEdit.Text
+        Assert.Equal("37", String.Concat("357".Where(Function(c) report.Contains("000" & c))))
+        Assert.Contains("someone@gmail.com", report)
+    End Sub
+
+    <Fact>
     Public Sub ViewerReopensWhereItWasLeft()
         gblMonitors = Screen.AllScreens.Length
         Dim f As New frmEdit With {.Name = "frmViewItTest"}
