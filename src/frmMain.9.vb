@@ -268,6 +268,18 @@ ErrHand:
     End Sub
 
     Public Sub mnuExportCounty_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExportCounty.Click
+        On Error GoTo ErrHand
+        ExportCountyFile()
+        MsgBox("Done!")
+        Exit Sub
+ErrHand:
+        FileSystem.FileClose()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, "", Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of DevTools > Export > County File: one line a mark with a county, into CTFile.</summary>
+    Friend Sub ExportCountyFile()
         Dim NumMrks As Integer
         Dim item As Integer
         Dim f As Short
@@ -276,7 +288,6 @@ ErrHand:
         Dim RejFile As Short
         Dim offset As String = ""
 
-        On Error GoTo ErrHand
         NumMrks = Len(Desc)
         TotRec = FileSystem.FileLen(DesFile) / NumMrks
         RejFile = FreeFile()
@@ -303,12 +314,6 @@ ErrHand:
             End If
         Next item
         FileSystem.FileClose()
-        MsgBox("Done!")
-        Exit Sub
-ErrHand:
-        FileSystem.FileClose()
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, "", Me.Name, sender.name)
     End Sub
 
     Public Sub mnuExportCSV_Click(ByVal sender As Object,
