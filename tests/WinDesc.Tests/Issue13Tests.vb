@@ -271,4 +271,14 @@ Public Class Issue13Tests
         Assert.Equal({"HV0047|3.0|3.7"}, File.ReadAllLines(Path.Combine(Dir, att)))
         Assert.Equal({"job1.dsc", "  0001  HV0047    10FT  12FT"}, File.ReadAllLines(Path.Combine(Dir, rpt)))
     End Sub
+
+    <Fact>
+    Public Sub CountyFileListsTheMarksWithACountyAndTheirCountyCode()
+        MakeDes(Path.Combine(Dir, "cty.des"), "1|AB1001|ONE", "2|AB1002|TWO")
+        Edit(1, "State=MD", "County=MONTGOMERY", "Hemi1=N", "Latitude=390101.1", "Hemi2=W", "Longitude=0770202.2")
+        CTFile = Path.Combine(Dir, "cty-ct.txt")
+        Dim m As New frmMain
+        m.ExportCountyFile()
+        Assert.Equal({"AB1001|ONE|N390101.1|W0770202.2|MD|031"}, File.ReadAllLines(CTFile))
+    End Sub
 End Class
