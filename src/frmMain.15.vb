@@ -185,27 +185,16 @@ ErrHand:
     ''' </summary>
     Public Sub mnuGetHistText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGetHistText.Click
         Dim sHRs() As String
-        Dim sT() As String
         Dim sPids() As String
-        Dim ts() As String
 
         Dim bDeleteMatches As Boolean
         Dim sErrMsg As String = ""
         Dim iTot As Integer
-        Dim i As Integer
-        Dim sTemp As String = ""
-        Dim sTempLine As String = ""
         Dim sWarnMsg As String = ""
         Dim sDes As String = ""
-        Dim sPR As String = ""
         Dim nDeleted As Short
-        Dim nRecordSize As Integer
-        Dim nRecordCount As Integer
-        Dim desfilenum As Short
-        Dim nDesig As Integer
         Dim nSum As Short
 
-        ReDim sT(0)
         ReDim sHRs(0)
         ReDim sPids(0)
 
@@ -235,104 +224,7 @@ ErrHand:
         Else
             sbStatusBar.Items(0).Text = "Get text for " & iTot.ToString & " Pids..."
 
-            Call GetIntHistTextForAll(sHRs, sT, gblTimeOut, sErrMsg, True)
-            ' A partial download is still written to the file, but the warning is shown instead of
-            ' the counts.
-            If InStr(sErrMsg, "Try again later.") > 0 Then
-                sWarnMsg = "Not all historical text retrieved!"
-            End If
-
-            If UBound(sT) = 0 Then GoTo ErrHand
-
-            ATF(gblAppDataFolder & "IDB_Text_Data.txt", sT, "DOS", sErrMsg, 0)
-
-            nRecordSize = Len(Desc)
-            nRecordCount = FileLen(DesFile) / nRecordSize
-            PB.Maximum = nRecordCount
-            PB.Value = 0
-            desfilenum = FreeFile()
-            FileOpen(desfilenum, DesFile, OpenMode.Random, , , nRecordSize)
-            ' Random-access records are numbered from 1. Record 1 is never touched here.
-            For i = 2 To nRecordCount
-                Call ClearDescVariable()
-                FileGet(desfilenum, Desc, i)
-                If Trim(RemNull(Desc.Pid)) <> "" Then
-                    Desc.RecHistory = ""
-                    If Trim(RemNull(Desc.HistoricalText)) = "" Then
-                        For nDesig = LBound(sT) To UBound(sT)
-                            ' Each fetched line starts with the 6-character PID. The
-                            ' pipe-separated fields are date, condition, agency, COP and text, so
-                            ' at least six fields are needed.
-                            If Desc.Pid = VB.Left(sT(nDesig), 6) Then
-                                ts = Split(sT(nDesig), "|")
-                                Desc.RecHistory = Desc.RecHistory & ts(1) & ts(2) & ts(3) & ts(4)
-                                ' RecHistory has already taken the raw fields. A "*" is then
-                                ' replaced by blanks of the field width (8, 1, 6 and 3) so the
-                                ' columns stay aligned.
-                                If Trim(ts(1)) = "*" Then ts(1) = Space(8)
-                                If ts(2) = "*" Then ts(2) = Space(1)
-                                If Trim(ts(3)) = "*" Then ts(3) = Space(6)
-                                If Trim(ts(4)) = "*" Then ts(4) = Space(3)
-                                sPR = sPR & Fmt3(ts(1), 8) & Fmt3(ts(2), 1) & Fmt3(ts(3), 6) & Fmt3(ts(4), 3)
-
-                                ' If a recovery has the same date as this record, the record is
-                                ' flagged not to load.
-                                If Desc.RcvrDate = ts(1) Then
-                                    sTemp = sTemp & Desc.SSNum & " " & Desc.Pid & " " & ts(1) & "  Recovery date matches - marked as no-load." & vbNewLine & vbNewLine
-                                    Desc.LoadThisDesc = "N"
-                                End If
-
-                                ' Descriptive text is cleared only when the user chose Yes and the
-                                ' fetched text is identical after trimming.
-                                If Trim(ts(5)) <> "" And bDeleteMatches Then
-                                    If Trim(ts(5)) = Trim(RemNull(Desc.DescriptiveText)) Then
-                                        sTemp = sTemp & Desc.SSNum & " " & Desc.Pid & " " & ts(1) & " " & Desc.DescriptiveText & vbNewLine & vbNewLine
-                                        Desc.DescriptiveText = ""
-                                        nDeleted = nDeleted + 1
-                                    End If
-                                End If
-                                sTempLine = sTempLine & "----- Report Date: " & ts(1) & "  Cond: " & ts(2)
-                                sTempLine = sTempLine & "  Agency: " & ts(3) & "  COP: " & ts(4) & " -----" & vbNewLine
-                                If ts(5) <> "" Then sTempLine = sTempLine & ts(5) & vbNewLine
-
-                                ' This applies only to files whose name contains "-ma.des". A
-                                ' later S or Z report overwrites an earlier one, so the last one
-                                ' wins.
-                                If InStr(DesFile, "-ma.des") > 0 Then
-                                    If ts(2) = "S" Or ts(2) = "Z" Then
-                                        Desc.MonDate = ts(1)
-                                        Desc.MonAgcySymbol = ts(3)
-                                        Desc.MonCOP = ts(4)
-                                    End If
-                                End If
-
-                            End If
-                        Next
-                        ' Keeps only the last 4900 characters. For example, text of 5200
-                        ' characters loses its first 300, which belong to the earliest-appended
-                        ' reports.
-                        If Len(sTempLine) > 4900 Then sTempLine = VB.Right(sTempLine, 4900)
-                        ' The count is checked before the assignment, because afterwards the field
-                        ' is no longer blank. A record is counted only when it gains non-blank
-                        ' text.
-                        If Trim(RemNull(Desc.HistoricalText)) = "" And Trim(sTempLine) <> "" Then nSum = nSum + 1
-                        Desc.HistoricalText = sTempLine
-                        FilePut(desfilenum, Desc, i)
-                        ' Reset so that the next record does not inherit these reports.
-                        sTempLine = ""
-                    End If
-                End If
-                PB.Value = i
-            Next
-
-            FileClose(desfilenum)
-            Call Compress(DesFile, sErrMsg)
-            If sErrMsg <> "" Then GoTo ErrHand
-            PB.Visible = False
-            ToolStripStatusLabel1.Text = ""
-            Me.Refresh()
-            Cursor.Current = Cursors.Default
-
+            If Not WriteHistTextForAll(sHRs, bDeleteMatches, sErrMsg, sWarnMsg, nSum, nDeleted) Then GoTo ErrHand
 
             If sWarnMsg = "" Then
                 MsgBox(nSum.ToString & " Historical texts retrieved." & vbNewLine & nDeleted.ToString & " Matches deleted.")
@@ -351,6 +243,124 @@ ErrHand:
         MsgBox(Err.Description & vbNewLine & sErrMsg, MsgBoxStyle.Exclamation)
         Call SaveErrorInfo(Err.Description, sErrMsg, Me.Name, CType(sender, Object).name)
     End Sub
+
+    ''' <summary>The work of Get > Historical Text for all PIDs on the PIDs that lack text (sHRs):
+    ''' downloads their recoveries and writes them into the records; False (with sErrMsg) when it
+    ''' stops on an error.</summary>
+    Friend Function WriteHistTextForAll(ByVal sHRs() As String, ByVal bDeleteMatches As Boolean, ByRef sErrMsg As String, ByRef sWarnMsg As String, ByRef nSum As Short, ByRef nDeleted As Short) As Boolean
+        Dim sT() As String
+        Dim ts() As String
+        Dim i As Integer
+        Dim sTemp As String = ""
+        Dim sTempLine As String = ""
+        Dim sPR As String = ""
+        Dim nRecordSize As Integer
+        Dim nRecordCount As Integer
+        Dim desfilenum As Short
+        Dim nDesig As Integer
+
+        ReDim sT(0)
+
+        Call GetIntHistTextForAll(sHRs, sT, gblTimeOut, sErrMsg, True)
+        ' A partial download is still written to the file, but the warning is shown instead of
+        ' the counts.
+        If InStr(sErrMsg, "Try again later.") > 0 Then
+            sWarnMsg = "Not all historical text retrieved!"
+        End If
+
+        If UBound(sT) = 0 Then Return False
+
+        ATF(gblAppDataFolder & "IDB_Text_Data.txt", sT, "DOS", sErrMsg, 0)
+
+        nRecordSize = Len(Desc)
+        nRecordCount = FileLen(DesFile) / nRecordSize
+        PB.Maximum = nRecordCount
+        PB.Value = 0
+        desfilenum = FreeFile()
+        FileOpen(desfilenum, DesFile, OpenMode.Random, , , nRecordSize)
+        ' Random-access records are numbered from 1. Record 1 is never touched here.
+        For i = 2 To nRecordCount
+            Call ClearDescVariable()
+            FileGet(desfilenum, Desc, i)
+            If Trim(RemNull(Desc.Pid)) <> "" Then
+                Desc.RecHistory = ""
+                If Trim(RemNull(Desc.HistoricalText)) = "" Then
+                    For nDesig = LBound(sT) To UBound(sT)
+                        ' Each fetched line starts with the 6-character PID. The
+                        ' pipe-separated fields are date, condition, agency, COP and text, so
+                        ' at least six fields are needed.
+                        If Desc.Pid = VB.Left(sT(nDesig), 6) Then
+                            ts = Split(sT(nDesig), "|")
+                            Desc.RecHistory = Desc.RecHistory & ts(1) & ts(2) & ts(3) & ts(4)
+                            ' RecHistory has already taken the raw fields. A "*" is then
+                            ' replaced by blanks of the field width (8, 1, 6 and 3) so the
+                            ' columns stay aligned.
+                            If Trim(ts(1)) = "*" Then ts(1) = Space(8)
+                            If ts(2) = "*" Then ts(2) = Space(1)
+                            If Trim(ts(3)) = "*" Then ts(3) = Space(6)
+                            If Trim(ts(4)) = "*" Then ts(4) = Space(3)
+                            sPR = sPR & Fmt3(ts(1), 8) & Fmt3(ts(2), 1) & Fmt3(ts(3), 6) & Fmt3(ts(4), 3)
+
+                            ' If a recovery has the same date as this record, the record is
+                            ' flagged not to load.
+                            If Desc.RcvrDate = ts(1) Then
+                                sTemp = sTemp & Desc.SSNum & " " & Desc.Pid & " " & ts(1) & "  Recovery date matches - marked as no-load." & vbNewLine & vbNewLine
+                                Desc.LoadThisDesc = "N"
+                            End If
+
+                            ' Descriptive text is cleared only when the user chose Yes and the
+                            ' fetched text is identical after trimming.
+                            If Trim(ts(5)) <> "" And bDeleteMatches Then
+                                If Trim(ts(5)) = Trim(RemNull(Desc.DescriptiveText)) Then
+                                    sTemp = sTemp & Desc.SSNum & " " & Desc.Pid & " " & ts(1) & " " & Desc.DescriptiveText & vbNewLine & vbNewLine
+                                    Desc.DescriptiveText = ""
+                                    nDeleted = nDeleted + 1
+                                End If
+                            End If
+                            sTempLine = sTempLine & "----- Report Date: " & ts(1) & "  Cond: " & ts(2)
+                            sTempLine = sTempLine & "  Agency: " & ts(3) & "  COP: " & ts(4) & " -----" & vbNewLine
+                            If ts(5) <> "" Then sTempLine = sTempLine & ts(5) & vbNewLine
+
+                            ' This applies only to files whose name contains "-ma.des". A
+                            ' later S or Z report overwrites an earlier one, so the last one
+                            ' wins.
+                            If InStr(DesFile, "-ma.des") > 0 Then
+                                If ts(2) = "S" Or ts(2) = "Z" Then
+                                    Desc.MonDate = ts(1)
+                                    Desc.MonAgcySymbol = ts(3)
+                                    Desc.MonCOP = ts(4)
+                                End If
+                            End If
+
+                        End If
+                    Next
+                    ' Keeps only the last 4900 characters. For example, text of 5200
+                    ' characters loses its first 300, which belong to the earliest-appended
+                    ' reports.
+                    If Len(sTempLine) > 4900 Then sTempLine = VB.Right(sTempLine, 4900)
+                    ' The count is checked before the assignment, because afterwards the field
+                    ' is no longer blank. A record is counted only when it gains non-blank
+                    ' text.
+                    If Trim(RemNull(Desc.HistoricalText)) = "" And Trim(sTempLine) <> "" Then nSum = nSum + 1
+                    Desc.HistoricalText = sTempLine
+                    FilePut(desfilenum, Desc, i)
+                    ' Reset so that the next record does not inherit these reports.
+                    sTempLine = ""
+                End If
+            End If
+            PB.Value = i
+        Next
+
+        FileClose(desfilenum)
+        Call Compress(DesFile, sErrMsg)
+        If sErrMsg <> "" Then Return False
+        PB.Visible = False
+        ToolStripStatusLabel1.Text = ""
+        Me.Refresh()
+        Cursor.Current = Cursors.Default
+
+        Return True
+    End Function
 
     Public Sub mnuGetParent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGetParent.Click
         Dim sErrMsg As String = ""

@@ -158,6 +158,24 @@ Public Class Issue9R2Tests
         Assert.Equal("", msg)
         Assert.Equal({True, False, True}, pids.Select(Function(p) InStr(Join(photos, " "), p) > 0).ToArray)
     End Sub
+
+    <Fact>
+    Public Sub HistoricalTextIsWrittenAndADescriptionMatchingARecoveryDeleted()
+        Marks("ht.des", "1|HV0047|TOWER BASE|382215.12345")
+        Dim st As Short, isNew As Boolean, err As String = ""
+        ReadRecord(DesFile, st, 1)
+        Desc.DescriptiveText = "RECOVERED IN GOOD CONDITION. THE DESCRIPTION IS ADEQUATE. A WITNESS POST WAS SET 1 M EAST OF THE MARK."
+        WriteRecord(DesFile, 1, isNew, err)
+        ' As the handler: the PIDs still without historical text, then the work on them.
+        Dim pids() As String = Nothing, hrs() As String = Nothing, des As String = "", warn As String = "", n As Short, del As Short
+        GetAllPids(DesFile, pids, hrs, des, err, True)
+        Assert.True(New frmMain().WriteHistTextForAll(hrs, True, err, warn, n, del))
+        Assert.Equal({1S, 1S, ""}, {n, del, warn})
+        ReadRecord(DesFile, st, 1)
+        Assert.StartsWith("----- Report Date: 19750612  Cond: S  Agency: CGS     COP: JRM -----" & vbNewLine & "THE STATION IS LOCATED", Desc.HistoricalText)
+        Assert.Contains("----- Report Date: 20100612  Cond: G  Agency: NGS     COP: ABC -----", Desc.HistoricalText)
+        Assert.Equal("", Trim(RemNull(Desc.DescriptiveText)))
+    End Sub
 End Class
 
 ''' <summary>The text window's F7: the mark's datasheet text from the NGS service, in the viewer.</summary>
