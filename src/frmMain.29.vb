@@ -33,38 +33,14 @@ ErrHandler:
         ' gets prompted PID from server, loads IDB, lists its neighbors from server
 
         Dim PIDs() As String
-        Dim Pt() As String
-        Dim Nlats() As String
-        Dim Nlons() As String
-        Dim Neighbors() As String
 
         Dim ErrMsg As String = ""
-        Dim Txt As String = ""
         Dim PidList As String = ""
         Dim Selected As String = ""
-        Dim ReducedList() As String
-        Dim i As Integer
-        Dim Lat1 As Double
-        Dim Lat2 As Double
-        Dim Lon1 As Double
-        Dim Lon2 As Double
-        Dim UBnds As Integer
-        Dim Dist As Double
-        Dim Fwd As Double
-        Dim Bck As Double
-        Dim Nlat As String = ""
-        Dim Nlon As String = ""
-        Dim Line As String = ""
         Dim St As String = ""
         Dim Cnty As String = ""
-        Dim StCo As String = ""
-        Dim fEdit As frmEdit
 
         ReDim PIDs(0)
-        ReDim Nlats(0)
-        ReDim Nlons(0)
-        ReDim Neighbors(0)
-        ReDim ReducedList(0)
 
         On Error GoTo ErrHandler
 
@@ -72,105 +48,7 @@ ErrHandler:
         If isValidPID(Selected) Then
             Call GetIDBData(Selected, PIDs, gblTimeOut, ErrMsg)
             If ErrMsg <> "" Then GoTo ErrHandler
-            PidList = Join(PIDs, "|")
-            Call LoadDescFromIDB(PidList, "", "", True, False, True, False, ErrMsg)
-
-            If Not IsFormLoaded("frmNeighbors") Then
-                fEdit = New frmEdit
-                fEdit.Name = "frmNeighbors"
-            End If
-
-            Nlats(0) = Desc.Latitude
-            Nlons(0) = Desc.Longitude
-
-            Call GetNeighborsForAllJSON(Nlats, Nlons, Neighbors, ErrMsg, True)
-            Lat1 = DMSToRad(Nlats(0))
-            Lon1 = DMSToRad(Nlons(0))
-
-            Call GetStateCo(Desc.State, Trim(Desc.County), StCo)
-
-            ' Each header must list its first three columns in the same order as the rows built
-            ' below for the same option.
-            If Not mnuOptUID.Checked Then
-                PidList = "Neighbors of ssn:  " & Desc.SSNum _
-& vbCrLf & "PID   | KM  |DIRECTION|" _
-& Fmt3("DESIGNATION", 50) & "|SET BY|DATE SET|M |S |C|REC_BY|DATE REC|ST|CNT|" _
-& "STAMPING" _
-& vbCrLf & New String("-"c, 132) _
-& vbCrLf & Desc.Pid & "|" & Space(5) & "|" & Space(9) & "|"
-            Else
-                PidList = "Neighbors of ssn:  " & Desc.SSNum _
-& vbCrLf & "PID   |VMNUM |UID     |" _
-& Fmt3("DESIGNATION", 50) & "|SET BY|DATE SET|M |S |C|REC_BY|DATE REC|ST|CNT|" _
-& "STAMPING" _
-& vbCrLf & New String("-"c, 132) _
-& vbCrLf & Desc.Pid & "|" & Fmt3(Desc.VMNum, 6) & "|" & Fmt3(Desc.UID, 8) & "|"
-            End If
-            PidList &= Fmt3(Desc.Designation, 50) & "|" & _
-Fmt3(Desc.MonAgcySymbol, 6) & "|" & Fmt3(Desc.MonDate, 8) & "|" & _
-Fmt3(Desc.SurfMkr, 2) & "|" & Fmt3(Desc.SurfSet, 2) & "|" & Fmt3(Desc.Condition, 1) & "|" & _
-Fmt3(Desc.RcvrAgcySymbol, 6) & "|" & Fmt3(Desc.RcvrDate, 8) & "|" & _
-Fmt3(Desc.State, 2) & "|" & Fmt3(StCo, 3) & "|" & _
-Fmt3(Desc.Stamping, 30) _
-& vbCrLf & New String("-"c, 132) & vbCrLf
-
-            Txt = Neighbors(0)
-            Neighbors = Split(Txt, vbCrLf)
-            For i = LBound(Neighbors) To UBound(Neighbors)
-                Pt = Split(Neighbors(i), "|")
-                ' Only neighbor rows (17 fields, led by a "|") are reformatted. Other lines pass
-                ' through unchanged, and blank ones are dropped later.
-                If UBound(Pt) = 16 Then
-                    ' Field 15 starts with a hemisphere letter. Dropping it and adding "-" for "S"
-                    ' gives a signed latitude for DMSToRad.
-                    Nlat = Mid(Pt(15), 2)
-                    If Strings.Left(Pt(15), 1) = "S" Then Nlat = "-" & Nlat
-                    Nlon = Mid(Pt(16), 2)
-                    Lat2 = DMSToRad(Nlat)
-                    Lon2 = DMSToRad(Nlon)
-
-                    If Not mnuOptUID.Checked Then
-                        ' Both longitudes are negated the same way, so the two points use one sign
-                        ' convention.
-                        Call GeoInv2(Lat1, -Lon1, Lat2, -Lon2, Fwd, Bck, Dist, ErrMsg)
-                        Call RadToDMS(Fwd, Line, 3, 0, False, True)
-                        ' Under one metre the bearing carries no meaning, so a fixed zero bearing
-                        ' is shown.
-                        If Dist < 1 Then Line = "000-00-00"
-                        ' Metres become kilometres with three decimals, e.g. 2500 m gives "2.500".
-                        Neighbors(i) = Fmt3(Pt(1), 6) & "|" & _
-(Dist / 1000).ToString("0.000") & "|" & _
-Fmt3(Line, 9) & "|"
-                    Else
-                        Neighbors(i) = Fmt3(Pt(1), 6) & "|" & Fmt3(Pt(2), 6) & "|" & Fmt3(Pt(3), 8) & "|"
-                    End If
-                    Neighbors(i) &= Fmt3(Pt(4), 50) & "|" & Fmt3(Pt(5), 6) & "|" & Fmt3(Pt(6), 8) & "|" & _
-                    Fmt3(Pt(7), 2) & "|" & Fmt3(Pt(8), 2) & "|" & Fmt3(Pt(9), 1) & "|" & _
-                    Fmt3(Pt(10), 6) & "|" & Fmt3(Pt(11), 8) & "|" & Fmt3(Pt(12), 2) & "|" & _
-                    Fmt3(Pt(13), 3) & "|" & Fmt3(Pt(14), 30)
-                End If
-            Next i
-
-            Call RemBlanksInArray(Neighbors, ReducedList, ErrMsg)
-            Call SortStringList(ReducedList, 8)
-
-            UBnds = UBound(ReducedList)
-
-            PidList &= Join(ReducedList, vbCrLf)
-
-            fEdit.WindowState = FormWindowState.Normal
-            ' Height grows 15 per listed neighbour, e.g. 10 rows give UBnds 9 and (9 + 13) * 15 =
-            ' 330.
-            fEdit.SizeForm(1188, (UBnds + 13) * 15, True, True, False)
-            With fEdit
-                .txtEdit.Text = PidList
-                .EditFileMode = "PID"
-                .EditFileName = ""
-                .ChangesNotSaved = False
-                .Text = "Neighbors For " & Desc.Designation
-                .Show()
-                If .Tag = "Canceled" Then Exit Sub
-            End With
+            If Not ListNeighborsByPID(PIDs, PidList, ErrMsg) Then Exit Sub
         Else
             MsgBox("Invalid PID.", vbExclamation)
         End If
@@ -185,6 +63,139 @@ ErrHandler:
         MsgBox(Err.Description & vbCrLf & ErrMsg, vbExclamation)
         SaveErrorInfo(Err.Description, ErrMsg, Me.Name, sender.name)
     End Sub
+
+    ''' <summary>The work of DevTools > Neighbors by PID on the mark's IDB record (PIDs): loads
+    ''' it, downloads its neighbors and lists them with distance and direction in a new viewer
+    ''' (PidList holds the listing); False when the viewer was canceled.</summary>
+    Friend Function ListNeighborsByPID(ByVal PIDs() As String, ByRef PidList As String, ByRef ErrMsg As String) As Boolean
+        Dim Pt() As String
+        Dim Nlats() As String
+        Dim Nlons() As String
+        Dim Neighbors() As String
+        Dim Txt As String = ""
+        Dim ReducedList() As String
+        Dim i As Integer
+        Dim Lat1 As Double
+        Dim Lat2 As Double
+        Dim Lon1 As Double
+        Dim Lon2 As Double
+        Dim UBnds As Integer
+        Dim Dist As Double
+        Dim Fwd As Double
+        Dim Bck As Double
+        Dim Nlat As String = ""
+        Dim Nlon As String = ""
+        Dim Line As String = ""
+        Dim StCo As String = ""
+        Dim fEdit As frmEdit
+
+        ReDim Nlats(0)
+        ReDim Nlons(0)
+        ReDim Neighbors(0)
+        ReDim ReducedList(0)
+
+        PidList = Join(PIDs, "|")
+        Call LoadDescFromIDB(PidList, "", "", True, False, True, False, ErrMsg)
+
+        If Not IsFormLoaded("frmNeighbors") Then
+            fEdit = New frmEdit
+            fEdit.Name = "frmNeighbors"
+        End If
+
+        Nlats(0) = Desc.Latitude
+        Nlons(0) = Desc.Longitude
+
+        Call GetNeighborsForAllJSON(Nlats, Nlons, Neighbors, ErrMsg, True)
+        Lat1 = DMSToRad(Nlats(0))
+        Lon1 = DMSToRad(Nlons(0))
+
+        Call GetStateCo(Desc.State, Trim(Desc.County), StCo)
+
+        ' Each header must list its first three columns in the same order as the rows built
+        ' below for the same option.
+        If Not mnuOptUID.Checked Then
+            PidList = "Neighbors of ssn:  " & Desc.SSNum _
+& vbCrLf & "PID   | KM  |DIRECTION|" _
+& Fmt3("DESIGNATION", 50) & "|SET BY|DATE SET|M |S |C|REC_BY|DATE REC|ST|CNT|" _
+& "STAMPING" _
+& vbCrLf & New String("-"c, 132) _
+& vbCrLf & Desc.Pid & "|" & Space(5) & "|" & Space(9) & "|"
+        Else
+            PidList = "Neighbors of ssn:  " & Desc.SSNum _
+& vbCrLf & "PID   |VMNUM |UID     |" _
+& Fmt3("DESIGNATION", 50) & "|SET BY|DATE SET|M |S |C|REC_BY|DATE REC|ST|CNT|" _
+& "STAMPING" _
+& vbCrLf & New String("-"c, 132) _
+& vbCrLf & Desc.Pid & "|" & Fmt3(Desc.VMNum, 6) & "|" & Fmt3(Desc.UID, 8) & "|"
+        End If
+        PidList &= Fmt3(Desc.Designation, 50) & "|" & _
+Fmt3(Desc.MonAgcySymbol, 6) & "|" & Fmt3(Desc.MonDate, 8) & "|" & _
+Fmt3(Desc.SurfMkr, 2) & "|" & Fmt3(Desc.SurfSet, 2) & "|" & Fmt3(Desc.Condition, 1) & "|" & _
+Fmt3(Desc.RcvrAgcySymbol, 6) & "|" & Fmt3(Desc.RcvrDate, 8) & "|" & _
+Fmt3(Desc.State, 2) & "|" & Fmt3(StCo, 3) & "|" & _
+Fmt3(Desc.Stamping, 30) _
+& vbCrLf & New String("-"c, 132) & vbCrLf
+
+        Txt = Neighbors(0)
+        Neighbors = Split(Txt, vbCrLf)
+        For i = LBound(Neighbors) To UBound(Neighbors)
+            Pt = Split(Neighbors(i), "|")
+            ' Only neighbor rows (17 fields, led by a "|") are reformatted. Other lines pass
+            ' through unchanged, and blank ones are dropped later.
+            If UBound(Pt) = 16 Then
+                ' Field 15 starts with a hemisphere letter. Dropping it and adding "-" for "S"
+                ' gives a signed latitude for DMSToRad.
+                Nlat = Mid(Pt(15), 2)
+                If Strings.Left(Pt(15), 1) = "S" Then Nlat = "-" & Nlat
+                Nlon = Mid(Pt(16), 2)
+                Lat2 = DMSToRad(Nlat)
+                Lon2 = DMSToRad(Nlon)
+
+                If Not mnuOptUID.Checked Then
+                    ' Both longitudes are negated the same way, so the two points use one sign
+                    ' convention.
+                    Call GeoInv2(Lat1, -Lon1, Lat2, -Lon2, Fwd, Bck, Dist, ErrMsg)
+                    Call RadToDMS(Fwd, Line, 3, 0, False, True)
+                    ' Under one metre the bearing carries no meaning, so a fixed zero bearing
+                    ' is shown.
+                    If Dist < 1 Then Line = "000-00-00"
+                    ' Metres become kilometres with three decimals, e.g. 2500 m gives "2.500".
+                    Neighbors(i) = Fmt3(Pt(1), 6) & "|" & _
+(Dist / 1000).ToString("0.000") & "|" & _
+Fmt3(Line, 9) & "|"
+                Else
+                    Neighbors(i) = Fmt3(Pt(1), 6) & "|" & Fmt3(Pt(2), 6) & "|" & Fmt3(Pt(3), 8) & "|"
+                End If
+                Neighbors(i) &= Fmt3(Pt(4), 50) & "|" & Fmt3(Pt(5), 6) & "|" & Fmt3(Pt(6), 8) & "|" & _
+                Fmt3(Pt(7), 2) & "|" & Fmt3(Pt(8), 2) & "|" & Fmt3(Pt(9), 1) & "|" & _
+                Fmt3(Pt(10), 6) & "|" & Fmt3(Pt(11), 8) & "|" & Fmt3(Pt(12), 2) & "|" & _
+                Fmt3(Pt(13), 3) & "|" & Fmt3(Pt(14), 30)
+            End If
+        Next i
+
+        Call RemBlanksInArray(Neighbors, ReducedList, ErrMsg)
+        Call SortStringList(ReducedList, 8)
+
+        UBnds = UBound(ReducedList)
+
+        PidList &= Join(ReducedList, vbCrLf)
+
+        fEdit.WindowState = FormWindowState.Normal
+        ' Height grows 15 per listed neighbour, e.g. 10 rows give UBnds 9 and (9 + 13) * 15 =
+        ' 330.
+        fEdit.SizeForm(1188, (UBnds + 13) * 15, True, True, False)
+        With fEdit
+            .txtEdit.Text = PidList
+            .EditFileMode = "PID"
+            .EditFileName = ""
+            .ChangesNotSaved = False
+            .Text = "Neighbors For " & Desc.Designation
+            .Show()
+            If .Tag = "Canceled" Then Return False
+        End With
+
+        Return True
+    End Function
 
     Public Sub mnuListPhotoIDB_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuListPhotosOnServer.Click
         ' List all photos on the photo server for all loaded PIDs.

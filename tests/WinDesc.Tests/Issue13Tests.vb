@@ -281,4 +281,22 @@ Public Class Issue13Tests
         m.ExportCountyFile()
         Assert.Equal({"AB1001|ONE|N390101.1|W0770202.2|MD|031"}, File.ReadAllLines(CTFile))
     End Sub
+
+    <Fact>
+    Public Sub NeighborsByPidAreListedWithDistanceAndDirection()
+        gblTimeOut = 30
+        ' As the handler: the PID's IDB record, then the work on it.
+        Dim pids() As String = Nothing, list As String = "", err As String = ""
+        GetIDBData("HV0047", pids, gblTimeOut, err)
+        Dim m As New frmMain
+        Assert.True(m.ListNeighborsByPID(pids, list, err))
+        Dim v As frmEdit = Viewer("Neighbors For TOWER BASE")
+        Assert.Equal(list, v.txtEdit.Text)
+        v.Close()
+        ' Rows under the second rule, nearest first, each as wide as the mark's own row above it.
+        Dim rows() As String = Split(list, vbCrLf).Skip(5).ToArray
+        Assert.Equal({"HV0047", "HV0048", "HV0049", "HV0050", "HV0052", "HV0041"}, rows.Select(Function(r) Left(r, 6)).ToArray)
+        Assert.Equal("HV0048|0.015|041-58-42|" & "TOWER BASE RM 1".PadRight(50) & "|CGS   |19750612|DR|07|S|      |        |MD|045|" & "TOWER BASE NO 1 1975".PadRight(30), rows(1))
+        Assert.All(rows, Sub(r) Assert.Equal(Split(list, vbCrLf)(3).Length, r.Length))
+    End Sub
 End Class
