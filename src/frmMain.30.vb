@@ -6,17 +6,8 @@ Partial Friend Class frmMain
 
     Public Sub mnuMkDesFromRestart_Click(sender As Object, e As EventArgs) Handles mnuMkDesFromRestart.Click
 
-        Dim TmpIDBData() As String, TmpData() As String, TmpPIDs() As String, TmpHData() As String, TmpVData() As String
-        Dim ReadOnlyFile As Boolean
-        Dim y As Short
-        Dim TmpFields() As String
         Dim TmpError As String = ""
-        Dim x As Short
-        Dim TmpPID As String = ""
-        Dim TmpVintage As String = ""
-        Dim CurrRecord As Short
         Dim TmpDir As String = ""
-        Dim TmpInfo As String = ""
         Dim TmpRestartName As String = ""
         Dim TmpString As String = ""
 
@@ -73,9 +64,90 @@ Partial Friend Class frmMain
         POIFile = VB.Left(DesFile, Len(DesFile) - 4) & "_poi.csv"
         CTFile = VB.Left(DesFile, Len(DesFile) - 4) & "-ct.txt"
 
+        If Not MakeDesFromRestart(TmpRestartName, TmpError) Then GoTo ErrorHandler
+
+        ' Load ssn box
+        frmDescription.LoadSSNBox()
+
+        ' Hide progress bar
+        PB.Visible = False
+        ' The editing menus are enabled only after the file has been built and sorted. Any error
+        ' exits before this point.
+        Me.Text = "WINDESC - " & DesFile
+        ' Set forms menu
+        mnuEdit.Enabled = True
+        mnuPrint.Enabled = True
+        mnuView.Enabled = True
+        mnuImport.Enabled = True
+        mnuExport.Enabled = True
+        mnuToolsOpt.Enabled = True
+        mnuToolsMerge.Enabled = True
+        mnuToolsMergedes.Enabled = True
+        mnuSearchAllText.Enabled = True
+        mnuGetPosFrom.Enabled = True
+        mnuGetPIDsLd.Enabled = True
+        mnuGetPIDSRst.Enabled = True
+        mnuRenPhoto.Enabled = True
+        mnuConvToRecvr.Enabled = True
+        mnuViewGE.Enabled = True
+        mnuViewSelMks.Enabled = True
+        mnuAVTowns.Enabled = True
+        mnuAerialViewNeighbors.Enabled = True
+        mnuConv27To83.Enabled = True
+        mnuDiscrepForAll.Enabled = True
+        mnuGet.Enabled = True
+        mnuListPhotosOnServer.Enabled = True
+        mnuNeighborForAll.Enabled = True
+        mnuCompressFile.Enabled = True
+        mnuPlot.Enabled = True
+        mnuSaveAs.Enabled = True
+        mnuChkLoadDates.Enabled = True
+        mnuFormatAll.Enabled = True
+
+
+        frmDataSet.SetUpForm("des")
+        frmDescription.LoadSSNBox()
+
+        ' Clear Geodetic Control Options
+        frmOptions.cboChoices.Items.Clear()
+        frmSelectPoints.lstPoints.Items.Clear()
+
+
+        PB.Visible = False
+        ToolStripStatusLabel1.Text = ""
+        MsgBox("File Created")
+
+        Exit Sub
+
+ErrorHandler:
+        ' FileClose with no arguments closes every file opened through VB file I/O, so an
+        ' interrupted write does not leave the .des open.
+        FileClose()
+        PB.Visible = False
+        ToolStripStatusLabel1.Text = ""
+        MsgBox(Err.Description & Chr(13) & Chr(10) & TmpError, MsgBoxStyle.Exclamation)
+        ' sender.name is late bound and depends on Option Strict Off.
+        SaveErrorInfo(Err.Description, TmpError, Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of DevTools > Create > .des File From Restart File into DesFile: a header
+    ''' record, then one record a PID of the restart file, filled from its IDB data and history;
+    ''' False (with TmpError) when a download stops it.</summary>
+    Friend Function MakeDesFromRestart(ByVal TmpRestartName As String, ByRef TmpError As String) As Boolean
+        Dim TmpIDBData() As String, TmpData() As String, TmpPIDs() As String, TmpHData() As String, TmpVData() As String
+        Dim ReadOnlyFile As Boolean
+        Dim y As Short
+        Dim TmpFields() As String
+        Dim x As Short
+        Dim TmpPID As String = ""
+        Dim TmpVintage As String = ""
+        Dim CurrRecord As Short
+        Dim TmpInfo As String = ""
+        Dim TmpString As String = ""
+
         ' Fill arrays
         FTA(TmpRestartName, TmpData, TmpInfo, TmpError, False)
-        If TmpError <> "" Then GoTo ErrorHandler
+        If TmpError <> "" Then Return False
 
         ' Clear the Description variable
         ClearDescVariable()
@@ -107,15 +179,15 @@ Partial Friend Class frmMain
         GetIDBDataForAllJson(TmpPIDs, TmpIDBData, gblTimeOut, TmpError, False)
         ' Each fetch stops the run on any error text, so no point records are written. The record
         ' 0 already written stays in the file.
-        If TmpError <> "" Then GoTo ErrorHandler
+        If TmpError <> "" Then Return False
 
         ' Get Historical Text
         GetIntHistTextForAll(TmpPIDs, TmpHData, gblTimeOut, TmpError, False)
-        If TmpError <> "" Then GoTo ErrorHandler
+        If TmpError <> "" Then Return False
 
         ' Now get Vertical Data
         GetVDataForAll(TmpPIDs, TmpVData, gblTimeOut, TmpError, False)
-        If TmpError <> "" Then GoTo ErrorHandler
+        If TmpError <> "" Then Return False
 
         ' Now add description info
         For x = LBound(TmpData) To UBound(TmpData)
@@ -219,68 +291,7 @@ Partial Friend Class frmMain
         ' Sort file
         ReIndex(DesFile, TmpError)
 
-        ' Load ssn box
-        frmDescription.LoadSSNBox()
-
-        ' Hide progress bar
-        PB.Visible = False
-        ' The editing menus are enabled only after the file has been built and sorted. Any error
-        ' exits before this point.
-        Me.Text = "WINDESC - " & DesFile
-        ' Set forms menu
-        mnuEdit.Enabled = True
-        mnuPrint.Enabled = True
-        mnuView.Enabled = True
-        mnuImport.Enabled = True
-        mnuExport.Enabled = True
-        mnuToolsOpt.Enabled = True
-        mnuToolsMerge.Enabled = True
-        mnuToolsMergedes.Enabled = True
-        mnuSearchAllText.Enabled = True
-        mnuGetPosFrom.Enabled = True
-        mnuGetPIDsLd.Enabled = True
-        mnuGetPIDSRst.Enabled = True
-        mnuRenPhoto.Enabled = True
-        mnuConvToRecvr.Enabled = True
-        mnuViewGE.Enabled = True
-        mnuViewSelMks.Enabled = True
-        mnuAVTowns.Enabled = True
-        mnuAerialViewNeighbors.Enabled = True
-        mnuConv27To83.Enabled = True
-        mnuDiscrepForAll.Enabled = True
-        mnuGet.Enabled = True
-        mnuListPhotosOnServer.Enabled = True
-        mnuNeighborForAll.Enabled = True
-        mnuCompressFile.Enabled = True
-        mnuPlot.Enabled = True
-        mnuSaveAs.Enabled = True
-        mnuChkLoadDates.Enabled = True
-        mnuFormatAll.Enabled = True
-
-
-        frmDataSet.SetUpForm("des")
-        frmDescription.LoadSSNBox()
-
-        ' Clear Geodetic Control Options
-        frmOptions.cboChoices.Items.Clear()
-        frmSelectPoints.lstPoints.Items.Clear()
-
-
-        PB.Visible = False
-        ToolStripStatusLabel1.Text = ""
-        MsgBox("File Created")
-
-        Exit Sub
-
-ErrorHandler:
-        ' FileClose with no arguments closes every file opened through VB file I/O, so an
-        ' interrupted write does not leave the .des open.
-        FileClose()
-        PB.Visible = False
-        ToolStripStatusLabel1.Text = ""
-        MsgBox(Err.Description & Chr(13) & Chr(10) & TmpError, MsgBoxStyle.Exclamation)
-        ' sender.name is late bound and depends on Option Strict Off.
-        SaveErrorInfo(Err.Description, TmpError, Me.Name, sender.name)
-    End Sub
+        Return True
+    End Function
 
 End Class

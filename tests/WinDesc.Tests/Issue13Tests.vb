@@ -299,4 +299,18 @@ Public Class Issue13Tests
         Assert.Equal("HV0048|0.015|041-58-42|" & "TOWER BASE RM 1".PadRight(50) & "|CGS   |19750612|DR|07|S|      |        |MD|045|" & "TOWER BASE NO 1 1975".PadRight(30), rows(1))
         Assert.All(rows, Sub(r) Assert.Equal(Split(list, vbCrLf)(3).Length, r.Length))
     End Sub
+
+    <Fact>
+    Public Sub DesFromRestartFileTakesEachPidsIdbRecordAndHistory()
+        gblTimeOut = 30
+        Dim rs As String = Path.Combine(Dir, "job2.restart"), err As String = ""
+        File.WriteAllLines(rs, {"0001  HV0047  TOWER BASE", "0002  HV0041  MILL POND", "HEADER LINE"})
+        DesFile = Path.Combine(Dir, "job2.des")
+        Assert.True(New frmMain().MakeDesFromRestart(rs, err))
+        Dim d As DescRecord = Mark(1)
+        Assert.Equal({"0001", "TOWER BASE", "R", "M", "N", "382215.12345", "Y", "N"}, {d.SSNum, Trim(d.Designation), d.DRCode, d.RecCode, d.Hemi1, Trim(d.Latitude), d.Restart, d.LoadThisDesc})
+        Assert.StartsWith("THE STATION IS LOCATED", d.HistoricalText)
+        Assert.Contains(vbCrLf & vbCrLf & "RECOVERED IN GOOD CONDITION.", d.HistoricalText)
+        Assert.Equal({"HV0041", "MILL POND"}, {Mark(2).Pid, Trim(Mark(2).Designation)})
+    End Sub
 End Class
