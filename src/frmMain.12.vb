@@ -15,7 +15,6 @@ Partial Friend Class frmMain
         Dim bChkSupThreeParams As Boolean
         Dim FullPath As String
         Dim InFileNum As Short
-        Dim ErrFileNum As Short
         Dim ErrFileName As String
         Dim Ok As String
         bChkSupThreeParams = mnuSupThreeParChk.Checked
@@ -106,20 +105,7 @@ SkipIDB:
 
         sbStatusBar.Items(0).Text = "Checking D-File..."
 
-        ' InFileNum was closed after the type check, so its number is reused for the full read.
-        FileOpen(InFileNum, OFD1.FileName, OpenMode.Binary)
-
-        ' Drops the last four characters of the path and appends ".err", so "C:\a\b.dsc" writes
-        ' its report to "C:\a\b.err".
-        ErrFileName = Strings.Left(FullPath, Len(FullPath) - 4) & ".err"
-
-        ErrFileNum = FreeFile()
-        FileOpen(ErrFileNum, ErrFileName, OpenMode.Output)
-
-        GetDRecords(InFileNum, ErrFileNum, NumDescriptions, FullPath, Descriptions, bChkSupThreeParams)
-
-        sbStatusBar.Items(0).Text = ""
-        FileClose(InFileNum, ErrFileNum)
+        CheckDFile(FullPath, ErrFileName, NumDescriptions, Descriptions, bChkSupThreeParams)
 
         Cursor.Current = Cursors.Default
 
@@ -150,6 +136,30 @@ ErrHandler:
         MsgBox(Err.Description & vbCrLf & Ok, MsgBoxStyle.Exclamation, "Check .dsc File")
         SaveErrorInfo(Err.Description, Ok, Me.Name, sender.name)
 
+    End Sub
+
+    ''' <summary>The work of Check > D-File on the chosen D-file (FullPath) with the IDB lines of
+    ''' its PIDs: checks its records into ErrFileName (the .dsc's name with .err) and counts them in
+    ''' NumDescriptions.</summary>
+    Friend Sub CheckDFile(ByVal FullPath As String, ByRef ErrFileName As String, ByRef NumDescriptions As Short, ByVal Descriptions() As String, ByVal bChkSupThreeParams As Boolean)
+        Dim InFileNum As Short
+        Dim ErrFileNum As Short
+
+        ' The type check closed InFileNum, so FreeFile gives its number again for the full read.
+        InFileNum = FreeFile()
+        FileOpen(InFileNum, FullPath, OpenMode.Binary)
+
+        ' Drops the last four characters of the path and appends ".err", so "C:\a\b.dsc" writes
+        ' its report to "C:\a\b.err".
+        ErrFileName = Strings.Left(FullPath, Len(FullPath) - 4) & ".err"
+
+        ErrFileNum = FreeFile()
+        FileOpen(ErrFileNum, ErrFileName, OpenMode.Output)
+
+        GetDRecords(InFileNum, ErrFileNum, NumDescriptions, FullPath, Descriptions, bChkSupThreeParams)
+
+        sbStatusBar.Items(0).Text = ""
+        FileClose(InFileNum, ErrFileNum)
     End Sub
 
 

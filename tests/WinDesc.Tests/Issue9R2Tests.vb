@@ -176,6 +176,26 @@ Public Class Issue9R2Tests
         Assert.Contains("----- Report Date: 20100612  Cond: G  Agency: NGS     COP: ABC -----", Desc.HistoricalText)
         Assert.Equal("", Trim(RemNull(Desc.DescriptiveText)))
     End Sub
+
+    <Fact>
+    Public Sub DFileCheckReportsADesignationThatDiffersFromTheIdb()
+        Marks("chk.des", "1|HV0047|TOWER BASE 2|382215.12345")
+        Dim dsc As String = Path.Combine(Dir, "chk.dsc"), err As String = "", rpt As String = "", st As Short, isNew As Boolean
+        ReadRecord(DesFile, st, 1)
+        Desc.RcvrAgcySymbol = "NGS"
+        WriteRecord(DesFile, 1, isNew, err)
+        ExportDscFile(DesFile, {"", "0001 TOWER BASE 2"}, dsc)
+        ' As the handler: the D-file's PIDs and their IDB lines, then the check.
+        Dim pids() As String = Nothing, n As Short, idb() As String = Nothing
+        GetPIDsFromDFile(dsc, pids, n, err)
+        GetIDBDataForAllJson(pids, idb, gblTimeOut, err, False)
+        Assert.Equal("", err)
+        dtFirstObs = #1/15/2024#
+        Call New frmMain().CheckDFile(dsc, rpt, n, idb, False)
+        Assert.Equal(Path.Combine(Dir, "chk.err"), rpt)
+        Assert.Equal({"SSN 0001  HV0047  TOWER BASE 2", "    ERROR: Designation differs from the IDB [TOWER BASE]."}, File.ReadAllLines(rpt))
+        Assert.Equal({1S, 1, 0}, {n, NumErrs, NumWarn})
+    End Sub
 End Class
 
 ''' <summary>The text window's F7: the mark's datasheet text from the NGS service, in the viewer.</summary>
