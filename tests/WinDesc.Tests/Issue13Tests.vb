@@ -271,4 +271,46 @@ Public Class Issue13Tests
         Assert.Equal({"HV0047|3.0|3.7"}, File.ReadAllLines(Path.Combine(Dir, att)))
         Assert.Equal({"job1.dsc", "  0001  HV0047    10FT  12FT"}, File.ReadAllLines(Path.Combine(Dir, rpt)))
     End Sub
+
+    <Fact>
+    Public Sub CountyFileListsTheMarksWithACountyAndTheirCountyCode()
+        MakeDes(Path.Combine(Dir, "cty.des"), "1|AB1001|ONE", "2|AB1002|TWO")
+        Edit(1, "State=MD", "County=MONTGOMERY", "Hemi1=N", "Latitude=390101.1", "Hemi2=W", "Longitude=0770202.2")
+        CTFile = Path.Combine(Dir, "cty-ct.txt")
+        Dim m As New frmMain
+        m.ExportCountyFile()
+        Assert.Equal({"AB1001|ONE|N390101.1|W0770202.2|MD|031"}, File.ReadAllLines(CTFile))
+    End Sub
+
+    <Fact>
+    Public Sub NeighborsByPidAreListedWithDistanceAndDirection()
+        gblTimeOut = 30
+        ' As the handler: the PID's IDB record, then the work on it.
+        Dim pids() As String = Nothing, list As String = "", err As String = ""
+        GetIDBData("HV0047", pids, gblTimeOut, err)
+        Dim m As New frmMain
+        Assert.True(m.ListNeighborsByPID(pids, list, err))
+        Dim v As frmEdit = Viewer("Neighbors For TOWER BASE")
+        Assert.Equal(list, v.txtEdit.Text)
+        v.Close()
+        ' Rows under the second rule, nearest first, each as wide as the mark's own row above it.
+        Dim rows() As String = Split(list, vbCrLf).Skip(5).ToArray
+        Assert.Equal({"HV0047", "HV0048", "HV0049", "HV0050", "HV0052", "HV0041"}, rows.Select(Function(r) Left(r, 6)).ToArray)
+        Assert.Equal("HV0048|0.015|041-58-42|" & "TOWER BASE RM 1".PadRight(50) & "|CGS   |19750612|DR|07|S|      |        |MD|045|" & "TOWER BASE NO 1 1975".PadRight(30), rows(1))
+        Assert.All(rows, Sub(r) Assert.Equal(Split(list, vbCrLf)(3).Length, r.Length))
+    End Sub
+
+    <Fact>
+    Public Sub DesFromRestartFileTakesEachPidsIdbRecordAndHistory()
+        gblTimeOut = 30
+        Dim rs As String = Path.Combine(Dir, "job2.restart"), err As String = ""
+        File.WriteAllLines(rs, {"0001  HV0047  TOWER BASE", "0002  HV0041  MILL POND", "HEADER LINE"})
+        DesFile = Path.Combine(Dir, "job2.des")
+        Assert.True(New frmMain().MakeDesFromRestart(rs, err))
+        Dim d As DescRecord = Mark(1)
+        Assert.Equal({"0001", "TOWER BASE", "R", "M", "N", "382215.12345", "Y", "N"}, {d.SSNum, Trim(d.Designation), d.DRCode, d.RecCode, d.Hemi1, Trim(d.Latitude), d.Restart, d.LoadThisDesc})
+        Assert.StartsWith("THE STATION IS LOCATED", d.HistoricalText)
+        Assert.Contains(vbCrLf & vbCrLf & "RECOVERED IN GOOD CONDITION.", d.HistoricalText)
+        Assert.Equal({"HV0041", "MILL POND"}, {Mark(2).Pid, Trim(Mark(2).Designation)})
+    End Sub
 End Class

@@ -158,6 +158,44 @@ Public Class Issue9R2Tests
         Assert.Equal("", msg)
         Assert.Equal({True, False, True}, pids.Select(Function(p) InStr(Join(photos, " "), p) > 0).ToArray)
     End Sub
+
+    <Fact>
+    Public Sub HistoricalTextIsWrittenAndADescriptionMatchingARecoveryDeleted()
+        Marks("ht.des", "1|HV0047|TOWER BASE|382215.12345")
+        Dim st As Short, isNew As Boolean, err As String = ""
+        ReadRecord(DesFile, st, 1)
+        Desc.DescriptiveText = "RECOVERED IN GOOD CONDITION. THE DESCRIPTION IS ADEQUATE. A WITNESS POST WAS SET 1 M EAST OF THE MARK."
+        WriteRecord(DesFile, 1, isNew, err)
+        ' As the handler: the PIDs still without historical text, then the work on them.
+        Dim pids() As String = Nothing, hrs() As String = Nothing, des As String = "", warn As String = "", n As Short, del As Short
+        GetAllPids(DesFile, pids, hrs, des, err, True)
+        Assert.True(New frmMain().WriteHistTextForAll(hrs, True, err, warn, n, del))
+        Assert.Equal({1S, 1S, ""}, {n, del, warn})
+        ReadRecord(DesFile, st, 1)
+        Assert.StartsWith("----- Report Date: 19750612  Cond: S  Agency: CGS     COP: JRM -----" & vbNewLine & "THE STATION IS LOCATED", Desc.HistoricalText)
+        Assert.Contains("----- Report Date: 20100612  Cond: G  Agency: NGS     COP: ABC -----", Desc.HistoricalText)
+        Assert.Equal("", Trim(RemNull(Desc.DescriptiveText)))
+    End Sub
+
+    <Fact>
+    Public Sub DFileCheckReportsADesignationThatDiffersFromTheIdb()
+        Marks("chk.des", "1|HV0047|TOWER BASE 2|382215.12345")
+        Dim dsc As String = Path.Combine(Dir, "chk.dsc"), err As String = "", rpt As String = "", st As Short, isNew As Boolean
+        ReadRecord(DesFile, st, 1)
+        Desc.RcvrAgcySymbol = "NGS"
+        WriteRecord(DesFile, 1, isNew, err)
+        ExportDscFile(DesFile, {"", "0001 TOWER BASE 2"}, dsc)
+        ' As the handler: the D-file's PIDs and their IDB lines, then the check.
+        Dim pids() As String = Nothing, n As Short, idb() As String = Nothing
+        GetPIDsFromDFile(dsc, pids, n, err)
+        GetIDBDataForAllJson(pids, idb, gblTimeOut, err, False)
+        Assert.Equal("", err)
+        dtFirstObs = #1/15/2024#
+        Call New frmMain().CheckDFile(dsc, rpt, n, idb, False)
+        Assert.Equal(Path.Combine(Dir, "chk.err"), rpt)
+        Assert.Equal({"SSN 0001  HV0047  TOWER BASE 2", "    ERROR: Designation differs from the IDB [TOWER BASE]."}, File.ReadAllLines(rpt))
+        Assert.Equal({1S, 1, 0}, {n, NumErrs, NumWarn})
+    End Sub
 End Class
 
 ''' <summary>The text window's F7: the mark's datasheet text from the NGS service, in the viewer.</summary>
