@@ -9,17 +9,13 @@ Module modGPX
     ''' </summary>
     Sub ConvertGPXToHH(ByRef OutputFileType As String)
 
-        Dim strLine As String = "", F As Int16, FName$ = "", strLat$ = "", strLon$ = ""
-        Dim strParseArr$() = {""}, strOutputFName$ = ""
-        Dim ErrMsg$ = "", j As Int16
+        Dim FName$ = ""
+        Dim strOutputFName$ = ""
+        Dim ErrMsg$ = ""
 
         Dim strRecAgcy$ = ""
 
-        Dim strPID_NGS$ = "", strDesc As String = ""
-        Dim strPID$ = "", strHemi1$ = "", strHemi2$ = "", strLat2$ = "", strLon2$ = ""
-        Dim dRetLat As Double, dRetLon As Double, ResponseCode As Int16
-
-        Dim i%
+        Dim ResponseCode As Int16
 
         On Error GoTo ErrHandler
 
@@ -70,11 +66,42 @@ Module modGPX
 
         SaveSetting(My.Application.Info.Title, "Settings", "RecAgcy", strRecAgcy)
 
+        Call WriteGPXAsHH(FName, strOutputFName, strRecAgcy, OutputFileType, ErrMsg)
+
+        If ErrMsg <> "" Then GoTo ErrHandler
+
+        MsgBox("Conversion complete!", , "Convert .gpx File to " & OutputFileType)
+
+        Exit Sub
+
+ErrHandler:
+
+        ' With no argument, this closes every file opened through FileOpen, not only F.
+        FileClose()
+        If Err.Number = 32755 Then Exit Sub
+        MsgBox(Err.Description)
+
+    End Sub
+
+    ''' <summary>The work of ConvertGPXToHH after its dialogs: writes strOutputFName from the .gpx FName
+    ''' with agency strRecAgcy. ErrMsg is FTA's message if FName cannot be read.</summary>
+    Friend Sub WriteGPXAsHH(ByVal FName As String, ByVal strOutputFName As String, ByVal strRecAgcy As String, ByRef OutputFileType As String, ByRef ErrMsg As String)
+
+        Dim strLine As String = "", F As Int16, strLat$ = "", strLon$ = ""
+        Dim strParseArr$() = {""}
+        Dim j As Int16
+
+        Dim strPID_NGS$ = "", strDesc As String = ""
+        Dim strPID$ = "", strHemi1$ = "", strHemi2$ = "", strLat2$ = "", strLon2$ = ""
+        Dim dRetLat As Double, dRetLon As Double
+
+        Dim i%
+
         ' FTA reports failure through ErrMsg, so the handler runs before the output file is ever
         ' opened.
         Call FTA(FName, strParseArr, OutputFileType, ErrMsg, False)
 
-        If ErrMsg <> "" Then GoTo ErrHandler
+        If ErrMsg <> "" Then Exit Sub
 
         F = FreeFile()
 
@@ -192,17 +219,6 @@ Module modGPX
         Next i
 
         FileClose(F)
-
-        MsgBox("Conversion complete!", , "Convert .gpx File to " & OutputFileType)
-
-        Exit Sub
-
-ErrHandler:
-
-        ' With no argument, this closes every file opened through FileOpen, not only F.
-        FileClose()
-        If Err.Number = 32755 Then Exit Sub
-        MsgBox(Err.Description)
 
     End Sub
 

@@ -221,4 +221,17 @@ Public Class Issue12Tests
                       "GFile/Serfil mismatch - GFile SSN: 0020  Gfile record number: 1"}, lines)
         v.Close()
     End Sub
+
+    <Fact>
+    Public Sub GarminGpxWaypointsBecomeHandHeldLines()
+        ' Convert > Garmin to HH after its dialogs: each <cmt> writes the waypoint's PID, cleaned
+        ' comment, position and agency.
+        Dim gpx As String = Path.Combine(Dir, "way.gpx"), hh As String = Path.Combine(Dir, "way-hh.txt")
+        File.WriteAllLines(gpx, {"<gpx>", "<wpt lat=""38.5000278"" lon=""-77.2500278"">", "<name>ab1234</name>",
+            "<cmt>SMITH RESET RM1</cmt>", "</wpt>", "</gpx>"})
+        Dim typ As String = "HH", err As String = ""
+        WriteGPXAsHH(gpx, hh, "GEOCAC", typ, err)
+        Assert.Equal("", err)
+        Assert.Equal({"AB1234|SMITH RM 1|N383000.1|W0771500.1|HH2|GEOCAC"}, File.ReadAllLines(hh))
+    End Sub
 End Class
