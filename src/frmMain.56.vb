@@ -337,9 +337,9 @@ Err:
     ''' named from the *80* record with the same number.
     ''' </summary>
     Private Sub mnuCreateSerfilFromBFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCreateSerfilFromBFile.Click
-        Dim Serfil() As String, Barray() As String, StnName() As String, Garray() As String, SerfilPids() As String
+        Dim Barray() As String, Garray() As String
         Dim BSSN As String = "", BFile As String = "", StnNames As String = "", Result As String = "", Path As String = ""
-        Dim BVal As Integer = 0, K As Int32 = 0, J As Int32 = 0, I As Int32 = 0
+        Dim I As Int32 = 0
         ReDim Barray(0)
         ReDim Garray(0)
 
@@ -357,6 +357,21 @@ Err:
         FTA(OFD1.FileName, Barray, StnNames, Result, False)
         Path = System.IO.Path.GetDirectoryName(OFD1.FileName) & "\"
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", Path)
+
+        CreateSerfil(Barray, Path, Result)
+        Exit Sub
+Err:
+        FileClose()
+        Cursor.Current = Cursors.Default
+        MsgBox(Err.Description & vbCrLf & Result)
+        SaveErrorInfo(Err.Description, Result, Me.Name, "mnuCreateSerfilFromBFile.Click")
+    End Sub
+
+    ''' <summary>The work of Create > Serfil From BFile on the BFile's lines Barray: writes "serfil"
+    ''' in the folder Path; ATF's message comes back in Result.</summary>
+    Friend Sub CreateSerfil(ByVal Barray() As String, ByVal Path As String, ByRef Result As String)
+        Dim Serfil() As String, StnName() As String, SerfilPids() As String
+        Dim BVal As Integer = 0, K As Int32 = 0, J As Int32 = 0
 
         For J = LBound(Barray) To UBound(Barray)
             If Mid(Barray(J), 7, 4) = "*25*" Then
@@ -393,12 +408,6 @@ Err:
         Next J
         ' The output is named serfil, with no extension, and goes in the BFile's folder.
         ATF(Path & "serfil", Serfil, "DOS", Result, 0)
-        Exit Sub
-Err:
-        FileClose()
-        Cursor.Current = Cursors.Default
-        MsgBox(Err.Description & vbCrLf & Result)
-        SaveErrorInfo(Err.Description, Result, Me.Name, "mnuCreateSerfilFromBFile.Click")
     End Sub
 
 End Class

@@ -234,4 +234,14 @@ Public Class Issue12Tests
         Assert.Equal("", err)
         Assert.Equal({"AB1234|SMITH RM 1|N383000.1|W0771500.1|HH2|GEOCAC"}, File.ReadAllLines(hh))
     End Sub
+
+    <Fact>
+    Public Sub SerfilIsWrittenFromTheBFileSerialsAndNames()
+        ' Create > Serfil From BFile after its dialog: *25* serial and number, *80* name.
+        Dim err As String = ""
+        Dim m As New frmMain
+        m.CreateSerfil({"000010*25*0010      0101", "000020*80*0010ALPHA", "000030*25*0020      0202"}, Dir & "/", err)
+        Assert.Equal("", err)
+        Assert.Equal({"0101   0010" & Space(12) & "ALPHA", "0202   0020" & Space(12)}, File.ReadAllLines(Path.Combine(Dir, "serfil")))
+    End Sub
 End Class
