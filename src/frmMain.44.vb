@@ -16,18 +16,14 @@ Partial Friend Class frmMain
         'August 19, 2019 Fix to prevent an erroneous RP character from being inserted.
 
         Dim aryIn() As String 'Array that holds the input data.
-        Dim aryOut() As String 'Array that holds the output data.
         Dim ErrMsg As String = ""
         Dim FileName As String = ""
         Dim Pid As String = ""
         Dim ObsInit As String = ""
         Dim i As Integer
-        Dim j As Integer
-        Dim TempSSN As String 'Current SSN.
         Dim Dups As Integer 'Count of duplicates found.
         Dim BlankDups As Integer
         Dim CountInitObs As Integer
-        Dim NewSSN As Integer
 
         On Error GoTo WarningErrorHandler
 
@@ -53,67 +49,7 @@ Partial Friend Class frmMain
             GoTo WarningErrorHandler
         End If
 
-        'Cap everything.
-        modFU.CapAllText(aryIn)
-
-        'Remove the duplicates.
-        For i = LBound(aryIn) To UBound(aryIn) 'Outer loop works down the file.
-            If Mid(aryIn(i), 7, 4) = "*27*" Then 'The start of a 27 set.
-                For j = i + 1 To UBound(aryIn) 'This loop starts checking just after the start of the set.
-                    ' Compares everything from column 7 on and ignores the six-character sequence
-                    ' number. Only identical records directly after the *27* line are blanked, and
-                    ' the first differing line ends the scan.
-                    If Mid(aryIn(j), 7) = Mid(aryIn(i), 7) Then
-                        aryIn(j) = ""
-                        Dups = Dups + 1
-                    Else 'It is something else and we are past the duplicate set.
-                        Exit For
-                    End If
-                Next j
-            End If
-        Next i
-
-        RemBlanksInArray(aryIn, aryOut, ErrMsg)
-
-        ' Erase on aryOut only drops that variable's reference, and aryIn keeps the array just
-        ' assigned to it.
-        Erase aryIn : aryIn = aryOut
-        Erase aryOut
-
-        NewSSN = 0
-
-        'Number the file and insert the orthometric and ellipsoid ref. point letters in every occupation.
-        For i = LBound(aryIn) To UBound(aryIn)
-            If Trim(aryIn(i)) <> "" Then 'It is not a blank line. (Shouldn't be any but who know what people do?
-                If TempSSN = "" Then
-                    ' Taken once, from columns 8 to 9 of the first non-blank record.
-                    TempSSN = Mid(aryIn(i), 8, 2)
-                End If
-
-                NewSSN = NewSSN + 10 'Increment the SSN number.
-                ' Columns 1 to 6 are replaced by a zero-padded count in steps of 10, so the third
-                ' non-blank line becomes 000030.
-                aryIn(i) = Format(NewSSN, "000000") & UCase(Mid(aryIn(i), 7)) 'Put in the new SSN number.
-
-                ' After the loop j is the index of the last non-blank line, which the extra
-                ' occupation is appended after.
-                j = i
-
-            End If
-
-
-        Next i
-
-        'Check the final Station's SSN. If it is same as previous occupations add another occupation.
-        'Inserts the orthometric andd ellipsoid reference point letters as GSCalc needs an occupation there. GPSData records a blank occupation to carry orthometric height and a description.
-        If Mid(aryIn(j), 8, 2) <> TempSSN Then
-            ' ReDim Preserve sizes the array to j + 2 elements, so any lines after the last
-            ' non-blank one are dropped before the extra occupation is appended.
-            ReDim Preserve aryIn(j + 1)
-            ' Numbered 10 past the last record, with columns 8 to 9 of the first record between
-            ' asterisks. A last line numbered 000450 gives 000460 here.
-            aryIn(j + 1) = Format(NewSSN + 10, "000000") & "*" & TempSSN & "*"
-        End If
+        Dups = RemoveDup27Records(aryIn, ErrMsg)
 
         For i = LBound(aryIn) To UBound(aryIn)
             If Mid(aryIn(i), 7, 4) = "*25*" Then
@@ -183,6 +119,82 @@ WarningErrorHandler:
                    sender.name) 'Inputs error and project info.
         Exit Sub
     End Sub
+
+    ''' <summary>The work of Remove Duplicate *27* Records before its observer-initials prompt: upper-cases
+    ''' the BFile lines aryIn, removes the duplicates after each *27* record, renumbers the lines in steps
+    ''' of 10 and adds the closing occupation; returns how many duplicates were removed.</summary>
+    Friend Function RemoveDup27Records(ByRef aryIn() As String, ByRef ErrMsg As String) As Integer
+        Dim aryOut() As String 'Array that holds the output data.
+        Dim i As Integer
+        Dim j As Integer
+        Dim TempSSN As String 'Current SSN.
+        Dim Dups As Integer 'Count of duplicates found.
+        Dim NewSSN As Integer
+
+        'Cap everything.
+        modFU.CapAllText(aryIn)
+
+        'Remove the duplicates.
+        For i = LBound(aryIn) To UBound(aryIn) 'Outer loop works down the file.
+            If Mid(aryIn(i), 7, 4) = "*27*" Then 'The start of a 27 set.
+                For j = i + 1 To UBound(aryIn) 'This loop starts checking just after the start of the set.
+                    ' Compares everything from column 7 on and ignores the six-character sequence
+                    ' number. Only identical records directly after the *27* line are blanked, and
+                    ' the first differing line ends the scan.
+                    If Mid(aryIn(j), 7) = Mid(aryIn(i), 7) Then
+                        aryIn(j) = ""
+                        Dups = Dups + 1
+                    Else 'It is something else and we are past the duplicate set.
+                        Exit For
+                    End If
+                Next j
+            End If
+        Next i
+
+        RemBlanksInArray(aryIn, aryOut, ErrMsg)
+
+        ' Erase on aryOut only drops that variable's reference, and aryIn keeps the array just
+        ' assigned to it.
+        Erase aryIn : aryIn = aryOut
+        Erase aryOut
+
+        NewSSN = 0
+
+        'Number the file and insert the orthometric and ellipsoid ref. point letters in every occupation.
+        For i = LBound(aryIn) To UBound(aryIn)
+            If Trim(aryIn(i)) <> "" Then 'It is not a blank line. (Shouldn't be any but who know what people do?
+                If TempSSN = "" Then
+                    ' Taken once, from columns 8 to 9 of the first non-blank record.
+                    TempSSN = Mid(aryIn(i), 8, 2)
+                End If
+
+                NewSSN = NewSSN + 10 'Increment the SSN number.
+                ' Columns 1 to 6 are replaced by a zero-padded count in steps of 10, so the third
+                ' non-blank line becomes 000030.
+                aryIn(i) = Format(NewSSN, "000000") & UCase(Mid(aryIn(i), 7)) 'Put in the new SSN number.
+
+                ' After the loop j is the index of the last non-blank line, which the extra
+                ' occupation is appended after.
+                j = i
+
+            End If
+
+
+        Next i
+
+        'Check the final Station's SSN. If it is same as previous occupations add another occupation.
+        'Inserts the orthometric andd ellipsoid reference point letters as GSCalc needs an occupation there. GPSData records a blank occupation to carry orthometric height and a description.
+        If Mid(aryIn(j), 8, 2) <> TempSSN Then
+            ' ReDim Preserve sizes the array to j + 2 elements, so any lines after the last
+            ' non-blank one are dropped before the extra occupation is appended.
+            ReDim Preserve aryIn(j + 1)
+            ' Numbered 10 past the last record, with columns 8 to 9 of the first record between
+            ' asterisks. A last line numbered 000450 gives 000460 here.
+            aryIn(j + 1) = Format(NewSSN + 10, "000000") & "*" & TempSSN & "*"
+        End If
+
+        Return Dups
+    End Function
 
     Private Sub mnuSendTR_Click(sender As Object, e As EventArgs) Handles mnuSendTR.Click
         DlgTrouble.ShowDialog()

@@ -244,4 +244,14 @@ Public Class Issue12Tests
         Assert.Equal("", err)
         Assert.Equal({"0101   0010" & Space(12) & "ALPHA", "0202   0020" & Space(12)}, File.ReadAllLines(Path.Combine(Dir, "serfil")))
     End Sub
+
+    <Fact>
+    Public Sub Dup27RecordsAreRemovedAndTheBFileRenumbered()
+        ' Remove > Duplicate *27* Records before its initials prompt.
+        Dim err As String = ""
+        Dim b() As String = {"000010*27*0001 mark", "000020*27*0001 MARK", "000035*25*0001"}
+        Dim m As New frmMain
+        Assert.Equal(1, m.RemoveDup27Records(b, err))
+        Assert.Equal({"000010*27*0001 MARK", "000020*25*0001", "000030*27*"}, b)
+    End Sub
 End Class
