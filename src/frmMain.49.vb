@@ -10,13 +10,9 @@ Partial Friend Class frmMain
     Private Sub mnuUpdtBFileOrtho_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUpdtBFileOrtho.Click
         Dim fb() As String
         Dim NumChanged As Integer
-        Dim RecErr As Integer
-        Dim OrthoHt As Double
         Dim BFileName As String = ""
         Dim ErrFile As String = ""
-        Dim i, RecNumber As Integer
         Dim line_Renamed As String = ""
-        Dim newVal As String = ""
 
         On Error GoTo ErrHandler
 
@@ -30,12 +26,39 @@ Partial Friend Class frmMain
         End With
 
         BFileName = OFD1.FileName
+        NumChanged = UpdateBFileOrthoHts(BFileName, fb, line_Renamed, ErrFile)
+        If ErrFile <> "" Then GoTo ErrHandler
+
+        'write the file array to disk
+        ATF(BFileName, fb, line_Renamed, ErrFile, 0)
+
+        MsgBox(NumChanged.ToString & " Ortho Hts Updated.")
+        Exit Sub
+
+' FileClose here also closes any FileOpen handle left open when the error was raised.
+ErrHandler:
+        FileClose()
+        PB.Visible = False
+        MsgBox(Err.Description & vbCrLf & ErrFile, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, ErrFile, Me.Name, sender.name) 'always log the error 8-21-2014
+    End Sub
+
+    ''' <summary>The work of Update BFile with Pub Ortho Hts after its file dialog: reads BFileName into fb
+    ''' and puts the published ortho heights into its *86* lines; returns how many. FTA's message comes
+    ''' back in ErrFile.</summary>
+    Friend Function UpdateBFileOrthoHts(ByVal BFileName As String, ByRef fb() As String, ByRef line_Renamed As String, ByRef ErrFile As String) As Integer
+        Dim NumChanged As Integer
+        Dim RecErr As Integer
+        Dim OrthoHt As Double
+        Dim i, RecNumber As Integer
+        Dim newVal As String = ""
+
         FTA(BFileName, fb, line_Renamed, ErrFile, False)
 
         ' FTA reports failure through ErrFile instead of raising, so the handler shows ErrFile
         ' with an empty error description.
         If ErrFile <> "" Then
-            GoTo ErrHandler
+            Exit Function
         End If
 
         CapAllText(fb)
@@ -69,20 +92,8 @@ Partial Friend Class frmMain
                 End If 'not found
             End If '86 rec
         Next i
-
-        'write the file array to disk
-        ATF(BFileName, fb, line_Renamed, ErrFile, 0)
-
-        MsgBox(NumChanged.ToString & " Ortho Hts Updated.")
-        Exit Sub
-
-' FileClose here also closes any FileOpen handle left open when the error was raised.
-ErrHandler:
-        FileClose()
-        PB.Visible = False
-        MsgBox(Err.Description & vbCrLf & ErrFile, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, ErrFile, Me.Name, sender.name) 'always log the error 8-21-2014
-    End Sub
+        Return NumChanged
+    End Function
 
     Private Sub mnuUpdtRinexFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuToolsUpdtRinex.Click
 

@@ -254,4 +254,20 @@ Public Class Issue12Tests
         Assert.Equal(1, m.RemoveDup27Records(b, err))
         Assert.Equal({"000010*27*0001 MARK", "000020*25*0001", "000030*27*"}, b)
     End Sub
+
+    <Fact>
+    Public Sub PublishedOrthoHeightGoesIntoTheBFile86Line()
+        ' Update BFile with Pub Ortho Hts after its dialog: mark 1 has a published (A) height,
+        ' mark 2 not.
+        Dim err As String = "", isNew As Boolean, typ As String = ""
+        MakeDes(Path.Combine(Dir, "ortho.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
+        Desc = Mark(1) : Desc.VSource = "A" : Desc.OHt = "12.345" : WriteRecord(DesFile, 1, isNew, err)
+        Dim b As String = Path.Combine(Dir, "ortho.bfl"), fb() As String = Nothing
+        File.WriteAllLines(b, {"000010*86*0001" & Space(20) & "X", "000020*86*0002" & Space(20) & "X"})
+        Dim m As New frmMain
+        Assert.Equal(1, m.UpdateBFileOrthoHts(b, fb, typ, err))
+        Assert.Equal("", err)
+        Assert.Equal("000010*86*0001" & Space(2) & "  12345" & Space(11) & "X", fb(0))
+        Assert.Equal("000020*86*0002" & Space(20) & "X", fb(1))
+    End Sub
 End Class
