@@ -6,17 +6,7 @@ Partial Class frmMain
     Private Sub mnuListBBKInfo_Click(sender As System.Object, e As System.EventArgs) Handles mnuListBBKInfo.Click
         'format BFile information to make it easier to report
         'Guess I'm going to have to read the BFile myself
-        Dim JJ() As String
-        Dim BB1() As String
-        Dim BB2() As String
-        Dim BB3() As String
-        Dim CC() As String
-        Dim Zerror As String = "", Z As String = "", ybbs As String = "", ypid As String = "", yPath As String = ""
-        Dim i As Integer, j As Integer
-        Dim JJC As Integer, BB1C As Integer, CCC As Integer
-        Dim xDesig As String = "", xSSN As String = "", x4CID As String = "", xSess As String = ""
-        Dim xSt As String = "", xSp As String = "", xAntType As String = "", xAntSer As String = ""
-        Dim xArpHi As String = "", xL1Hi As String = "", xRecSer As String = "", xRecType As String = ""
+        Dim Zerror As String = "", Z As String = "", ybbs As String = "", yPath As String = ""
         Dim RPTLine As String
 
 
@@ -59,13 +49,53 @@ Partial Class frmMain
             ToolStripStatusLabel1.Text = "Checking file ..."
         End If
 
+        ListBBKInfo(ybbs, RPTLine, Zerror)
+        If Zerror <> "" Then GoTo ErrHandler
+
+        PB.Visible = False
+        ToolStripStatusLabel1.Text = ""
+        Me.Refresh()
+        My.Application.DoEvents()
+        Cursor.Current = Cursors.Default
+
+        ViewFile(RPTLine, False, 1, "BFile Data", "N", False, False, False, "txt")
+
+        Exit Sub
+
+ErrHandler:
+        ' FileClose with no arguments closes every file opened through FileOpen. The handle is
+        ' released whichever step failed.
+        FileClose()
+        Cursor.Current = Cursors.Default
+        PB.Visible = False
+        MsgBox(Err.Description & vbCrLf & Zerror, vbExclamation)
+        SaveErrorInfo(Err.Description, "", Me.Name, sender.name)
+
+    End Sub
+
+    ''' <summary>The work of List BBK Info after its file dialog: adds to RPTLine one line per *25*
+    ''' occupation of the BFile ybbs (designation, SSN, 4-char ID, session, times, antenna and
+    ''' receiver); FTA's message comes back in Zerror.</summary>
+    Friend Sub ListBBKInfo(ByVal ybbs As String, ByRef RPTLine As String, ByRef Zerror As String)
+        Dim JJ() As String
+        Dim BB1() As String
+        Dim BB2() As String
+        Dim BB3() As String
+        Dim CC() As String
+        Dim ypid As String = ""
+        Dim i As Integer, j As Integer
+        Dim JJC As Integer, BB1C As Integer, CCC As Integer
+        Dim xDesig As String = "", xSSN As String = "", x4CID As String = "", xSess As String = ""
+        Dim xSt As String = "", xSp As String = "", xAntType As String = "", xAntSer As String = ""
+        Dim xArpHi As String = "", xL1Hi As String = "", xRecSer As String = "", xRecType As String = ""
+
         'put each line of the bbk into an array
         modFU.FTA(ybbs, BB1, ypid, Zerror, False)
 
         ' FTA reports failure through Zerror rather than raising an error, so the jump is made by
         ' hand. The message box then shows Zerror after the empty error description.
         If Zerror <> "" Then
-            GoTo ErrHandler
+            Exit Sub
         End If
 
         'put 70's, 71's, 72's and 80's into arrays
@@ -212,26 +242,6 @@ Partial Class frmMain
             xDesig = "" : xSSN = "" : x4CID = "" : xSess = "" : xSt = "" : xSp = ""
             xAntType = "" : xAntSer = "" : xArpHi = "" : xL1Hi = "" : xRecSer = "" : xRecType = ""
         Next i
-
-        PB.Visible = False
-        ToolStripStatusLabel1.Text = ""
-        Me.Refresh()
-        My.Application.DoEvents()
-        Cursor.Current = Cursors.Default
-
-        ViewFile(RPTLine, False, 1, "BFile Data", "N", False, False, False, "txt")
-
-        Exit Sub
-
-ErrHandler:
-        ' FileClose with no arguments closes every file opened through FileOpen. The handle is
-        ' released whichever step failed.
-        FileClose()
-        Cursor.Current = Cursors.Default
-        PB.Visible = False
-        MsgBox(Err.Description & vbCrLf & Zerror, vbExclamation)
-        SaveErrorInfo(Err.Description, "", Me.Name, sender.name)
-
     End Sub
 
     Private Sub mnuExpHistText_Click(sender As System.Object, e As System.EventArgs) Handles mnuExpHistText.Click

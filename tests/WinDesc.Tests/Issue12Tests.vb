@@ -270,4 +270,26 @@ Public Class Issue12Tests
         Assert.Equal("000010*86*0001" & Space(2) & "  12345" & Space(11) & "X", fb(0))
         Assert.Equal("000020*86*0002" & Space(20) & "X", fb(1))
     End Sub
+
+    <Fact>
+    Public Sub BBKInfoListsEachOccupationWithItsEquipment()
+        ' List BBK Info after its dialog: the *25* with its *70* receiver, *72* antenna, *80*
+        ' designation and the start/stop records after it.
+        Dim r25 As String = Space(40), r70 As String = Space(80), r72 As String = Space(64), r80 As String = Space(44)
+        Dim rSt As String = Space(60), rSp As String = Space(60)
+        Mid(r25, 1) = "000020*25*0010 1234AKNT1   R01  A01"
+        Mid(r70, 1) = "000030*70*R01" : Mid(r70, 23) = "TRIMBLE NETR9" : Mid(r70, 71) = "5000123456"
+        Mid(r72, 1) = "000040*72*A01" : Mid(r72, 17) = "TRM59800.00     SCIS" : Mid(r72, 45) = "1440901234"
+        Mid(r80, 1) = "000050*80*0010ALPHA"
+        Mid(rSt, 1) = "000060*27*" : Mid(rSt, 21) = "09001.500" : Mid(rSt, 56) = "1.523"
+        Mid(rSp, 1) = "000070*28*" : Mid(rSp, 21) = "1000"
+        Dim b As String = Path.Combine(Dir, "info.bfl")
+        File.WriteAllLines(b, {"000010*AA*HZTLOBS", r25, rSt, rSp, r70, r72, r80})
+        Dim rpt As String = "", err As String = ""
+        Dim m As New frmMain
+        m.ListBBKInfo(b, rpt, err)
+        Assert.Equal("", err)
+        Assert.Equal(Join({"ALPHA" & Space(25), "0010", "KNT1", "1234A", "0900", "1000", "TRM59800.00     SCIS" & Space(8),
+                      "1440901234" & Space(10), "1.523", "1.500", "5000123456", "TRIMBLE NETR9" & Space(35)}, "  ") & vbCrLf, rpt)
+    End Sub
 End Class
