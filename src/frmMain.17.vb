@@ -12,22 +12,11 @@ Partial Friend Class frmMain
     ''' Read Garmin file.
     ''' </summary>
     Public Sub mnuGetPosGarmin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGetPosGarmin.Click
-        Dim CoordUnk As Boolean
-        Dim sID As Short
         Dim Added As Short
         Dim BadPoints As Short
-        Dim RecSSN As Short
-        Dim vDat() As String
         Dim varTemp As String = ""
         Dim vStr As String = ""
-        Dim curSSN As Short
-        Dim varGrid As String = ""
-        Dim varRec As String = ""
-        Dim varDesig As String = ""
         Dim varDesc As String = ""
-        Dim varLat As String = ""
-        Dim varLon As String = ""
-        Dim varPID As String = ""
         Dim msgTitle As String = ""
 
         On Error GoTo ErrHandler
@@ -41,6 +30,43 @@ Partial Friend Class frmMain
             .ShowDialog()
         End With
         varDesc = OFD1.FileName
+
+        varTemp = GetPositionsFromGarmin(varDesc, Added, BadPoints, vStr)
+        If vStr <> "" Then GoTo ErrHandler
+        If varTemp <> "" Then
+            MsgBox(varTemp, MsgBoxStyle.Critical, msgTitle)
+            Exit Sub
+        End If
+        frmDescription.LoadSSNBox()
+        ' Added counts new records and BadPoints counts updated ones.
+        MsgBox(Str(Added) & " Points added." & vbCrLf & Str(BadPoints) & " Points updated.", MsgBoxStyle.OkOnly, msgTitle)
+        Exit Sub
+
+ErrHandler:
+        ' FileClose without arguments closes every open file, whichever step failed.
+        FileClose()
+        Cursor.Current = Cursors.Default
+        MsgBox(Err.Description & vbCrLf & vStr, MsgBoxStyle.Exclamation, My.Application.Info.Title)
+        SaveErrorInfo(Err.Description, vStr, Name, sender.name)
+        Exit Sub
+    End Sub
+
+    ''' <summary>The work of Get Positions from a Garmin File after its file dialog: updates the marks of the
+    ''' Garmin text file varDesc by PID or designation, or appends them; counts in Added and BadPoints
+    ''' (updated). Returns the message of a bad grid, datum or header; a write error comes back in vStr.</summary>
+    Friend Function GetPositionsFromGarmin(ByVal varDesc As String, ByRef Added As Short, ByRef BadPoints As Short, ByRef vStr As String) As String
+        Dim CoordUnk As Boolean
+        Dim sID As Short
+        Dim RecSSN As Short
+        Dim vDat() As String
+        Dim varTemp As String = ""
+        Dim curSSN As Short
+        Dim varGrid As String = ""
+        Dim varRec As String = ""
+        Dim varDesig As String = ""
+        Dim varLat As String = ""
+        Dim varLon As String = ""
+        Dim varPID As String = ""
 
         curSSN = FreeFile()
         FileOpen(curSSN, varDesc, OpenMode.Input)
@@ -62,21 +88,18 @@ Partial Friend Class frmMain
                         ' Chr(176) is the degree sign, and the grid text must match exactly.
                         If varGrid <> "Lat/Lon hddd" & Chr(176) & "mm'ss.s""" Then
                             FileClose(curSSN)
-                            MsgBox("Invalid grid!", MsgBoxStyle.Critical, msgTitle)
-                            Exit Sub
+                            Return "Invalid grid!"
                         End If
                         If varTemp <> "NAD83" And varTemp <> "NAD27" Then
                             FileClose(curSSN)
-                            MsgBox("Invalid datum!", MsgBoxStyle.Critical, msgTitle)
-                            Exit Sub
+                            Return "Invalid datum!"
                         End If
                         ' Grid, Datum and Header lines must all come before the first Waypoint
                         ' line. A failed check stops the import, but waypoints already written
                         ' stay in the file.
                         If CoordUnk = False Then
                             FileClose(curSSN)
-                            MsgBox("Invalid data format!", MsgBoxStyle.Critical, msgTitle)
-                            Exit Sub
+                            Return "Invalid data format!"
                         End If
                         ' A description starting with a date is not used as the designation, so
                         ' varDesig keeps its earlier value.
@@ -138,10 +161,10 @@ Partial Friend Class frmMain
                             End If
                             If sID = 0 Then
                                 modWriteDesc.WriteRecord(DesFile, RecSSN, False, vStr)
-                                If vStr <> "" Then GoTo ErrHandler
+                                If vStr <> "" Then Exit Function
                             ElseIf sID = 2 Then
                                 modWriteDesc.WriteRecord(DesFile, RecSSN, True, vStr)
-                                If vStr <> "" Then GoTo ErrHandler
+                                If vStr <> "" Then Exit Function
                             End If
                         ElseIf IsDate(VB.Left(vDat(2), 9)) = False Then
                             ' An empty vStr means a record with this designation was loaded into
@@ -176,29 +199,18 @@ Partial Friend Class frmMain
                             End If
                             If vStr = "" Then
                                 WriteRecord(DesFile, RecSSN, False, vStr)
-                                If vStr <> "" Then GoTo ErrHandler
+                                If vStr <> "" Then Exit Function
                             Else
                                 WriteRecord(DesFile, RecSSN, True, vStr)
-                                If vStr <> "" Then GoTo ErrHandler
+                                If vStr <> "" Then Exit Function
                             End If
                         End If
                 End Select
             End If
         Loop
         FileClose(curSSN)
-        frmDescription.LoadSSNBox()
-        ' Added counts new records and BadPoints counts updated ones.
-        MsgBox(Str(Added) & " Points added." & vbCrLf & Str(BadPoints) & " Points updated.", MsgBoxStyle.OkOnly, msgTitle)
-        Exit Sub
-
-ErrHandler:
-        ' FileClose without arguments closes every open file, whichever step failed.
-        FileClose()
-        Cursor.Current = Cursors.Default
-        MsgBox(Err.Description & vbCrLf & vStr, MsgBoxStyle.Exclamation, My.Application.Info.Title)
-        SaveErrorInfo(Err.Description, vStr, Name, sender.name)
-        Exit Sub
-    End Sub
+        Return ""
+    End Function
 
     ''' <summary>
     ''' Downloads the town list for a chosen state and appends it to Towns.txt. It then sorts the

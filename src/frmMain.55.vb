@@ -7,18 +7,8 @@ Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub mnuGetKmlHH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGetKmlHH.Click
-        Dim sFile(), sFormat, sErrMsg As String
-        Dim bSOPUS2K As Boolean
-        Dim bError As Boolean
-        Dim i As Short
-        Dim dLat, dLon As Double
-        Dim sNorS, sEorW, sNorth, sEast, sName As String
-        Dim iPid As Short
+        Dim sErrMsg As String
         Dim iAdded, iUpdated As Short
-        Dim sKmlLine As String
-        Dim sCrdLon, sCrdLat As String
-        Dim i1, i2 As Short
-        Dim sTokenID, sHrefToken As String
         Dim sKmlFileName, sKmlDir, sFunction As String
 
         On Error GoTo ERR_TAG
@@ -46,10 +36,50 @@ Partial Friend Class frmMain
         sKmlDir = Path.GetDirectoryName(OFD1.FileName) & "\"
         SaveSetting(My.Application.Info.Title, "Settings", "LastKmlDirectory", sKmlDir)
 
+        If GetKmlHHPositions(sKmlFileName, iAdded, iUpdated, sErrMsg) Then GoTo ERR_TAG
+
+        ' The SSN list is reloaded so that newly added numbers can be chosen.
+        frmDescription.LoadSSNBox()
+
+        System.Windows.Forms.Cursor.Current = Cursors.Default
+        PB.Visible = False
+        ToolStripStatusLabel1.Text = vbNullString
+
+        ' Str puts a leading space before non-negative counts.
+        MsgBox(Str(iAdded) & " Points added." & vbNewLine & Str(iUpdated) & " Points updated.", MsgBoxStyle.OkOnly, sFunction)
+
+        Exit Sub
+
+ERR_TAG:
+        ' FileClose without arguments closes every file this program has open.
+        FileClose()
+        System.Windows.Forms.Cursor.Current = Cursors.Default
+        PB.Visible = False
+        ToolStripStatusLabel1.Text = vbNullString
+        MsgBox(Err().Description & vbNewLine & sErrMsg, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err().Description, sErrMsg, Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of Get Positions From a .kml File > HH Positions after its file dialog: updates or
+    ''' appends the placemarks of sKmlFileName as hand-held positions, counted in iAdded and iUpdated.
+    ''' Returns True where the handler's error exit was taken, with the message in sErrMsg.</summary>
+    Friend Function GetKmlHHPositions(ByVal sKmlFileName As String, ByRef iAdded As Short, ByRef iUpdated As Short, ByRef sErrMsg As String) As Boolean
+        Dim sFile(), sFormat As String
+        Dim bSOPUS2K As Boolean
+        Dim bError As Boolean
+        Dim i As Short
+        Dim dLat, dLon As Double
+        Dim sNorS, sEorW, sNorth, sEast, sName As String
+        Dim iPid As Short
+        Dim sKmlLine As String
+        Dim sCrdLon, sCrdLat As String
+        Dim i1, i2 As Short
+        Dim sTokenID, sHrefToken As String
+
         FTA(sKmlFileName, sFile, sFormat, sErrMsg, False)
 
         ' When FTA fails, Err is not set, so the handler shows only sErrMsg.
-        If sErrMsg <> vbNullString Then GoTo ERR_TAG
+        If sErrMsg <> vbNullString Then Return True
 
         ' HighSSN is raised to at least the highest number found in the KML, so points added below
         ' get numbers that the KML does not already use.
@@ -207,7 +237,7 @@ Partial Friend Class frmMain
                             Desc.Longitude = sEast
                             WriteRecord(DesFile, iPid, bError, sErrMsg)
                             iUpdated = iUpdated + 1
-                            If sErrMsg <> vbNullString Then GoTo ERR_TAG
+                            If sErrMsg <> vbNullString Then Return True
 
                             ' Clearing these values means further coordinates in the same
                             ' placemark need a new name before anything is written.
@@ -249,28 +279,8 @@ Partial Friend Class frmMain
                 End If
             End If
         Next i
-
-        ' The SSN list is reloaded so that newly added numbers can be chosen.
-        frmDescription.LoadSSNBox()
-
-        System.Windows.Forms.Cursor.Current = Cursors.Default
-        PB.Visible = False
-        ToolStripStatusLabel1.Text = vbNullString
-
-        ' Str puts a leading space before non-negative counts.
-        MsgBox(Str(iAdded) & " Points added." & vbNewLine & Str(iUpdated) & " Points updated.", MsgBoxStyle.OkOnly, sFunction)
-
-        Exit Sub
-
-ERR_TAG:
-        ' FileClose without arguments closes every file this program has open.
-        FileClose()
-        System.Windows.Forms.Cursor.Current = Cursors.Default
-        PB.Visible = False
-        ToolStripStatusLabel1.Text = vbNullString
-        MsgBox(Err().Description & vbNewLine & sErrMsg, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err().Description, sErrMsg, Me.Name, sender.name)
-    End Sub
+        Return False
+    End Function
 
     Private Sub mnuGetPlaceNames_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGetPlaceNames.Click
         Dim sFile() As String

@@ -292,4 +292,46 @@ Public Class Issue12Tests
         Assert.Equal(Join({"ALPHA" & Space(25), "0010", "KNT1", "1234A", "0900", "1000", "TRM59800.00     SCIS" & Space(8),
                       "1440901234" & Space(10), "1.523", "1.500", "5000123456", "TRIMBLE NETR9" & Space(35)}, "  ") & vbCrLf, rpt)
     End Sub
+
+    <Fact>
+    Public Sub GarminFileUpdatesMarksByPidAndAddsNewOnes()
+        ' Get Positions From a Garmin File after its dialog: AB1234 is found by PID and updated,
+        ' ECHO is new and appended after the highest SSN.
+        MakeDes(Path.Combine(Dir, "garmin.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
+        Dim err As String = ""
+        GetHighestSSN(err)
+        Dim g As String = Path.Combine(Dir, "garmin.txt")
+        File.WriteAllLines(g, {"Grid" & vbTab & "Lat/Lon hddd" & Chr(176) & "mm'ss.s""", "Datum" & vbTab & "NAD83",
+            "Header" & vbTab & "Name" & vbTab & "Description" & vbTab & "Type" & vbTab & "Position",
+            "Waypoint" & vbTab & "AB1234" & vbTab & "ALPHA" & vbTab & "User Waypoint" & vbTab & "N38 30 00.1 W077 15 00.2",
+            "Waypoint" & vbTab & "ECHO" & vbTab & "echo" & vbTab & "User Waypoint" & vbTab & "N38 31 00.0 W77 16 00.0"})
+        Dim added, updated As Short, vStr As String = ""
+        Dim m As New frmMain
+        Assert.Equal("", m.GetPositionsFromGarmin(g, added, updated, vStr))
+        Assert.Equal("", vStr)
+        Assert.Equal({1S, 1S}, {added, updated})
+        Dim d As DescRecord = Mark(1)
+        Assert.Equal({"N383000.1", "W0771500.2", "O", "83"}, {d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude), d.HSource, d.HDat})
+        d = Mark(3)
+        Assert.Equal({"ECHO", "N383100.0", "W0771600.0"}, {Trim(RemNull(d.Designation)), d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude)})
+    End Sub
+
+    <Fact>
+    Public Sub KmlPlacemarksGiveHandHeldPositions()
+        ' Get Positions From a .kml File > HH Positions after its dialog: ALPHA is found by name,
+        ' ECHO becomes a new mark with the PID of its description.
+        MakeDes(Path.Combine(Dir, "kml.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
+        Dim k As String = Path.Combine(Dir, "pts.kml")
+        File.WriteAllLines(k, {"<kml><Document>", "<Placemark>", "<name>ALPHA</name>", "<coordinates>-77.2500278,38.5000278,0</coordinates>",
+            "</Placemark>", "<Placemark>", "<name>ECHO</name>", "<description>PID - AB1239</description>",
+            "<coordinates>-77.5,38.7500278,0</coordinates>", "</Placemark>", "</Document></kml>"})
+        Dim added, updated As Short, err As String = ""
+        Dim m As New frmMain
+        Assert.False(m.GetKmlHHPositions(k, added, updated, err))
+        Assert.Equal({1S, 2S}, {added, updated})
+        Dim d As DescRecord = Mark(1)
+        Assert.Equal({"N383000.1", "W0771500.1", "O", "W"}, {d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude), d.HSource, d.HTech})
+        d = Mark(3)
+        Assert.Equal({"ECHO", "AB1239", "N384500.1", "W0773000.0"}, {Trim(RemNull(d.Designation)), d.Pid, d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude)})
+    End Sub
 End Class
