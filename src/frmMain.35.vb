@@ -13,14 +13,7 @@ Partial Friend Class frmMain
         Dim strTemp(20) As String
         Dim strErr As String = ""
         Dim lastL As String = ""
-        Dim int1 As Int32
-        Dim strPart1 As String = "" 'all left of the double quote
-        Dim strPart2 As String = "" 'all right of the double quote
-        Dim strTuple1 As String = ""
         Dim strString1 As String = ""
-        Dim strOut As String = ""
-        Dim strFull() As String
-        Dim dblSplit As Short 'number to split the text
 
         On Error GoTo ErrHand
 
@@ -36,8 +29,36 @@ Partial Friend Class frmMain
         Cursor.Current = Cursors.WaitCursor
         lastL = OFD1.FileName
 
-        FTA(lastL, strFull, strOut, strErr, False) 'read the text file
+        SplitDescText(lastL, strErr)
         If strErr <> "" Then GoTo ErrHand
+
+        Cursor.Current = Cursors.Default
+        MsgBox("Done")
+        Exit Sub
+ErrHand:
+
+        Cursor.Current = Cursors.Default
+        ' This closes every file opened with FileOpen, whatever step failed.
+        FileClose()
+        MsgBox(Err.Description & vbCrLf & strErr, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, strErr, Me.Name, sender.name)
+
+    End Sub
+
+    ''' <summary>The work of Split Desc Text after its file dialog: splits the quoted text of each line of
+    ''' lastL into quoted fields of at most 255 characters and writes the file back; an error comes
+    ''' back in strErr.</summary>
+    Friend Sub SplitDescText(ByVal lastL As String, ByRef strErr As String)
+        Dim int1 As Int32
+        Dim strPart1 As String = "" 'all left of the double quote
+        Dim strPart2 As String = "" 'all right of the double quote
+        Dim strTuple1 As String = ""
+        Dim strOut As String = ""
+        Dim strFull() As String
+        Dim dblSplit As Short 'number to split the text
+
+        FTA(lastL, strFull, strOut, strErr, False) 'read the text file
+        If strErr <> "" Then Exit Sub
 
         For int1 = LBound(strFull) To UBound(strFull) 'test each line
 
@@ -68,19 +89,6 @@ Partial Friend Class frmMain
 
         ' The result overwrites the file that was read.
         ATF(lastL, strFull, "DOS", strErr, 0) ' write the results
-
-        If strErr <> "" Then GoTo ErrHand
-
-        Cursor.Current = Cursors.Default
-        MsgBox("Done")
-        Exit Sub
-ErrHand:
-
-        Cursor.Current = Cursors.Default
-        ' This closes every file opened with FileOpen, whatever step failed.
-        FileClose()
-        MsgBox(Err.Description & vbCrLf & strErr, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, strErr, Me.Name, sender.name)
 
     End Sub
 

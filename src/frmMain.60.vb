@@ -6,9 +6,6 @@ Partial Friend Class frmMain
 
 	Private Sub mnuRepCharTxFile_Click(sender As Object, e As EventArgs) Handles mnuRepCharTxFile.Click
 		On Error GoTo ErrHand
-		Dim strTempLine As String = ""
-		Dim iFNo As Integer
-		Dim lngPos As Long
 		
 		With OFD1
 			'open des file
@@ -20,10 +17,32 @@ Partial Friend Class frmMain
 			If .ShowDialog() <> DialogResult.OK Then Exit Sub
 		End With
 		
+		ReplaceCharsInTextFile(OFD1.FileName)
+		
+		MsgBox("Done.", MsgBoxStyle.OkOnly, "Replace Characters")
+		
+		Exit Sub
+ErrHand: 
+		' With no argument, FileClose closes every open file, including the one this routine
+		' opened.
+		FileClose()
+		Me.Refresh()
+		Cursor.Current = Cursors.Default
+		MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Export Selected Marks")
+		SaveErrorInfo(Err.Description, , Name, sender.name)
+	End Sub
+	
+	''' <summary>The work of Replace Characters in Text File after its file dialog: replaces, byte by byte
+	''' in place, the accented and special characters of FileName with plain ones.</summary>
+	Friend Sub ReplaceCharsInTextFile(ByVal FileName As String)
+		Dim strTempLine As String = ""
+		Dim iFNo As Integer
+		Dim lngPos As Long
+		
 		' Get next free file handle number.
 		iFNo = FreeFile()
 		
-		FileOpen(iFNo, OFD1.FileName, OpenMode.Binary)
+		FileOpen(iFNo, FileName, OpenMode.Binary)
 		' Every byte is read and written back in place, including ones that match no case, so the
 		' whole file is rewritten byte by byte.
 		Do While Not EOF(iFNo)
@@ -66,18 +85,6 @@ Partial Friend Class frmMain
             FilePut(iFNo, strTempLine, lngPos)
 		Loop 
 		FileClose(iFNo)
-		
-		MsgBox("Done.", MsgBoxStyle.OkOnly, "Replace Characters")
-		
-		Exit Sub
-ErrHand: 
-		' With no argument, FileClose closes every open file, including the one this routine
-		' opened.
-		FileClose()
-		Me.Refresh()
-		Cursor.Current = Cursors.Default
-		MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Export Selected Marks")
-		SaveErrorInfo(Err.Description, , Name, sender.name)
 	End Sub
 	
 	' v5.3.01

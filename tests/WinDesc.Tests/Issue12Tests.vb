@@ -334,4 +334,38 @@ Public Class Issue12Tests
         d = Mark(3)
         Assert.Equal({"ECHO", "AB1239", "N384500.1", "W0773000.0"}, {Trim(RemNull(d.Designation)), d.Pid, d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude)})
     End Sub
+
+    <Fact>
+    Public Sub AnalyzeFileListsEveryCharacter()
+        Dim f As String = Path.Combine(Dir, "an.txt"), rpt As String = Path.Combine(Dir, "an-rpt.txt")
+        File.WriteAllBytes(f, {65, 9, 0})
+        AnalyzeFile(f, rpt)
+        Dim lines() As String = File.ReadAllLines(rpt)
+        Assert.Equal({"1", "A", "65"}, lines(1).Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Assert.Equal({"2", "H", "Tab", "9"}, lines(2).Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Assert.Equal({"3", "Null", "0"}, lines(3).Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Assert.Equal("3" & Space(11) & "Characters checked.", lines(5))
+    End Sub
+
+    <Fact>
+    Public Sub SpecialCharactersAreReplacedInPlace()
+        ' Replace Characters in Text File after its dialog.
+        Dim f As String = Path.Combine(Dir, "rep.txt")
+        File.WriteAllBytes(f, {65, 192, 200, 130, 239, 150, 66})
+        Dim m As New frmMain
+        m.ReplaceCharsInTextFile(f)
+        Assert.Equal(New Byte() {65, 65, 69, 44, 32, 150, 66}, File.ReadAllBytes(f))
+    End Sub
+
+    <Fact>
+    Public Sub LongQuotedTextIsSplitInto255CharacterFields()
+        ' Split Desc Text after its dialog.
+        Dim f As String = Path.Combine(Dir, "split.csv")
+        File.WriteAllLines(f, {"1,""" & New String("x"c, 300) & """", "2,SHORT"})
+        Dim err As String = ""
+        Dim m As New frmMain
+        m.SplitDescText(f, err)
+        Assert.Equal("", err)
+        Assert.Equal({"1,""" & New String("x"c, 255) & """,""" & New String("x"c, 45) & """", "2,SHORT"}, File.ReadAllLines(f))
+    End Sub
 End Class
