@@ -221,4 +221,151 @@ Public Class Issue12Tests
                       "GFile/Serfil mismatch - GFile SSN: 0020  Gfile record number: 1"}, lines)
         v.Close()
     End Sub
+
+    <Fact>
+    Public Sub GarminGpxWaypointsBecomeHandHeldLines()
+        ' Convert > Garmin to HH after its dialogs: each <cmt> writes the waypoint's PID, cleaned
+        ' comment, position and agency.
+        Dim gpx As String = Path.Combine(Dir, "way.gpx"), hh As String = Path.Combine(Dir, "way-hh.txt")
+        File.WriteAllLines(gpx, {"<gpx>", "<wpt lat=""38.5000278"" lon=""-77.2500278"">", "<name>ab1234</name>",
+            "<cmt>SMITH RESET RM1</cmt>", "</wpt>", "</gpx>"})
+        Dim typ As String = "HH", err As String = ""
+        WriteGPXAsHH(gpx, hh, "GEOCAC", typ, err)
+        Assert.Equal("", err)
+        Assert.Equal({"AB1234|SMITH RM 1|N383000.1|W0771500.1|HH2|GEOCAC"}, File.ReadAllLines(hh))
+    End Sub
+
+    <Fact>
+    Public Sub SerfilIsWrittenFromTheBFileSerialsAndNames()
+        ' Create > Serfil From BFile after its dialog: *25* serial and number, *80* name.
+        Dim err As String = ""
+        Dim m As New frmMain
+        m.CreateSerfil({"000010*25*0010      0101", "000020*80*0010ALPHA", "000030*25*0020      0202"}, Dir & "/", err)
+        Assert.Equal("", err)
+        Assert.Equal({"0101   0010" & Space(12) & "ALPHA", "0202   0020" & Space(12)}, File.ReadAllLines(Path.Combine(Dir, "serfil")))
+    End Sub
+
+    <Fact>
+    Public Sub Dup27RecordsAreRemovedAndTheBFileRenumbered()
+        ' Remove > Duplicate *27* Records before its initials prompt.
+        Dim err As String = ""
+        Dim b() As String = {"000010*27*0001 mark", "000020*27*0001 MARK", "000035*25*0001"}
+        Dim m As New frmMain
+        Assert.Equal(1, m.RemoveDup27Records(b, err))
+        Assert.Equal({"000010*27*0001 MARK", "000020*25*0001", "000030*27*"}, b)
+    End Sub
+
+    <Fact>
+    Public Sub PublishedOrthoHeightGoesIntoTheBFile86Line()
+        ' Update BFile with Pub Ortho Hts after its dialog: mark 1 has a published (A) height,
+        ' mark 2 not.
+        Dim err As String = "", isNew As Boolean, typ As String = ""
+        MakeDes(Path.Combine(Dir, "ortho.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
+        Desc = Mark(1) : Desc.VSource = "A" : Desc.OHt = "12.345" : WriteRecord(DesFile, 1, isNew, err)
+        Dim b As String = Path.Combine(Dir, "ortho.bfl"), fb() As String = Nothing
+        File.WriteAllLines(b, {"000010*86*0001" & Space(20) & "X", "000020*86*0002" & Space(20) & "X"})
+        Dim m As New frmMain
+        Assert.Equal(1, m.UpdateBFileOrthoHts(b, fb, typ, err))
+        Assert.Equal("", err)
+        Assert.Equal("000010*86*0001" & Space(2) & "  12345" & Space(11) & "X", fb(0))
+        Assert.Equal("000020*86*0002" & Space(20) & "X", fb(1))
+    End Sub
+
+    <Fact>
+    Public Sub BBKInfoListsEachOccupationWithItsEquipment()
+        ' List BBK Info after its dialog: the *25* with its *70* receiver, *72* antenna, *80*
+        ' designation and the start/stop records after it.
+        Dim r25 As String = Space(40), r70 As String = Space(80), r72 As String = Space(64), r80 As String = Space(44)
+        Dim rSt As String = Space(60), rSp As String = Space(60)
+        Mid(r25, 1) = "000020*25*0010 1234AKNT1   R01  A01"
+        Mid(r70, 1) = "000030*70*R01" : Mid(r70, 23) = "TRIMBLE NETR9" : Mid(r70, 71) = "5000123456"
+        Mid(r72, 1) = "000040*72*A01" : Mid(r72, 17) = "TRM59800.00     SCIS" : Mid(r72, 45) = "1440901234"
+        Mid(r80, 1) = "000050*80*0010ALPHA"
+        Mid(rSt, 1) = "000060*27*" : Mid(rSt, 21) = "09001.500" : Mid(rSt, 56) = "1.523"
+        Mid(rSp, 1) = "000070*28*" : Mid(rSp, 21) = "1000"
+        Dim b As String = Path.Combine(Dir, "info.bfl")
+        File.WriteAllLines(b, {"000010*AA*HZTLOBS", r25, rSt, rSp, r70, r72, r80})
+        Dim rpt As String = "", err As String = ""
+        Dim m As New frmMain
+        m.ListBBKInfo(b, rpt, err)
+        Assert.Equal("", err)
+        Assert.Equal(Join({"ALPHA" & Space(25), "0010", "KNT1", "1234A", "0900", "1000", "TRM59800.00     SCIS" & Space(8),
+                      "1440901234" & Space(10), "1.523", "1.500", "5000123456", "TRIMBLE NETR9" & Space(35)}, "  ") & vbCrLf, rpt)
+    End Sub
+
+    <Fact>
+    Public Sub GarminFileUpdatesMarksByPidAndAddsNewOnes()
+        ' Get Positions From a Garmin File after its dialog: AB1234 is found by PID and updated,
+        ' ECHO is new and appended after the highest SSN.
+        MakeDes(Path.Combine(Dir, "garmin.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
+        Dim err As String = ""
+        GetHighestSSN(err)
+        Dim g As String = Path.Combine(Dir, "garmin.txt")
+        File.WriteAllLines(g, {"Grid" & vbTab & "Lat/Lon hddd" & Chr(176) & "mm'ss.s""", "Datum" & vbTab & "NAD83",
+            "Header" & vbTab & "Name" & vbTab & "Description" & vbTab & "Type" & vbTab & "Position",
+            "Waypoint" & vbTab & "AB1234" & vbTab & "ALPHA" & vbTab & "User Waypoint" & vbTab & "N38 30 00.1 W077 15 00.2",
+            "Waypoint" & vbTab & "ECHO" & vbTab & "echo" & vbTab & "User Waypoint" & vbTab & "N38 31 00.0 W77 16 00.0"})
+        Dim added, updated As Short, vStr As String = ""
+        Dim m As New frmMain
+        Assert.Equal("", m.GetPositionsFromGarmin(g, added, updated, vStr))
+        Assert.Equal("", vStr)
+        Assert.Equal({1S, 1S}, {added, updated})
+        Dim d As DescRecord = Mark(1)
+        Assert.Equal({"N383000.1", "W0771500.2", "O", "83"}, {d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude), d.HSource, d.HDat})
+        d = Mark(3)
+        Assert.Equal({"ECHO", "N383100.0", "W0771600.0"}, {Trim(RemNull(d.Designation)), d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude)})
+    End Sub
+
+    <Fact>
+    Public Sub KmlPlacemarksGiveHandHeldPositions()
+        ' Get Positions From a .kml File > HH Positions after its dialog: ALPHA is found by name,
+        ' ECHO becomes a new mark with the PID of its description.
+        MakeDes(Path.Combine(Dir, "kml.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
+        Dim k As String = Path.Combine(Dir, "pts.kml")
+        File.WriteAllLines(k, {"<kml><Document>", "<Placemark>", "<name>ALPHA</name>", "<coordinates>-77.2500278,38.5000278,0</coordinates>",
+            "</Placemark>", "<Placemark>", "<name>ECHO</name>", "<description>PID - AB1239</description>",
+            "<coordinates>-77.5,38.7500278,0</coordinates>", "</Placemark>", "</Document></kml>"})
+        Dim added, updated As Short, err As String = ""
+        Dim m As New frmMain
+        Assert.False(m.GetKmlHHPositions(k, added, updated, err))
+        Assert.Equal({1S, 2S}, {added, updated})
+        Dim d As DescRecord = Mark(1)
+        Assert.Equal({"N383000.1", "W0771500.1", "O", "W"}, {d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude), d.HSource, d.HTech})
+        d = Mark(3)
+        Assert.Equal({"ECHO", "AB1239", "N384500.1", "W0773000.0"}, {Trim(RemNull(d.Designation)), d.Pid, d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude)})
+    End Sub
+
+    <Fact>
+    Public Sub AnalyzeFileListsEveryCharacter()
+        Dim f As String = Path.Combine(Dir, "an.txt"), rpt As String = Path.Combine(Dir, "an-rpt.txt")
+        File.WriteAllBytes(f, {65, 9, 0})
+        AnalyzeFile(f, rpt)
+        Dim lines() As String = File.ReadAllLines(rpt)
+        Assert.Equal({"1", "A", "65"}, lines(1).Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Assert.Equal({"2", "H", "Tab", "9"}, lines(2).Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Assert.Equal({"3", "Null", "0"}, lines(3).Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Assert.Equal("3" & Space(11) & "Characters checked.", lines(5))
+    End Sub
+
+    <Fact>
+    Public Sub SpecialCharactersAreReplacedInPlace()
+        ' Replace Characters in Text File after its dialog.
+        Dim f As String = Path.Combine(Dir, "rep.txt")
+        File.WriteAllBytes(f, {65, 192, 200, 130, 239, 150, 66})
+        Dim m As New frmMain
+        m.ReplaceCharsInTextFile(f)
+        Assert.Equal(New Byte() {65, 65, 69, 44, 32, 150, 66}, File.ReadAllBytes(f))
+    End Sub
+
+    <Fact>
+    Public Sub LongQuotedTextIsSplitInto255CharacterFields()
+        ' Split Desc Text after its dialog.
+        Dim f As String = Path.Combine(Dir, "split.csv")
+        File.WriteAllLines(f, {"1,""" & New String("x"c, 300) & """", "2,SHORT"})
+        Dim err As String = ""
+        Dim m As New frmMain
+        m.SplitDescText(f, err)
+        Assert.Equal("", err)
+        Assert.Equal({"1,""" & New String("x"c, 255) & """,""" & New String("x"c, 45) & """", "2,SHORT"}, File.ReadAllLines(f))
+    End Sub
 End Class
