@@ -20,22 +20,9 @@ Public Module modConvert
 
     ''' <summary>The mark records of DesFile (record 1 and blanked records left out), in file order.</summary>
     Private Function ReadRows() As List(Of MarkRow)
-        Dim lst As New List(Of MarkRow)
-        Dim r As DescRecord = Nothing
-        Dim fn As Integer = FreeFile()
-        FileOpen(fn, DesFile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, Len(Desc))
-        Try
-            For i As Integer = 2 To CInt(LOF(fn) \ Len(Desc))
-                FileGet(fn, r, i)
-                If Trim(RemNull(r.SSNum)) <> "" Then
-                    lst.Add(New MarkRow With {.Rec = i, .SSN = CInt(Val(RemNull(r.SSNum))), .Pid = Trim(RemNull(r.Pid)),
-                        .Desig = UCase(Trim(RemNull(r.Designation))), .Cond = RemNull(r.Condition), .DR = RemNull(r.DRCode)})
-                End If
-            Next
-        Finally
-            FileClose(fn)
-        End Try
-        Return lst
+        Dim recs As New List(Of Integer)
+        Return ReadMarks(recs).Select(Function(r, k) New MarkRow With {.Rec = recs(k), .SSN = CInt(Val(RemNull(r.SSNum))), .Pid = Trim(RemNull(r.Pid)),
+            .Desig = UCase(Trim(RemNull(r.Designation))), .Cond = RemNull(r.Condition), .DR = RemNull(r.DRCode)}).ToList
     End Function
 
     ''' <summary>

@@ -7,8 +7,9 @@ Imports System.IO
 ''' </summary>
 Public Module modExport
 
-    ''' <summary>The mark records of DesFile (record 1, the header, and blanked records left out).</summary>
-    Private Function ReadMarks() As List(Of DescRecord)
+    ''' <summary>The mark records of DesFile (record 1, the header, and blanked records left out);
+    ''' Recs, when given, gets their record numbers.</summary>
+    Friend Function ReadMarks(Optional ByVal Recs As List(Of Integer) = Nothing) As List(Of DescRecord)
         Dim lst As New List(Of DescRecord)
         Dim r As DescRecord = Nothing
         Dim fn As Integer = FreeFile()
@@ -16,7 +17,10 @@ Public Module modExport
         Try
             For i As Integer = 2 To CInt(LOF(fn) \ Len(Desc))
                 FileGet(fn, r, i)
-                If Trim(RemNull(r.SSNum)) <> "" Then lst.Add(r)
+                If Trim(RemNull(r.SSNum)) <> "" Then
+                    lst.Add(r)
+                    If Recs IsNot Nothing Then Recs.Add(i)
+                End If
             Next
         Finally
             FileClose(fn)
