@@ -51,8 +51,6 @@ Err_Handler:
 
     Public Sub mnuSaveAs_Click(sender As System.Object, e As System.EventArgs) Handles mnuSaveAs.Click
         Dim returnValue As Short
-        Dim strNewDesFile As String
-        strNewDesFile = ""
         On Error GoTo SaveError
         With SFD1
             .Filter = "Desc Files (*.des)|*.des"
@@ -76,6 +74,20 @@ Err_Handler:
                 Exit Sub
             End If
         End If
+        SaveDesFileAs()
+        Exit Sub
+
+SaveError:
+        FileClose()
+        MsgBox("Error copying description file." & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)
+        Call modFU.SaveErrorInfo(Err.Description, "", Name, sender.name)
+
+    End Sub
+
+    ''' <summary>File > Save As after its dialogs: copies DesFile to the name chosen in SFD1, which becomes DesFile.</summary>
+    Friend Sub SaveDesFileAs()
+        Dim strNewDesFile As String
+        strNewDesFile = ""
         ' The copy is made before DesFile is switched, so the original stays as it was and later
         ' edits go to the new file.
         FileCopy(DesFile, SFD1.FileName)
@@ -89,13 +101,6 @@ Err_Handler:
         strNewDesFile = System.IO.Path.GetDirectoryName(DesFile) & "\"
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", strNewDesFile)
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullname", OFD1.FileName)
-        Exit Sub
-
-SaveError:
-        FileClose()
-        MsgBox("Error copying description file." & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)
-        Call modFU.SaveErrorInfo(Err.Description, "", Name, sender.name)
-
     End Sub
 
     Public Sub mnuSearchAllText_Click(sender As System.Object, e As System.EventArgs) Handles mnuSearchAllText.Click

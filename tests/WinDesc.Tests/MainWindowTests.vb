@@ -76,6 +76,22 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub SaveAsCopiesTheFileAndWorksOnTheCopy()
+        Dim f As New frmMain
+        SetField(f, "mruMan", New MRUManager(f.mnuRecent, "WinDesc.Tests", Nothing))
+        Dim old As String = MakeDes(Path.Combine(Dir, "old.des"), "4|AA0004|FOUR")
+        Dim copy As String = Path.Combine(Dir, "copy.des")
+        f.SFD1.FileName = copy
+        f.SaveDesFileAs()
+        Assert.Equal(copy, DesFile)
+        Assert.Equal(Path.Combine(Dir, "copy.inx"), InxFile)
+        Assert.Equal(Path.Combine(Dir, "copy.ha"), BbkFile)
+        Assert.Equal("WINDESC - " & copy, f.Text)
+        Assert.Equal(copy, f.mnuRecent.DropDownItems(0).Text)
+        Assert.Equal(System.IO.File.ReadAllBytes(old), System.IO.File.ReadAllBytes(copy))
+    End Sub
+
+    <Fact>
     Public Sub EmptyOrTornFileIsReportedCorrupted()
         Dim file As String = Path.Combine(Dir, "empty.des")
         System.IO.File.WriteAllText(file, "")
