@@ -265,7 +265,7 @@ ErrHandler:
             ' The old file goes to the Recycle Bin rather than being deleted outright.
             My.Computer.FileSystem.DeleteFile(SFD1.FileName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
         End If
-        SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullname", DesFile)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullName", DesFile)
 
         '   Find the last directory used to save files and default the File/Open dialog to that directory the next time it is opened
         initdir = System.IO.Path.GetDirectoryName(DesFile) & "\"

@@ -88,7 +88,7 @@ Err_Handler:
         BbkFile = Strings.Left(DesFile, Len(DesFile) - 4) & ".ha"
         strNewDesFile = System.IO.Path.GetDirectoryName(DesFile) & "\"
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", strNewDesFile)
-        SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullname", OFD1.FileName)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullName", SFD1.FileName)
         Exit Sub
 
 SaveError:
