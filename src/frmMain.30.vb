@@ -50,7 +50,7 @@ Partial Friend Class frmMain
 
         ' Save as last directory used
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", TmpDir)
-        SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullname", OFD1.FileName)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullName", OFD1.FileName)
         DesFile = OFD1.FileName
 
         'define the other filenames

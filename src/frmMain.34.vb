@@ -100,7 +100,7 @@ SaveError:
         BbkFile = Strings.Left(DesFile, Len(DesFile) - 4) & ".ha"
         strNewDesFile = System.IO.Path.GetDirectoryName(DesFile) & "\"
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", strNewDesFile)
-        SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullname", OFD1.FileName)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullName", SFD1.FileName)
     End Sub
 
     Public Sub mnuSearchAllText_Click(sender As System.Object, e As System.EventArgs) Handles mnuSearchAllText.Click

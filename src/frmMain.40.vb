@@ -25,7 +25,7 @@ Partial Friend Class frmMain
             .ShowDialog()
         End With
 
-        SaveSetting(My.Application.Info.Title, "Settings", "LasttxtDirectory", OFD1.InitialDirectory)             'save path for future use
+        SaveSetting(My.Application.Info.Title, "Settings", "LastTxtDirectory", OFD1.InitialDirectory)             'save path for future use
         SaveSetting(My.Application.Info.Title, "Settings", "LasttxtFullname", OFD1.FileName)                      'save path for future use
 
         strInFile = OFD1.FileName
@@ -38,7 +38,7 @@ Partial Friend Class frmMain
             .ShowDialog()
         End With
 
-        SaveSetting(My.Application.Info.Title, "Settings", "LasttxtDirectory", OFD1.InitialDirectory)             'save path for future use
+        SaveSetting(My.Application.Info.Title, "Settings", "LastTxtDirectory", OFD1.InitialDirectory)             'save path for future use
         SaveSetting(My.Application.Info.Title, "Settings", "LasttxtFullname", OFD1.FileName)                      'save path for future use
         If strInFile = strOutFile Then
             MsgBox("Invalid output file name!")

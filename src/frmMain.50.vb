@@ -37,7 +37,7 @@ Partial Class frmMain
         yPath = Path.GetDirectoryName(ybbs)
 
         Z = modFU.GetPathFNameWOExt(ybbs) & "-rpt.txt"
-        SaveSetting(My.Application.Info.Title, "Settings", "LastBFIleDirectory", yPath)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", yPath)
         SaveSetting(My.Application.Info.Title, "Settings", "LastBBKFile", ybbs)
 
         ' The progress bar counts thousands of bytes, so a 25,400-byte file gives a maximum of 25.

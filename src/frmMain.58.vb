@@ -189,7 +189,7 @@ ErrHandler:
         BFileFName = OFD1.FileName
         BFileDirectory = System.IO.Path.GetDirectoryName(BFileFName)
         RptFileName = GetPathFNameWOExt(BFileFName) & "-rpt.txt"
-        SaveSetting(My.Application.Info.Title, "Settings", "LastBFIleDirectory", BFileDirectory)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", BFileDirectory)
         SaveSetting(My.Application.Info.Title, "Settings", "LastBBKFile", BFileFName)
 
         ' A non-empty StatusMSG from FTA means the data file could not be used, and the report is

@@ -88,6 +88,7 @@ Public Class MainWindowTests
         Assert.Equal(Path.Combine(Dir, "copy.ha"), BbkFile)
         Assert.Equal("WINDESC - " & copy, f.Text)
         Assert.Equal(copy, f.mnuRecent.DropDownItems(0).Text)
+        Assert.Equal(copy, GetSetting(WinDesc.My.MyProject.Application.Info.Title, "Settings", "LastDesFullName", ""))
         Assert.Equal(System.IO.File.ReadAllBytes(old), System.IO.File.ReadAllBytes(copy))
     End Sub
 
