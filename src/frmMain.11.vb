@@ -72,7 +72,7 @@ Err_Handler:
         'Get the descriptive text for statistics
         FileGet(FNUM, Desc, RecordNumber(0))
         ' Takes 280 characters starting at position 140, which is two 140-character lines.
-        EnterPressed = Trim(RemNull(Mid(Desc.DescriptiveText, 140, 280))) ' 2 lines at 140 characters per line
+        EnterPressed = Trim(RemNull(Mid(Desc.DescriptiveText, 140, 280))) & " " ' 2 lines at 140 characters per line
         For X = 1 To Len(EnterPressed)
             ScanX = Mid(EnterPressed, X, 1) ' Scans next character in string
             If ScanX = Chr(13) Then
@@ -106,9 +106,11 @@ Err_Handler:
             End If
             DescLast = ScanX 'Get prev characters for puct checking
         Next
+        If Trim(AddLine & ASCIILine) <> "" Then PrintLine(ANUM, Trim(AddLine & " " & ASCIILine)) ' Print final line
+        AddLine = "" : ASCIILine = ""
         PrintLine(ANUM, "") ' Add line between margin and desc
         ' Takes up to 769 characters starting at position 421.
-        Desc2 = Trim(RemNull(Mid$(Desc.DescriptiveText, 421, 769))) ' remaining lines at 91 characters per line
+        Desc2 = Trim(RemNull(Mid$(Desc.DescriptiveText, 421, 769))) & " " ' remaining lines at 91 characters per line
         For X = 1 To Len(Desc2)
             ScanX = Mid(Desc2, X, 1) ' Scans next character in string
             If ScanX = Chr(13) Then
@@ -134,6 +136,7 @@ Err_Handler:
             End If
 
         Next
+        If Trim(AddLine & ASCIILine) <> "" Then PrintLine(ANUM, Trim(AddLine & " " & ASCIILine)) ' Print final line
         PB.Visible = True
         PB.Maximum = FLEN
         For CurrentSSN = LowSSN To HighSSN

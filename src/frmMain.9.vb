@@ -199,9 +199,22 @@ ErrHand:
     End Sub
 
     Public Sub mnuExpGPX_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExpGPX.Click
+        Dim SaveErr1 As String = ""
+        On Error GoTo ErrHand
+        ExportGPXFile()
+        MsgBox(".gpx file created!")
+        Exit Sub
+ErrHand:
+        FileSystem.FileClose()
+        MsgBox(Err.Description & vbNewLine & SaveErr1, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, SaveErr1, Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of Export > GPS Exchange (.gpx): the marks of DesFile as the waypoints of
+    ''' &lt;name&gt;.gpx beside it.</summary>
+    Friend Sub ExportGPXFile()
         Dim GPXFile As Short
         Dim NumMrks As Integer
-        Dim SaveErr1 As String = ""
         Dim item As Short
         Dim iNow As Date
         Dim utc_now As Date
@@ -219,7 +232,6 @@ ErrHand:
         ' Room for 10000 coordinates, which GetLatLonLimits fills.
         ReDim Lats(9999)
         ReDim Lons(9999)
-        On Error GoTo ErrHand
         Call GetLatLonLimits(DesFile, MaxLat2, MinLng, MinLat2, MaxLng, PhtOption, LatStr, LngStr, Lats, Lons)
         ' Southern limits are turned negative and swapped so the maximum stays the larger value.
         ' MaxLat is only a temporary here: 40 and 30 become -30 and -40.
@@ -259,12 +271,6 @@ ErrHand:
         ' This closes the gpx element only after all the waypoints are written.
         Print(GPXFile, "</gpx>" & vbLf)
         FileSystem.FileClose(GPXFile)
-        MsgBox(".gpx file created!")
-        Exit Sub
-ErrHand:
-        FileSystem.FileClose()
-        MsgBox(Err.Description & vbNewLine & SaveErr1, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, SaveErr1, Me.Name, sender.name)
     End Sub
 
     Public Sub mnuExportCounty_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExportCounty.Click

@@ -17,7 +17,7 @@ Public Module modBluebook
     End Function
 
     ''' <summary>Writes a mark to the open .des; one without an SSN gets the next one above MaxSSN.</summary>
-    Private Sub PutMark(ByVal fn As Integer, ByVal d As DescRecord, ByVal Map As Dictionary(Of Integer, Integer), ByRef MaxSSN As Integer)
+    Private Sub PutMark(ByVal fn As Integer, ByRef d As DescRecord, ByVal Map As Dictionary(Of Integer, Integer), ByRef MaxSSN As Integer)
         If Val(RemNull(d.SSNum)) <= 0 Then d.SSNum = (MaxSSN + 1).ToString("0000")
         d.SSNum = CInt(Val(d.SSNum)).ToString("0000")
         MaxSSN = Math.Max(MaxSSN, CInt(Val(d.SSNum)))

@@ -244,7 +244,7 @@ ErrHandler:
 
     ''' <summary>
     ''' Writes one &lt;wpt&gt; in signed decimal degrees and does nothing if either coordinate
-    ''' string is empty. The symbol follows horizontal order 0-3, then vertical order 1-2, otherwise
+    ''' string is blank. The symbol follows horizontal order 0-3, then vertical order 1-2, otherwise
     ''' Custom 6.
     ''' </summary>
     Sub GPXWaypoint(ByRef F As Int16, ByRef strHemi1 As String, ByRef strLat As String,
@@ -254,7 +254,7 @@ ErrHandler:
 
         Dim strSym$ = "", dLat#, dLon#, sngElev!
 
-        If strLat = "" Or strLon = "" Then Exit Sub
+        If Trim(strLat) = "" Or Trim(strLon) = "" Then Exit Sub
 
         dLat = RadToDeg(DMSToRad(strLat))
         ' Only an exact upper-case "S" or "W" makes a coordinate negative.

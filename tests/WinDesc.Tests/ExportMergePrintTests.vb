@@ -200,6 +200,34 @@ Public Class ExportMergePrintTests
         Assert.Equal("W", ew)
     End Sub
 
+    ''' <summary>GPS Exchange (.gpx): a waypoint for the mark with a position; the mark without one
+    ''' is left out.</summary>
+    <Fact>
+    Public Sub J23_GpxLeavesOutTheMarkWithoutPosition()
+        Dim f As String = TwoMarks("g.des")
+        Dim m As New frmMain
+        m.ExportGPXFile()
+        Dim t As String = File.ReadAllText(Path.Combine(Dir, "g.gpx"))
+        Assert.Contains("<wpt lat=""39.2096022"" lon=""-76.7534294"">", t)
+        Assert.DoesNotContain("JONES", t)
+    End Sub
+
+    ''' <summary>Ascii File of Text with its header: the project title and comment stand at the top.</summary>
+    <Fact>
+    Public Sub J19_AsciiFileStartsWithTheProjectComment()
+        Dim des As String = TwoMarks("c.des"), lst As String = "", st As Short, isNew As Boolean
+        ReadRecord(des, st, 0)
+        Desc.DescriptiveText = Space(139) & Fmt3("TEST PROJECT", 71) & "FIRST COMMENT"
+        WriteRecord(des, 0, isNew, lst)
+        AscFile = Path.Combine(Dir, "c_t.txt")
+        Dim m As New frmMain
+        m.WriteAsciiFile(True, False, lst)
+        Assert.Equal("", lst)
+        Dim l() As String = File.ReadAllLines(AscFile)
+        Assert.Equal("TEST PROJECT FIRST COMMENT", System.Text.RegularExpressions.Regex.Replace(l(0) & " " & l(1), " +", " ").Trim)
+        Assert.Equal("", l(2))
+    End Sub
+
     ''' <summary>Ascii File of Text: each mark under its SSN and designation, its text under the
     ''' heading of its kind, wrapped at 78 columns and broken where the text has line breaks.</summary>
     <Fact>

@@ -169,6 +169,23 @@ Public Class ImportTests
         Assert.Equal(3L, FileLen(f) \ Len(Desc))
     End Sub
 
+    <Fact>
+    Public Sub J09_BFileByDesignationAddsAnUnknownMarkUnderTheNextFreeSsn()
+        Dim f As String = Des("1|AA0001|ONE", "2|AA0002|TWO")
+        Dim b As String = Text("b2.bfl", "000010*32*HZTLOBS NOS",
+            ("000020*80*0099" & "TWO".PadRight(30)).PadRight(44) & "38521234567N077012345678W       MD",
+            ("000030*80*0001" & "NEW ONE".PadRight(30)).PadRight(44) & "38521234567N077012345678W       MD",
+            "000040*86*0099" & "   3000", "000050*86*0001" & "   4000")
+        Dim nD, nP, nO As Integer, err As String = ""
+        ImportBFile(b, "Designation", nD, nP, nO, err)
+        Assert.Equal("", err)
+        Assert.Equal({1, 2, 2}, {nD, nP, nO})
+        Assert.Equal("TWO", Mark(2))
+        Assert.Equal("3.000", Trim(Desc.OHt))
+        Assert.Equal("NEW ONE", Mark(3))
+        Assert.Equal("4.000", Trim(Desc.OHt))
+    End Sub
+
     Private Function Sheet(ByVal pid As String, ByVal desig As String) As String()
         Return {
             " " & pid & " ***********************************************************************",
