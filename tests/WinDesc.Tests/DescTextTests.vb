@@ -2,7 +2,7 @@ Imports System.IO
 Imports WinDesc
 Imports Xunit
 
-''' <summary>Descriptive text (issue 4): frmDescText, frmRefObj, frmDescEdit and the whole-file text jobs.</summary>
+''' <summary>Descriptive text: frmDescText, frmRefObj, frmDescEdit and the whole-file text jobs.</summary>
 Public Class DescTextTests
     Private ReadOnly Dir As String = NewDir()
     Private ReadOnly Fm As WinDesc.My.MyProject.MyForms = WinDesc.My.MyProject.Forms

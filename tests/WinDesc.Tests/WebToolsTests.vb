@@ -3,10 +3,10 @@ Imports System.Windows.Forms
 Imports WinDesc
 Imports Xunit
 
-''' <summary>The web jobs of issue 9 (checks against the IDB, WebTools > Get, discrepancies,
+''' <summary>The web jobs (checks against the IDB, WebTools > Get, discrepancies,
 ''' neighbors, 27 to 83, web recoveries, towns, updates, frmEdit's PID menu, frmPosition's keys)
 ''' through the program's handlers and routines against the NGS stand-in.</summary>
-Public Class Issue9Tests
+Public Class WebToolsTests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
 

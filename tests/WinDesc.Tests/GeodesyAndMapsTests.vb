@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>Geodesy, plot and maps: Geodetic Forward/Inverse, GPPC, File > Plot, Aerial View, the
 ''' browser and the CORS centroid. Reference values from PROJ (cs2cs, geod) on GRS 80.</summary>
-Public Class Issue11Tests
+Public Class GeodesyAndMapsTests
     Private ReadOnly Dir As String = NewDir()
     Private Const Alpha As String = "1|ALPHA|381344.20065|0771154.16835"
     Private Const Bravo As String = "2|BRAVO|390000.00000|0763000.00000"
@@ -150,7 +150,7 @@ End Class
 
 ''' <summary>DevTools &gt; Centroid on the stand-in's CORS lists (the handler's state box and folder
 ''' dialog are modal; the FTP download is left to the GUI run). Reference values from PROJ's geod.</summary>
-Public Class Issue11CorsTests
+Public Class CorsCentroidTests
     Implements IClassFixture(Of NgsServerFixture)
 
     Public Sub New(ByVal srv As NgsServerFixture)
@@ -187,7 +187,7 @@ End Class
 
 ''' <summary>The Aerial View of the neighbors and the editor's OPUS datasheet ("O", W06) on the
 ''' stand-in's marks.</summary>
-Public Class Issue11WebTests
+Public Class NeighborsMapAndOpusTests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
 

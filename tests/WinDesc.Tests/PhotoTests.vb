@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>The photo jobs: names and EXIF dates for renaming, AutoResize/AutoCrop, photos on the
 ''' stand-in server and the photo window frmImage, on small JPEGs written here.</summary>
-Public Class Issue10Tests
+Public Class PhotoTests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
     Private ReadOnly Fm As WinDesc.My.MyProject.MyForms = WinDesc.My.MyProject.Forms

@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>Spell check (Word stand-in), program defaults, trouble report, help, about and
 ''' registration, run through the program's own forms on files written here and against the NGS
 ''' stand-in started by the fixture.</summary>
-Public Class Issue14Tests
+Public Class SpellCheckAndSettingsTests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
     Private ReadOnly T As String = WinDesc.My.MyProject.Application.Info.Title

@@ -5,7 +5,7 @@ Imports Xunit
 
 ''' <summary>The Tools jobs of positions from files, conversions and file repairs, run through the
 ''' program's own routines and forms on small files written here.</summary>
-Public Class Issue12Tests
+Public Class ToolsTests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
 
@@ -367,5 +367,22 @@ Public Class Issue12Tests
         m.SplitDescText(f, err)
         Assert.Equal("", err)
         Assert.Equal({"1,""" & New String("x"c, 255) & """,""" & New String("x"c, 45) & """", "2,SHORT"}, File.ReadAllLines(f))
+    End Sub
+
+    ''' <summary>The nearest-mark look-ups behind List Rinex Info.</summary>
+    <Fact>
+    Public Sub RinexNeighborsStayOnTheRowOfTheirFile()
+        ' List Rinex Info sends its position list with row 0 (the column header) blank; the
+        ' neighbors of the first file came back on row 0 and the report showed them on no file.
+        Dim lats() As String = {"", "382215.1200", "", "382301.3300"}
+        Dim lons() As String = {"", "0753612.5400", "", "0753501.2000"}
+        Dim nbrs() As String = {""}, err As String = ""
+        GetNeighborsForAllJSON(lats, lons, nbrs, err, True)
+        Assert.Equal("", err)
+        Assert.Equal(3, UBound(nbrs))
+        Assert.True(String.IsNullOrEmpty(nbrs(0)))
+        Assert.StartsWith("|HV0047|", nbrs(1))
+        Assert.True(String.IsNullOrEmpty(nbrs(2)))
+        Assert.StartsWith("|HV0041|", nbrs(3))
     End Sub
 End Class

@@ -7,7 +7,7 @@ Imports Xunit
 ''' <summary>The jobs that ask the NGS web services (File > Import > From Internet, the Dsdata web
 ''' button, the one-PID look-ups, Test URLs), run through the program's routines against the
 ''' stand-in, as BASE URL (upper-cased as the ini reader leaves it) points at it.</summary>
-Public Class Issue8Tests
+Public Class WebImportTests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
     Private ReadOnly Srv As NgsServerFixture

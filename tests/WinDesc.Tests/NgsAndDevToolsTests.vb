@@ -3,10 +3,10 @@ Imports System.Windows.Forms
 Imports WinDesc
 Imports Xunit
 
-''' <summary>NGS Tools and DevTools jobs (issue 13): the recoding rules, the mark-attribute
+''' <summary>NGS Tools and DevTools jobs: the recoding rules, the mark-attribute
 ''' county codes, a .des from a leveling .hgz file, the restart flag, the QA scan for resets and
 ''' the e-mail lists, run through the program's own handlers and routines on small files.</summary>
-Public Class Issue13Tests
+Public Class NgsAndDevToolsTests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
 

@@ -3,10 +3,10 @@ Imports System.Windows.Forms
 Imports WinDesc
 Imports Xunit
 
-''' <summary>Issue 9, second round: datasheets for horizontal PIDs, View > Discrepancy File and
+''' <summary>Web look-ups: datasheets for horizontal PIDs, View > Discrepancy File and
 ''' Neighbor File, PIDs by neighbor, web recovery text, Fix County and an unknown PID, through the
 ''' program's handlers and routines against the NGS stand-in.</summary>
-Public Class Issue9R2Tests
+Public Class WebLookUpTests
     Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
 
