@@ -17,7 +17,7 @@ Partial Module modIntData
         '* to provide PID strings.  List returned are always "current"
         '* and match those that are in the database.
         '*
-        '* Creates a file support\contrib.dat in the local directory
+        '* Creates a file support\Contrib.dat in the local directory
         '* This file is a list of PIDs and agency id numbers with descriptions.
         '* 3JUL2020
         '************************************************************************************************************************
@@ -29,10 +29,10 @@ Partial Module modIntData
         frmMain.sbStatusBar.Items(0).Text = "Contacting NGS IDB..."
         GetIntData(BaseUrl & "/cgi-bin/get_contrib.prl", strData, intTimeOut, 3, ErrMsg)
         If ErrMsg <> "" Then Exit Sub
-        strFileName = SupportFilePath & "contrib.dat"
+        strFileName = SupportFilePath & "Contrib.dat"
         arrData = Split(strData, vbLf)
         ' A reply of 4100 lines or fewer is treated as a failed request. The check comes before
-        ' the delete below, so a bad download leaves the current contrib.dat in place.
+        ' the delete below, so a bad download leaves the current Contrib.dat in place.
         If UBound(arrData) < 4100 Then
             ErrMsg = "Problem getting data from the NGS IDB." & vbCrLf &
                      "Please try again later."
@@ -69,7 +69,7 @@ Partial Module modIntData
 
     Public Sub UpdateCountryDatFile(ByRef strResult As String, ByVal intTimeOut As Integer, ByRef ErrMsg As String)
         '************************************************************************************************************************
-        '* Creates a file country.dat in the support folder
+        '* Creates a file Country.dat in the support folder
         '* This file matches country name to abbreviation
         '* as given in the sta_identifier_11 URL.
         '*
@@ -83,7 +83,7 @@ Partial Module modIntData
         GetIntData(BaseUrl & "/cgi-bin/get_country.prl", strData, intTimeOut, 3, ErrMsg)
         frmMain.sbStatusBar.Items(0).Text = ""
         If ErrMsg <> "" Then Exit Sub
-        ' The reply is uppercased before anything else, so country.dat is written in capitals. The
+        ' The reply is uppercased before anything else, so Country.dat is written in capitals. The
         ' '<' test still works on the markup.
         strData = UCase(strData)
         ' A reply that is empty once RemoveHtmlCodes has run and line feeds are removed counts as
@@ -100,10 +100,10 @@ Partial Module modIntData
                          "Please try again later."
             Exit Sub
         End If
-        If File.Exists(SupportFilePath & "country.dat") Then My.Computer.FileSystem.DeleteFile(SupportFilePath & "country.dat", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+        If File.Exists(SupportFilePath & "Country.dat") Then My.Computer.FileSystem.DeleteFile(SupportFilePath & "Country.dat", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
         arrData = Split(strData, vbLf)
         intFile = FreeFile()
-        FileOpen(intFile, SupportFilePath & "country.dat", OpenMode.Output)
+        FileOpen(intFile, SupportFilePath & "Country.dat", OpenMode.Output)
         For intCounter = LBound(arrData) To UBound(arrData)
             If Left(arrData(intCounter), 1) <> "<" Then PrintLine(intFile, arrData(intCounter))
         Next

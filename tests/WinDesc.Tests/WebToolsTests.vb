@@ -158,10 +158,12 @@ Public Class WebToolsTests
         Try
             UpdateContribDatFile(res, gblTimeOut, msg)
             Assert.Equal("", msg)
-            Assert.Contains("SMDSHA  MARYLAND STATE HIGHWAY ADMINISTRATION", File.ReadAllText(Dir & "/contrib.dat"))
+            Assert.Contains("SMDSHA  MARYLAND STATE HIGHWAY ADMINISTRATION", File.ReadAllText(Dir & "/Contrib.dat"))
             UpdateCountryDatFile(res, gblTimeOut, msg)
             Assert.Equal("", msg)
-            Assert.Contains("RC*;MD;045;WICOMICO", File.ReadAllText(Dir & "/country.dat"))
+            Assert.Contains("RC*;MD;045;WICOMICO", File.ReadAllText(Dir & "/Country.dat"))
+            ' The names as they stand on disk are the ones the readers open.
+            Assert.Equal({"Contrib.dat", "Country.dat"}, Directory.GetFiles(Dir, "*.dat").Select(AddressOf Path.GetFileName).OrderBy(Function(n) n, StringComparer.Ordinal))
         Finally
             UseProgramSupportFiles()
         End Try
