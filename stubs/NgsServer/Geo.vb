@@ -23,8 +23,8 @@ Public Module Geo
         Dim d, m, sec As Double
         Dim ci As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
         If parts.Length >= 2 Then
-            d = Double.Parse(parts(0), ci) : m = Double.Parse(parts(1), ci)
-            If parts.Length > 2 Then sec = Double.Parse(parts(2), ci)
+            Dim f As Globalization.NumberStyles = Globalization.NumberStyles.Float
+            If Not (Double.TryParse(parts(0), f, ci, d) And Double.TryParse(parts(1), f, ci, m) And (parts.Length < 3 OrElse Double.TryParse(parts(2), f, ci, sec))) Then Return Double.NaN
         ElseIf parts.Length = 1 Then
             Dim p As Integer = s.IndexOf("."c)
             If p < 0 Then p = s.Length

@@ -114,6 +114,13 @@ Public Class WebToolsTests
     End Sub
 
     <Fact>
+    Public Sub Convert27To83ListsANonNumericLatitudeAsBadParameters()
+        Dim la As String = "38AB15.0", lo As String = "0753613.61321", la83 As String = "", lo83 As String = "", msg As String = ""
+        Nadcon2783(la, lo, la83, lo83, "MD", gblTimeOut, msg)
+        Assert.StartsWith("Bad or missing parameters:", msg)
+    End Sub
+
+    <Fact>
     Public Sub NeighborsForAllListTheNearerMarkFirst()
         Dim nb(1) As String, msg As String = ""
         GetNeighborsForAllJSON({"382215.12345", "382301.33"}, {"0753612.54321", "0753501.2"}, nb, msg, True)
