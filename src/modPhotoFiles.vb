@@ -27,9 +27,12 @@ Module modPhotoFiles
         Dim arrTag() As Integer = {&H0, &H1, &H2, &H3, &H4, &H5, &H6, &H7, &H8, -1, -1, &HB, -1, -1, -1, &H11, -1, -1, &H12, &H1F,
             &H1D, -1, &HA002, &HA003, &H10F, &H110, &H131, &H112, -1, -1, &H829A, &H829D, &H8827, &H920A, -1, &H9003, &H9004, &H132, -1, -1}
         Dim arrVal(39) As String
-        Dim items As New Dictionary(Of Integer, PropertyItem)
+        Dim items As New Dictionary(Of Integer, PropertyItem), blnMM As Boolean
         ErrMsg = ""
         Try
+            ' Mono's libgdiplus leaves the numbers in the byte order of the file's TIFF header ("MM":
+            ' big-endian), where the framework turns them little-endian.
+            blnMM = Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Text.Encoding.ASCII.GetString(File.ReadAllBytes(Path.GetFullPath(strFileName))).Contains("Exif" & Chr(0) & Chr(0) & "MM")
             ' FromFile, not FromStream: Mono's libgdiplus reads EXIF only from files. Disposing frees the file.
             Using img As Image = Image.FromFile(Path.GetFullPath(strFileName))
                 For Each p As PropertyItem In img.PropertyItems
@@ -41,7 +44,7 @@ Module modPhotoFiles
         End Try
         For i As Integer = 0 To 39
             arrVal(i) = ""
-            If arrTag(i) >= 0 AndAlso items.ContainsKey(arrTag(i)) Then arrVal(i) = ExifValue(items(arrTag(i)), i)
+            If arrTag(i) >= 0 AndAlso items.ContainsKey(arrTag(i)) Then arrVal(i) = ExifValue(items(arrTag(i)), i, blnMM)
         Next
         If arrVal(6) <> "" And arrVal(5) = "1" Then arrVal(6) = "-" & arrVal(6)
         arrVal(38) = If(arrVal(35) <> "", arrVal(35), If(arrVal(36) <> "", arrVal(36), arrVal(37)))
@@ -52,9 +55,11 @@ Module modPhotoFiles
     End Sub
 
     ''' <summary>Text of one EXIF property for line intLine of the GetExif list.</summary>
-    Private Function ExifValue(ByVal p As PropertyItem, ByVal intLine As Integer) As String
-        Dim v() As Byte = p.Value, arrNum As New List(Of Double)
+    Private Function ExifValue(ByVal p As PropertyItem, ByVal intLine As Integer, ByVal blnMM As Boolean) As String
+        Dim v() As Byte = p.Value, arrNum As New List(Of Double), n As Integer = If(p.Type = 3, 2, If(p.Type = 4 Or p.Type = 5 Or p.Type = 10, 4, 0))
         If v Is Nothing Then Return ""
+        ' BitConverter reads little-endian: the SHORT, LONG and RATIONAL parts of a big-endian block are turned first.
+        If blnMM And n > 0 Then For i As Integer = 0 To v.Length - n Step n : Array.Reverse(v, i, n) : Next
         Select Case p.Type
             Case 2 'ASCII
                 Dim s As String = Trim(Text.Encoding.ASCII.GetString(v).Replace(Chr(0), ""))

@@ -21,9 +21,9 @@ Public Class PhotoTests
 
     ''' <summary>A JPEG of two colours (left half red, right half blue); with exifDate
     ''' ("yyyy:MM:dd HH:mm:ss") an EXIF block with that DateTimeOriginal and the GPS position
-    ''' N 38 48 37.08, W 76 52 14.52 is put after SOI.</summary>
+    ''' N 38 48 37.08, W 76 52 14.52 is put after SOI, big-endian ("MM") with mm.</summary>
     Private Function Jpeg(ByVal name As String, Optional ByVal w As Integer = 64, Optional ByVal h As Integer = 64,
-                          Optional ByVal exifDate As String = "") As String
+                          Optional ByVal exifDate As String = "", Optional ByVal mm As Boolean = False) As String
         Dim f As String = Path.Combine(Dir, name), ms As New MemoryStream
         Using b As New Bitmap(w, h)
             Using g As Graphics = Graphics.FromImage(b)
@@ -34,18 +34,18 @@ Public Class PhotoTests
         End Using
         Dim jpg As New List(Of Byte)(ms.ToArray)
         If exifDate <> "" Then
-            ' TIFF (little-endian): IFD0 with the Exif (0x8769) and GPS (0x8825) IFD pointers at 8,
-            ' the Exif IFD with DateTimeOriginal (0x9003, ASCII 20) at 38, the GPS IFD (latitude and
-            ' longitude with their N/W refs) at 56, the latitude and longitude rationals at 110 and
-            ' 134, the date text at 158.
-            Dim t As New List(Of Byte)(System.Text.Encoding.ASCII.GetBytes("II*" & Chr(0)))
+            ' TIFF (little-endian, with mm big-endian): IFD0 with the Exif (0x8769) and GPS (0x8825)
+            ' IFD pointers at 8, the Exif IFD with DateTimeOriginal (0x9003, ASCII 20) at 38, the GPS
+            ' IFD (latitude and longitude with their N/W refs) at 56, the latitude and longitude
+            ' rationals at 110 and 134, the date text at 158.
+            Dim t As New List(Of Byte)(System.Text.Encoding.ASCII.GetBytes(If(mm, "MM" & Chr(0) & "*", "II*" & Chr(0))))
             For Each v As Integer() In {({8, 4}), ({2, 2}), ({&H8769, 2}), ({4, 2}), ({1, 4}), ({38, 4}), ({&H8825, 2}), ({4, 2}), ({1, 4}), ({56, 4}), ({0, 4}),
                                         ({1, 2}), ({&H9003, 2}), ({2, 2}), ({20, 4}), ({158, 4}), ({0, 4}),
-                                        ({4, 2}), ({1, 2}), ({2, 2}), ({2, 4}), ({78, 4}), ({2, 2}), ({5, 2}), ({3, 4}), ({110, 4}),
-                                        ({3, 2}), ({2, 2}), ({2, 4}), ({87, 4}), ({4, 2}), ({5, 2}), ({3, 4}), ({134, 4}), ({0, 4}),
+                                        ({4, 2}), ({1, 2}), ({2, 2}), ({2, 4}), ({78, 1}), ({0, 3}), ({2, 2}), ({5, 2}), ({3, 4}), ({110, 4}),
+                                        ({3, 2}), ({2, 2}), ({2, 4}), ({87, 1}), ({0, 3}), ({4, 2}), ({5, 2}), ({3, 4}), ({134, 4}), ({0, 4}),
                                         ({38, 4}), ({1, 4}), ({48, 4}), ({1, 4}), ({3708, 4}), ({100, 4}),
                                         ({76, 4}), ({1, 4}), ({52, 4}), ({1, 4}), ({1452, 4}), ({100, 4})}
-                t.AddRange(BitConverter.GetBytes(v(0)).Take(v(1)))
+                t.AddRange(If(mm, BitConverter.GetBytes(v(0)).Take(v(1)).Reverse, BitConverter.GetBytes(v(0)).Take(v(1))))
             Next
             t.AddRange(System.Text.Encoding.ASCII.GetBytes(exifDate & Chr(0)))
             Dim app1 As New List(Of Byte)({&HFF, &HE1, 0, 0})
@@ -161,6 +161,16 @@ Public Class PhotoTests
         Dim l() As String = Split(s, vbCrLf)
         Assert.Equal("", err)
         Assert.Equal({"384837.08000", "0765214.52000", "2021/05/06 10:20:30"}, {Mid(l(2), 31), Mid(l(4), 31), Mid(l(35), 31)})
+    End Sub
+
+    <Fact>
+    Public Sub PhotoAttributesAreTheSameFromABigEndianExifBlock()
+        ' J44: View > Photo > Attributes of the same photo with its EXIF written "MM" and "II".
+        Dim mm As String = "", ii As String = "", err As String = ""
+        GetExif(Jpeg("mm.jpg", exifDate:="2021:05:06 10:20:30", mm:=True), mm, err)
+        GetExif(Jpeg("ii.jpg", exifDate:="2021:05:06 10:20:30"), ii, err)
+        Assert.Contains("384837.08000", mm)
+        Assert.Equal(ii, mm)
     End Sub
 
     <Fact>
