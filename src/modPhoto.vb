@@ -1755,19 +1755,7 @@ CleanUpAndExit1:
     ''' DesFile records, logs the changes to Photo_Ren_W_des.txt and shows the log.
     ''' </summary>
     Public Sub RenPhotoDes(ByRef ErrMsg As String)
-        Dim strPhoto(0) As String, strTitle As String, strMsg As String, strX As String = ""
-        Dim astrPhotoData() As String, intY As Integer, strPhtDate As String, strPhotoDate As String = ""
-        Dim strPhoto2() As String, intPhotos As Integer, strTemp As String
-        Dim astrNewPhotoData() As String, strTest As String, strWkDir As String, strWkPIDList As String
-        Dim strWkStr As String, strDesig As String = "", strNewName As String, strDirection As String, intTotal As Integer
-        Dim strWkAppDataFolder As String, MsgResp As MsgBoxResult, dtLastDateRemote As Date, strDate As String
-        Dim dtPhotoDate As Date, dtWkDate As Date, dtPDotDate As Date, arrPDotDate() As Date, strPhotoName As String
-        Dim intPhotoDateRelation As Integer, intTotalPhotosRenamed As Integer, strOldDir As String
-        Dim lngPhotoLen As Long, intRecordCount As Integer, strWkGMWDir As String, arrPhoto(0) As String
-        Dim intX As Integer, intCount As Integer, intRet As Integer
-        Dim FN As Short, intY1 As Short, FN2 As Short, intCount1 As Integer, A As String = ""
-        Dim strPhotoDir As String = "", arrDes() As Date, dtPrevDate As Date, dtPrevPhotoDate As Date
-        Dim strPid As String = "", strPhotoNum As String = "", strNewDesNode As String = "", blnExif As Boolean
+        Dim strTitle As String, strMsg As String, intY As Integer, strOldDir As String
 
         On Error GoTo ERR_TRAP
         frmMain.Refresh()
@@ -1796,6 +1784,35 @@ CleanUpAndExit1:
             End With
             gblPhotoDir = frmMain.FBD1.SelectedPath & "\"
         End If
+        RenPhotoDesInFolder(ErrMsg)
+        Exit Sub
+ERR_TRAP:
+        FileClose()
+        Cursor.Current = System.Windows.Forms.Cursors.Default
+        frmMain.PB.Visible = False
+        ' ErrMsg keeps any earlier message after the error description.
+        ErrMsg = Err.Description & vbCrLf & ErrMsg
+
+    End Sub
+
+    ''' <summary>
+    ''' RenPhotoDes once the photo folder is known: renames the photos in gblPhotoDir, logs the
+    ''' changes to Photo_Ren_W_des.txt and shows the log. Errors go to RenPhotoDes' ERR_TRAP.
+    ''' </summary>
+    Public Sub RenPhotoDesInFolder(ByRef ErrMsg As String)
+        Dim strPhoto(0) As String, strTitle As String, strMsg As String, strX As String = ""
+        Dim astrPhotoData() As String, intY As Integer, strPhtDate As String, strPhotoDate As String = ""
+        Dim strPhoto2() As String, intPhotos As Integer, strTemp As String
+        Dim astrNewPhotoData() As String, strTest As String, strWkDir As String, strWkPIDList As String
+        Dim strWkStr As String, strDesig As String = "", strNewName As String, strDirection As String, intTotal As Integer
+        Dim strWkAppDataFolder As String, MsgResp As MsgBoxResult, dtLastDateRemote As Date, strDate As String
+        Dim dtPhotoDate As Date, dtWkDate As Date, dtPDotDate As Date, arrPDotDate() As Date, strPhotoName As String
+        Dim intPhotoDateRelation As Integer, intTotalPhotosRenamed As Integer, strOldDir As String
+        Dim lngPhotoLen As Long, intRecordCount As Integer, strWkGMWDir As String, arrPhoto(0) As String
+        Dim intX As Integer, intCount As Integer, intRet As Integer
+        Dim FN As Short, intY1 As Short, FN2 As Short, intCount1 As Integer, A As String = ""
+        Dim strPhotoDir As String = "", arrDes() As Date, dtPrevDate As Date, dtPrevPhotoDate As Date
+        Dim strPid As String = "", strPhotoNum As String = "", strNewDesNode As String = "", blnExif As Boolean
 
         'save array of old photo names
         strOldDir = gblPhotoDir
@@ -1893,8 +1910,8 @@ CleanUpAndExit1:
                             strPhoto(intY) = ""    ' mark as checked
                         Else
                             astrPhotoData = Split(arrPhoto(intY), "|")
-                            ' A photo matches on either the PID or the normalised designation.
-                            If Desc.Pid = astrPhotoData(1) Or strNewDesNode = astrPhotoData(2) Then
+                            ' A photo matches on either the PID or the designation, blanks read as "_" on both sides.
+                            If Desc.Pid = astrPhotoData(1) Or strNewDesNode = Replace(astrPhotoData(2), " ", "_") Then
                                 strWkStr = UCase(Desc.Pid) & "-" & strNewDesNode & "-" & astrPhotoData(3) & astrPhotoData(4) & "-" & astrPhotoData(5) & ".jpg"
                                 dtPhotoDate = CnvDt2(astrPhotoData(5))
                                 ' An existing target is never overwritten. The photo is still
@@ -1930,14 +1947,6 @@ CleanUpAndExit1:
         Cursor.Current = System.Windows.Forms.Cursors.Default
         frmMain.PB.Visible = False
         ViewFile(strTemp, True, 0, "Photos Renamed Using .des File", "P", False, False, False, "txt")
-        Exit Sub
-ERR_TRAP:
-        FileClose()
-        Cursor.Current = System.Windows.Forms.Cursors.Default
-        frmMain.PB.Visible = False
-        ' ErrMsg keeps any earlier message after the error description.
-        ErrMsg = Err.Description & vbCrLf & ErrMsg
-
     End Sub
 
     ''' <summary>

@@ -70,6 +70,19 @@ Public Class PhotoTests
     End Sub
 
     <Fact>
+    Public Sub RenameUsingDesRenamesThePhotoOfATwoWordDesignation()
+        ' J43: Tools > Rename Photos Using .des File once the photo folder is known.
+        MakeDes(Path.Combine(Dir, "r.des"), "1|HV0047|TOWER BASE")
+        Jpeg("TOWER_BASE-1-20251201.jpg")
+        gblPhotoDir = Dir & "\"
+        Dim err As String = ""
+        RenPhotoDesInFolder(err)
+        Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Last(Function(x) x.Name = "frmViewIt").Close()
+        Assert.True(File.Exists(Path.Combine(Dir, "HV0047-TOWER_BASE-1-20251201.jpg")))
+        Assert.Contains("TOWER_BASE-1-20251201.jpg".PadRight(49) & "HV0047-TOWER_BASE-1-20251201.jpg", File.ReadAllText(Path.Combine(Dir, "Photo_Ren_W_des.txt")))
+    End Sub
+
+    <Fact>
     Public Sub AutoCropAndAutoResizeGive1024x768()
         ' J44: Tools > AutoCrop with 1024x768 passes zero margins; AutoResize scales down.
         Dim c As String = Jpeg("crop.jpg", 1200, 900), r As String = Jpeg("resize.jpg", 2048, 1536), done As Boolean
