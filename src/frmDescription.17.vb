@@ -92,7 +92,14 @@ Partial Friend Class frmDescription
                 End If
             Case "F6"
                 If blnShift Then
+                    If Not IsFormLoaded("frmErrors") Then
+                        frmErrors = New frmEdit
+                        frmErrors.Name = "frmErrors"
+                        frmErrors.intColumns = 80
+                    End If
+                    blnErrFormActive = True
                     LoadErrViewer()
+                    frmErrors.Show()
                 ElseIf isValidPID(Trim(txtPid.Text)) Then
                     Discrepancy(Trim(txtPid.Text))
                 Else

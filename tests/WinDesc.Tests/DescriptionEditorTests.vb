@@ -159,6 +159,22 @@ Public Class DescriptionEditorTests
     End Sub
 
     <Fact>
+    Public Sub ShiftF6ShowsTheMarksErrorsAndFollowsTheMarks()
+        Dim d As frmDescription = OpenEditorOnMark1()
+        ErrFile = Path.Combine(Dir, "site.err")
+        File.WriteAllLines(ErrFile, {"    ERROR: NO POSITION.", "          SSN: 0001", "    ERROR: NO COUNTY.", "          SSN: 0002"})
+        d.FKP("F6", True, False)
+        Dim v As frmEdit = CType(Application.OpenForms("frmErrors"), frmEdit)
+        Assert.Equal("Errors for SSN: 0001", v.Text)
+        Assert.Contains("NO POSITION", v.txtEdit.Text)
+        d.cboSSN.Text = "2"
+        Run(d, "cboSSN_Leave", d.cboSSN, EventArgs.Empty)
+        Assert.Equal("Errors for SSN: 0002", v.Text)
+        Assert.Contains("NO COUNTY", v.txtEdit.Text)
+        v.Close()
+    End Sub
+
+    <Fact>
     Public Sub TextWarningsAreReportedForTheSaveToAsk()
         Dim d As New frmDescription
         Dim msg As String = ""
