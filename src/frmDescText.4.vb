@@ -309,6 +309,8 @@ ErrHandler:
         ' Each later paragraph beginning with the phrase is joined to the one before it. Example:
         ' "X." + two line breaks + "THE MARK IS 3 M" becomes "X, 3 M".
         Text2 = Replace(Text2, LookText, ",")
+        ' Lines typed into the box end in LF alone on Mono (CR LF on Windows); both are joined.
+        Text2 = Replace(Text2, Replace(LookText, vbCrLf, vbLf), ",")
         txtViewFile.Text = Text1 & Text2
     End Sub
 

@@ -90,6 +90,15 @@ Public Class DescTextTests
     End Sub
 
     <Fact>
+    Public Sub ShortenJoinsTypedParagraphsEndingInLfAlone()
+        Dim t As New frmDescText
+        t.blnUseMark = False
+        t.txtViewFile.Text = "TO REACH GO NORTH." & vbLf & vbLf & "THE STATION IS 12 M N OF A POLE." & vbLf & vbLf & "THE STATION IS 3 M BELOW THE ROAD."
+        t.mnuRepTheStaIs_Click(Nothing, EventArgs.Empty)
+        Assert.Equal("TO REACH GO NORTH." & vbLf & vbLf & "THE STATION IS 12 M N OF A POLE, 3 M BELOW THE ROAD.", t.txtViewFile.Text)
+    End Sub
+
+    <Fact>
     Public Sub InsertPhrasesFollowMarkOrStation()
         Dim t As New frmDescText
         t.blnUseMark = False
