@@ -22,29 +22,12 @@ Partial Friend Class frmDescription
 
     Private Sub cmdGetFromWeb_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdGetFromWeb.Click
 
-        Dim aryLines() As String
-        Dim aryPhoto(0) As String
-        Dim aryLine(0) As String
-        Dim cou As String = ""
-        Dim sta As String = ""
-        Dim FIPSDig As String = ""
-        Dim URL As String = ""
-        Dim ret As String = ""
-        Dim dat As String = ""
         Dim gblMessage As String = ""
-        Dim j As Short
-        Dim pid As String = ""
         Dim choice As Short
         Dim hpos As Boolean
-        Dim AlphaCode As String = ""
         Dim vpos As Boolean
-        Dim intVB6 As Boolean
-        Dim pid1 As String = ""
-        Dim pid2 As String = ""
         Dim vdat As Boolean
         Dim pdat As Boolean
-        Dim hdat As String = ""
-        Dim sRecCode As String = ""
 
         On Error GoTo ErrTrap
 
@@ -83,12 +66,49 @@ Partial Friend Class frmDescription
             Exit Sub
         End If
 
+        If Not GetMarkFromWeb(hpos, vpos, vdat, pdat, gblMessage) Then GoTo ErrTrap
+
+        Exit Sub
+
+ErrTrap:
+        ' FileClose with no arguments closes every file opened with FileOpen.
+        FileClose()
+        Cursor.Current = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, gblMessage, Me.Name, sender.name)
+
+    End Sub
+
+    ''' <summary>The work of Dsdata (web) after its options dialog (hpos heading, vpos position,
+    ''' vdat text, pdat elevation): the mark of the PID, or of the station chosen from the county's
+    ''' list, is read from the NGS IDB into Desc and the form; False where it stops for the
+    ''' handler's error report (gblMessage).</summary>
+    Friend Function GetMarkFromWeb(ByVal hpos As Boolean, ByVal vpos As Boolean, ByVal vdat As Boolean, ByVal pdat As Boolean, ByRef gblMessage As String) As Boolean
+
+        Dim aryLines() As String
+        Dim aryPhoto(0) As String
+        Dim aryLine(0) As String
+        Dim cou As String = ""
+        Dim sta As String = ""
+        Dim FIPSDig As String = ""
+        Dim URL As String = ""
+        Dim ret As String = ""
+        Dim dat As String = ""
+        Dim j As Short
+        Dim pid As String = ""
+        Dim AlphaCode As String = ""
+        Dim intVB6 As Boolean
+        Dim pid1 As String = ""
+        Dim pid2 As String = ""
+        Dim hdat As String = ""
+        Dim sRecCode As String = ""
+
         sRecCode = cboRecCode.Text
 
         If Trim(txtPid.Text) = "" Then
             If Trim(cboState.Text) = "" Or Trim(cboCounty.Text) = "" Then
                 MsgBox("You must enter either a PID or the State and County", vbOKOnly, "Get From Web")
-                Exit Sub
+                Return True
             End If
 
             cou = cboState.Text
@@ -97,13 +117,13 @@ Partial Friend Class frmDescription
             ' Val returns 0 for an empty or non-numeric code, so both cases are caught here.
             If Val(FIPSDig) = 0 Then
                 MsgBox("Invalid FIPS Code!")
-                Exit Sub
+                Return True
             End If
             URL = BaseUrl & "/cgi-bin/get_mark_list.prl?1=" & "COUNTY" & "&2=" & cou & "&3=" & FIPSDig & "&4=" & "X-0-0"
             Call GetIntData(URL, ret, gblTimeOut, 3, gblMessage)
             If gblMessage <> "" Then
                 MsgBox(gblMessage, MsgBoxStyle.Critical, My.Application.Info.Title)
-                Exit Sub
+                Return True
             End If
             aryLines = Split(ret, vbLf)
             frmOptions.cboChoices.Sorted = False
@@ -137,7 +157,7 @@ Partial Friend Class frmDescription
         End If
 
         pid = txtPid.Text
-        If pid = "" Then Exit Sub
+        If pid = "" Then Return True
 
         Call GetIntPhotoListForOne(txtPid.Text, aryPhoto, 30, gblMessage)
         ' An empty first entry means the mark has no photos.
@@ -213,7 +233,7 @@ Partial Friend Class frmDescription
         Call GetIntData(URL, ret, gblTimeOut, 3, gblMessage)
         If gblMessage <> "" Then
             MsgBox(gblMessage, MsgBoxStyle.Critical, My.Application.Info.Title)
-            Exit Sub
+            Return True
         End If
         aryLines = Nothing
         aryLines = Split(ret, vbLf)
@@ -241,25 +261,25 @@ Partial Friend Class frmDescription
             ReDim aryLines(0)
 
             Call GetIDBData(pid, aryLines, gblTimeOut, gblMessage)
-            If gblMessage <> "" Then GoTo ErrTrap
+            If gblMessage <> "" Then Return False
 
             pid1 = Join(aryLines, "|")
 
             If pdat Then
                 Call GetVDataForOne(pid, aryLine, gblTimeOut, gblMessage)
-                If gblMessage <> "" Then GoTo ErrTrap
+                If gblMessage <> "" Then Return False
 
                 pid2 = Join(aryLine, "|")
             End If
 
             If vdat Then
                 Call GetIntHistTextForOne(pid, hdat, gblTimeOut, intVB6, AlphaCode, gblMessage)
-                If gblMessage <> "" Then GoTo ErrTrap
+                If gblMessage <> "" Then Return False
             End If
 
             Call LoadDescFromIDB(pid1, pid2, hdat, vpos, pdat, hpos, vdat, gblMessage) 'load Desc()
 
-            If gblMessage <> "" Then GoTo ErrTrap
+            If gblMessage <> "" Then Return False
         End If
 
         ' Any other message is shown, but the form is still reloaded.
@@ -271,23 +291,15 @@ Partial Friend Class frmDescription
         ' second element of the returned array.
         If (Trim(RemNull(Desc.UID)) = "" And My.Computer.Network.IsAvailable) Then
             Call GetIDBData(txtPid.Text, aryLines, 30, gblMessage)
-            If gblMessage <> "" Then GoTo ErrTrap
+            If gblMessage <> "" Then Return False
             Desc.UID = aryLines(1)
             txtUID.Text = aryLines(1)
         End If
 
         Call LoadForm()
 
-        Exit Sub
-
-ErrTrap:
-        ' FileClose with no arguments closes every file opened with FileOpen.
-        FileClose()
-        Cursor.Current = Cursors.Default
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, gblMessage, Me.Name, sender.name)
-
-    End Sub
+        Return True
+    End Function
 
     Private Sub cmdGoogleView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdGoogleView.Click
 
