@@ -297,6 +297,7 @@ ErrTrap:
         End If
 
         Call LoadForm()
+        SetDescType()
 
         Return True
     End Function

@@ -8,9 +8,12 @@ Imports Xunit
 ''' Delete (W01), Carry (W02), Text (W11) and function-key (W10) commands.
 ''' </summary>
 Public Class DescriptionEditorTests
+    Implements IClassFixture(Of NgsServerFixture)
     Private ReadOnly Dir As String = NewDir()
 
-    Public Sub New()
+    Public Sub New(ByVal srv As NgsServerFixture)
+        BaseUrl = srv.Url
+        gblTimeOut = 30
         ' The editor fills its code lists from the program's support files when it loads.
         UseProgramSupportFiles()
         WinDesc.My.MyProject.Forms.frmDescription = Nothing
@@ -241,5 +244,28 @@ Public Class DescriptionEditorTests
         Assert.Contains("DESIGNATION -  FIRST MARK", ds)
         Assert.Contains("PID         -  AB1234", ds)
         Assert.Contains("STATE/COUNTY-  MD/", ds)
+    End Sub
+
+    <Fact>
+    Public Sub RecoveryTypedAfterDsdataWebIsSaved()
+        ' W04: after a new mark (D), a new SSN's mark HV0048 comes from Dsdata (web) as a recovery
+        ' (R, M); the recovery typed then is saved as typed.
+        Dim d As frmDescription = OpenEditorOnMark1()
+        d.cboDRCode.Text = "D"
+        Run(d, "cboDRcode_Leave", d.cboDRCode, EventArgs.Empty)
+        d.cboSSN.Text = "3"
+        Run(d, "cboSSN_Leave", d.cboSSN, EventArgs.Empty)
+        d.txtPid.Text = "HV0048"
+        Assert.True(d.GetMarkFromWeb(True, True, True, True, ""))
+        d.cboRcvrAgcyGrp.Text = "F"
+        d.cboRecAgcy.Text = "NGS"
+        d.txtDateRec.Text = "20260312"
+        d.txtRecCOP.Text = "XYZ"
+        d.cboCondition.Text = "G"
+        Txt.txtViewFile.Text = "RECOVERED AS DESCRIBED."
+        d.cmdSave_Click(d.cmdSave, EventArgs.Empty)
+        Dim st As Short
+        ReadRecord(DesFile, st, 3)
+        Assert.Equal({"R", "NGS", "20260312", "XYZ", "G"}, {Desc.DRCode, Trim(Desc.RcvrAgcySymbol), Desc.RcvrDate, Desc.RcvrCOP, Desc.Condition})
     End Sub
 End Class
