@@ -19,7 +19,7 @@ Partial Friend Class frmDescription
 
         On Error GoTo ErrHandler
 
-        strURL = "http://www.ngs.noaa.gov/neighbors41/discreps?PIDS=" & strPID
+        strURL = BaseUrl & "/neighbors41/discreps?PIDS=" & strPID
         GetIntData(strURL, strDiscr, gblTimeOut, 3, strServerMsg)
         ' A server message is treated as a failure and shown with the error text in ErrHandler.
         If strServerMsg <> "" Then

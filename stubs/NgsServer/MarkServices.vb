@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 Imports System.Text
 
-''' <summary>The mark-data services: discreps (mark records, JSON), piddesc/getdesc (recovery
+''' <summary>The mark-data services: discreps (mark records, JSON or an HTML table), piddesc/getdesc (recovery
 ''' reports), retrieveMarkData/elev (heights), get_image/ListImages (photo list, JSON),
 ''' neighbors41/get_neighbors41 (marks near a point, JSON) and api/ncat/llh (NAD 27 to NAD 83).</summary>
 Public Module MarkServices
@@ -13,6 +13,13 @@ Public Module MarkServices
         "MAGNETIC_CODE", "STABILITY", "SETTING_CODE", "SPEC_SET_PHRASE", "LOGO", "STAMPING", "UDG_MARK_TYPE", "UDG_MAG_CODE",
         "UDG_STABILITY", "UDG_SET_CODE", "UDG_SET_DATE", "ROD_PIPE_DEPTH", "SLEEVE_DEPTH", "NAD_27_LAT", "NAD_27_LON",
         "NAD_83_LAT", "NAD_83_LON", "POS_SOURCE", "POS_QUALITY", "POS_TECH", "FPR_CODE", "FPR_DIST"}
+
+    ''' <summary>The field names of the discreps table (without output=json) for MarkKeys up to POS_TECH.</summary>
+    Public ReadOnly TableNames() As String = {"PID", "UID", "DESIGNATION", "VM NO.", "ALIAS", "COUNTRY", "STATE", "COUNTY NAME",
+        "SETTING AGENCY", "SETTING DATE", "RECOVERY DATE", "RECOVERY AGENCY", "CONDITION", "SAT USE", "MARKER TYPE",
+        "MAGNETIC CODE", "STABILITY", "SETTING CODE", "SPEC SET PHRASE", "LOGO", "STAMPING", "UDG MARK TYPE", "UDG MAG CODE",
+        "UDG STABILITY", "UDG SET CODE", "UDG SET DATE", "ROD/PIPE DEPTH", "SLEEVE DEPTH", "NAD 27 LAT", "NAD 27 LON",
+        "NAD 83 LAT", "NAD 83 LON", "POS SOURCE", "POS QUALITY", "POS TECH"}
 
     ''' <summary>Neighbors within this distance of the point asked for.</summary>
     Public Const NeighborRadiusM As Double = 5000
@@ -46,14 +53,29 @@ Public Module MarkServices
     End Function
 
     ''' <summary>One record per PID asked for, in the order asked; a PID not in the database gives
-    ''' a record of empty values.</summary>
+    ''' a record of empty values. With output=json a JSON array of the records, else an HTML table
+    ''' of one row a field (TableNames): its name and each PID's value, NULL for none.</summary>
     Private Function Discreps(ByVal r As Request) As Reply
         Dim objs As New List(Of String)
+        Dim marks As New List(Of Mark)
         For Each pid As String In r.PidList("PIDS")
             Dim m As Mark = Store.Find(pid)
+            marks.Add(m)
             objs.Add(JObj(MarkKeys, Function(k) If(m Is Nothing, "", m.Field(k))))
         Next
-        Return Reply.Json("[" & String.Join("," & vbLf, objs) & "]")
+        If r.Value("output") = "json" Then Return Reply.Json("[" & String.Join("," & vbLf, objs) & "]")
+        Dim sb As New StringBuilder
+        sb.Append("<TABLE>" & vbLf)
+        For i As Integer = 0 To TableNames.Length - 1
+            sb.Append("<TR><TD>" & TableNames(i) & "</TD>")
+            For Each m As Mark In marks
+                Dim v As String = If(m Is Nothing, "", m.Field(MarkKeys(i)))
+                sb.Append("<TD>" & If(v = "", "NULL", v) & "</TD>")
+            Next
+            sb.Append("</TR>" & vbLf)
+        Next
+        sb.Append("</TABLE>" & vbLf)
+        Return Reply.Text(sb.ToString)
     End Function
 
     ''' <summary>The recovery reports of the PIDs as an HTML table: one report a record of

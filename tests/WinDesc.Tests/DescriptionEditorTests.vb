@@ -268,4 +268,18 @@ Public Class DescriptionEditorTests
         ReadRecord(DesFile, st, 3)
         Assert.Equal({"R", "NGS", "20260312", "XYZ", "G"}, {Desc.DRCode, Trim(Desc.RcvrAgcySymbol), Desc.RcvrDate, Desc.RcvrCOP, Desc.Condition})
     End Sub
+
+    <Fact>
+    Public Sub DiscrepancyKeyListsWhereTheMarkDiffersFromItsIdbRecord()
+        ' W10: F6 (its right-click item) reads the mark's IDB record from the stand-in's discreps
+        ' table and shows the fields that differ in a viewer.
+        Dim d As frmDescription = OpenEditorOnMark1()
+        d.txtPid.Text = "HV0041"
+        d.txtDesignation.Text = "MILL PONDS"
+        Dim item As ToolStripItem = d.ContextMenuStrip1.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "F6-Discrepancies")
+        Run(d, "ContextMenuStrip1_ItemClicked", d.ContextMenuStrip1, New ToolStripItemClickedEventArgs(item))
+        Dim v As frmEdit = Application.OpenForms.OfType(Of frmEdit).Last(Function(f) f.Text = "Discrepancies")
+        Assert.Matches("DESIGNATION +MILL PONDS +MILL POND ", v.txtEdit.Text)
+        v.Close()
+    End Sub
 End Class
