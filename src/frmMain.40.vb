@@ -388,9 +388,17 @@ ErrHandler:
 
     Private Sub mnuChgFont_Click(sender As Object, e As EventArgs) Handles mnuChgFont.Click
         With FtD1
-            .ShowDialog()
+            If .ShowDialog() = DialogResult.OK Then SetTextFont(.Font)
         End With
 
+    End Sub
+
+    ''' <summary>The font chosen in Change Text Font: the window takes its name and whole size as the
+    ''' start sets them, and they are kept in the settings "Font Name" and "Font Size" the start reads.</summary>
+    Friend Sub SetTextFont(ByVal fnt As Font)
+        Me.Font = New Font(fnt.Name, CInt(fnt.Size), FontStyle.Regular)
+        SaveSetting(My.Application.Info.Title, "Settings", "Font Name", fnt.Name)
+        SaveSetting(My.Application.Info.Title, "Settings", "Font Size", CInt(fnt.Size))
     End Sub
 
     Private Sub mnuFTPTimeout_Click(sender As Object, e As EventArgs) Handles mnuFTPTimeout.Click

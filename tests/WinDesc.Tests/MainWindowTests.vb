@@ -155,4 +155,17 @@ Public Class MainWindowTests
         Assert.True(f.mnubyDesig.Checked)
         Assert.Equal("False", GetSetting(WinDesc.My.MyProject.Application.Info.Title, "Settings", "ListbySSN", ""))
     End Sub
+
+    <Fact>
+    Public Sub ChosenTextFontIsSetAndKeptForTheNextStart()
+        ' J49 Tools > Options > Change Text Font, after OK in the font dialog.
+        Dim f As New frmMain
+        Dim title As String = WinDesc.My.MyProject.Application.Info.Title
+        f.SetTextFont(New Drawing.Font("DejaVu Serif", 11))
+        Assert.Equal("DejaVu Serif", f.Font.Name)
+        Assert.Equal(11.0!, f.Font.Size)
+        Assert.Equal({"DejaVu Serif", "11"}, {GetSetting(title, "Settings", "Font Name", ""), GetSetting(title, "Settings", "Font Size", "")})
+        DeleteSetting(title, "Settings", "Font Name")
+        DeleteSetting(title, "Settings", "Font Size")
+    End Sub
 End Class
