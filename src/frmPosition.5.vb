@@ -297,9 +297,10 @@ Partial Friend Class frmPosition
 
     Private Sub ContextMenuStrip1_ItemClicked(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenuStrip1.ItemClicked
         ' Takes the first three characters of the item text, trimmed and without hyphens. For
-        ' example, an item starting "F2-" gives "F2".
+        ' example, an item starting "F2-" gives "F2"; the "Shift F3-" item gives "Shi", which is F3
+        ' with Shift.
         Dim key As String = Replace(Trim(Microsoft.VisualBasic.Left(e.ClickedItem.ToString, 3)), "-", "")
-        FKP(key, False)
+        If key = "Shi" Then FKP("F3", True) Else FKP(key, False)
     End Sub
 
 End Class

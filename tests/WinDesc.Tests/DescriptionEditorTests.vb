@@ -207,6 +207,17 @@ Public Class DescriptionEditorTests
     End Sub
 
     <Fact>
+    Public Sub PositionMenuShiftF3ItemOpensTheStatePlaneDialogAsShiftF3Does()
+        Dim p As New frmPosition
+        p.Show()
+        Dim item As ToolStripItem = p.ContextMenuStrip1.Items.Cast(Of ToolStripItem).First(Function(i) i.Text.StartsWith("Shift F3"))
+        Run(p, "ContextMenuStrip1_ItemClicked", p.ContextMenuStrip1, New ToolStripItemClickedEventArgs(item))
+        Assert.True(WinDesc.My.MyProject.Forms.frmGPPC.Visible)
+        WinDesc.My.MyProject.Forms.frmGPPC.Close()
+        p.Close()
+    End Sub
+
+    <Fact>
     Public Sub CodeBoxesTakeOnlyTheirCodes()
         Dim d As New frmDescription
         Dim e As New KeyPressEventArgs("A"c)
