@@ -92,6 +92,7 @@ Partial Friend Class frmDescText
         Dim strCty1 As String = ""
 
         Dim OptNum As Short
+        Dim Seat As Short
         On Error GoTo L0
         OptNum = NumTowns
         strLastDTxt = txtViewFile.Text
@@ -228,16 +229,21 @@ Partial Friend Class frmDescText
                     End If
                     Phrase = Phrase & ", "
                     Cnty(i) = ""
+                    Seat = i
                     Exit For
                 End If
             Next i
         End If
 
-        'limit number of towns displayed
+        'limit number of towns displayed; the county seat named above leaves room for one more
+        If Seat > 0 And Seat <= NumTowns Then NumTowns = NumTowns + 1
         If UBound(Cnty) < NumTowns Then NumTowns = CShort(UBound(Cnty))
         ' The loop runs from farthest to nearest, so the closest place ends the sentence. Example
         ' with 3 towns: "A, B AND C.  ".
         For i = NumTowns To 1 Step -1
+            ' The county seat, named first, is not named again, and the places beyond it count one
+            ' less where the commas and AND are placed.
+            If i = Seat Then Continue For
             ' A place within 0.6 mi is written as "IN THE TOWN OF" instead of a distance and
             ' direction.
             If Ot(i) > 0.6 And Cnty(i) <> "" Then
@@ -249,7 +255,7 @@ Partial Friend Class frmDescText
             Else
                 Phrase = Phrase & "IN THE TOWN OF " & Trim(Cnty(i)) & ", " & Ob(i)
             End If
-            Select Case i
+            Select Case If(Seat > 0 And Seat < i, i - 1, i)
                 Case Is > 2
                     Phrase = Phrase & ", "
                 Case 2

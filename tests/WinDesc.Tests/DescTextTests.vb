@@ -11,7 +11,7 @@ Public Class DescTextTests
         SupportFilePath = Dir & Path.DirectorySeparatorChar
         File.WriteAllText(SupportFilePath & "Abbreviations.txt", "ABT" & Space(17) & "ABOUT" & vbCrLf)
         Dim twn As String = ""
-        For Each t As String In {"ANNAPOLIS|385842|0762930|S|ANNE ARUNDEL", "CROFTON|390007|0764048| |ANNE ARUNDEL", "DOVER|390928|0753127| |KENT"}
+        For Each t As String In {"ANNAPOLIS|385842|0762930|S|ANNE ARUNDEL", "CROFTON|390007|0764048| |ANNE ARUNDEL", "SEVERNA PARK|390414|0763242| |ANNE ARUNDEL", "DOVER|390928|0753127| |KENT"}
             Dim p() As String = t.Split("|"c)
             twn &= p(0).PadRight(58) & " " & p(1) & p(2) & " " & p(3) & " " & If(p(0) = "DOVER", "DE", "MD") & " " & p(4) & vbCrLf
         Next
@@ -137,9 +137,9 @@ Public Class DescTextTests
         t.ApproxLocation(DMSToRad("390000"), DMSToRad("0763500"), phrase, n, "X", "VA", "USTowns.txt")
         Assert.Equal("No towns", phrase)
         t.mnuIncCoSeat.Checked = True
-        n = 1
+        ' The county seat comes first, once, and then the n nearest other places.
         t.ApproxLocation(DMSToRad("390000"), DMSToRad("0763500"), phrase, n, "ANNE ARUNDEL          ", "MD", "USTowns.txt")
-        Assert.StartsWith("THE MARK IS LOCATED ABOUT 8.3 KM (5.2 MI) WEST-NORTHWEST OF ANNAPOLIS, ", phrase)
+        Assert.Equal("THE MARK IS LOCATED ABOUT 8.3 KM (5.2 MI) WEST-NORTHWEST OF ANNAPOLIS, 8.5 KM (5.3 MI) SOUTH-SOUTHWEST OF SEVERNA PARK AND 8.4 KM (5.2 MI) EAST OF CROFTON.  ", phrase)
     End Sub
 
     <Fact>
