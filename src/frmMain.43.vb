@@ -220,6 +220,7 @@ ErrHand:
 
     Private Sub mnuChkDestroyed_Click(sender As Object, e As EventArgs) Handles mnuChkDestroyed.Click
         Dim DesLine() As String, SSOnly() As String
+        Dim HistLine(0) As String
         Dim TextIssues As String = ""
         Dim AllAgency As String = ""
         Dim PrevS As String = ""
@@ -227,8 +228,11 @@ ErrHand:
         On Error GoTo ErrHand
         GetAllPids(DesFile, SSOnly, DesLine, PrevS, AllAgency, False)
         If AllAgency <> "" Then GoTo ErrHand
+        ' The recovery history of the file's PIDs, one "PID|date|status|..." line a report.
+        GetIntHistTextForAll(DesLine, HistLine, gblTimeOut, AllAgency, True)
+        If AllAgency <> "" Then GoTo ErrHand
         ' TextIssues stays empty when no problem is found.
-        CheckIfAlreadyDestroyed(DesLine, TextIssues)
+        CheckIfAlreadyDestroyed(HistLine, TextIssues)
         If TextIssues <> "" Then
             ViewFile(TextIssues, False, 0, "Text issues", "P", False, False, False, "txt")
         Else

@@ -250,6 +250,16 @@ Public Class NgsAndDevToolsTests
     End Sub
 
     <Fact>
+    Public Sub CheckDestroyedListsAMarkReportedAfterItsDestroyedReport()
+        ' HV0052's stand-in history has a report after its destroyed (X) one; HV0047's has none.
+        MakeDes(Path.Combine(Dir, "destroyed.des"), "1|HV0047|TOWER BASE", "2|HV0052|OLD CHURCH")
+        gblAppDataFolder = Dir & "/" : gblTimeOut = 30
+        Dim m As New frmMain
+        Run(m, "mnuChkDestroyed_Click", m.mnuChkDestroyed, EventArgs.Empty)
+        Assert.Equal({"HV0052 Previous destroyed report"}, Viewer("Text issues").txtEdit.Lines.Where(Function(l) l.Trim <> "").ToArray)
+    End Sub
+
+    <Fact>
     Public Sub DesignationsEndingInASpaceAreListed()
         ' HV0044 of the stand-in's marks has a designation that ends in a space.
         gblAppDataFolder = Dir & "/" : gblTimeOut = 30
