@@ -188,30 +188,11 @@ ErrHandler:
     End Sub
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Private Sub mnuRemVMNum_Click(sender As Object, e As EventArgs) Handles mnuRemVMNum.Click
-        Dim intFqStr As Short
-        Dim intNumDscRecs As Integer
-        Dim intCounter1 As Integer
-        Dim intDescLen As Integer
-
         On Error GoTo ErrHandler
         If File.Exists(DesFile) = False Then
             MsgBox("Please open a .des file!")
         Else
-            intDescLen = Len(Desc)
-            intNumDscRecs = CInt((FileLen(DesFile) / intDescLen))
-            If intNumDscRecs > 1 Then
-                intFqStr = FreeFile()
-                FileOpen(intFqStr, DesFile, OpenMode.Random, OpenAccess.Default, OpenShare.Default, intDescLen)
-                For intCounter1 = 2 To intNumDscRecs
-                    ClearDescVariable()
-                    FileGet(intFqStr, Desc, intCounter1)
-                    Desc.VMNum = ""
-                    ' Each record is written back in place under the same record number. Record 1
-                    ' is never changed.
-                    FilePut(intFqStr, Desc, intCounter1)
-                Next
-                FileClose(intFqStr)
-            End If
+            RemoveVMNumbers()
             ' "Done!" also appears when the file holds one record or fewer and nothing was
             ' changed.
             MsgBox("Done!")
@@ -222,6 +203,31 @@ ErrHandler:
         FileClose()
         MsgBox(Err.Description, MsgBoxStyle.Exclamation)
         SaveErrorInfo(Err.Description, "", Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of NGS Tools > Remove > VM Numbers in .des File: blanks the VM numbers of
+    ''' each record after the first of the open .des.</summary>
+    Friend Sub RemoveVMNumbers()
+        Dim intFqStr As Short
+        Dim intNumDscRecs As Integer
+        Dim intCounter1 As Integer
+        Dim intDescLen As Integer
+
+        intDescLen = Len(Desc)
+        intNumDscRecs = CInt((FileLen(DesFile) / intDescLen))
+        If intNumDscRecs > 1 Then
+            intFqStr = FreeFile()
+            FileOpen(intFqStr, DesFile, OpenMode.Random, OpenAccess.Default, OpenShare.Default, intDescLen)
+            For intCounter1 = 2 To intNumDscRecs
+                ClearDescVariable()
+                FileGet(intFqStr, Desc, intCounter1)
+                Desc.VMNum = "" : Desc.VMNum2 = "" : Desc.VMNum3 = "" : Desc.VMNum4 = ""
+                ' Each record is written back in place under the same record number. Record 1
+                ' is never changed.
+                FilePut(intFqStr, Desc, intCounter1)
+            Next
+            FileClose(intFqStr)
+        End If
     End Sub
 
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''

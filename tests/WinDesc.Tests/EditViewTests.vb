@@ -336,6 +336,22 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub RemoveVMNumbersBlanksEveryVMNumber()
+        Dim f As String = Site()
+        Dim st As Short, err As String = ""
+        For Each s As Short In {3S, 5S, 7S}
+            ReadRecord(f, st, s)
+            Desc.VMNum = "123456" : Desc.VMNum2 = "234567" : Desc.VMNum3 = If(s = 7, "345678", "") : Desc.VMNum4 = If(s = 7, "456789", "")
+            WriteRecord(f, s, False, err)
+        Next
+        Call New frmMain().RemoveVMNumbers()
+        For Each s As Short In {3S, 5S, 7S}
+            ReadRecord(f, st, s)
+            Assert.Equal("", Trim(RemNull(Desc.VMNum & Desc.VMNum2 & Desc.VMNum3 & Desc.VMNum4)))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub WordInHistoryListsItsMarks()
         CheckedSite()
         Call New frmMain().ListWordInHistText("RECOVERED")
