@@ -10,9 +10,9 @@ Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub GeographicallyToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuGeographically.Click
-        Dim Azm As Double, ToNorth As Double, ToEast As Double, Dist As Double, Flag As Short, NCorStr As String = "", fs As Short, oldpt As Integer, newpt As Integer, i As Integer, ff As Short
-        Dim TotNum As Integer, Direction As Double, Distance As Double, num2 As Integer, num3 As Integer, ln As Long, InvFailed As String = "", kk As Integer
-        Dim FromNorth As Double, FromEast As Double, Ang As Double, OldSSN As Integer, NumbersArray() As Double, NumbersKey() As Short
+        Dim NCorStr As String = "", oldpt As Integer, newpt As Integer
+        Dim TotNum As Integer, num3 As Integer, ln As Long, InvFailed As String = ""
+        Dim NumbersArray() As Double, NumbersKey() As Short
         On Error GoTo Err_Renumber
 
         If DesFile = "" Then
@@ -48,12 +48,35 @@ Partial Class frmMain
         ' number written is 0000.
         num3 = CInt(Val(InputBox("Enter new starting point number:", "Renumber Geographically", "1")) - 1)
 
+        If Not RenumberGeographically(newpt, oldpt, num3, ln, TotNum, NumbersArray, NumbersKey, InvFailed, NCorStr) Then GoTo Err_Renumber
+
+        Exit Sub
+
+Err_Renumber:
+        ' With no argument, FileClose closes every file opened with FileOpen, including any left
+        ' open by the step that failed.
+        FileClose()
+        PB.Visible = False
+        ' The message shows the runtime error text, the text set in NCorStr, or both.
+        MsgBox(Err.Description & vbCrLf & NCorStr, vbExclamation)
+        SaveErrorInfo(Err.Description, NCorStr, Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of Edit > Renumber > Geographically after its three inputs: the marks are
+    ''' numbered from num3 + 1 in their order along the line from SSN newpt to SSN oldpt (those of
+    ''' condition N or X from 9001), the report InvFailed lists them and the .des is reindexed; False
+    ''' where it stops for the handler's error report (NCorStr).</summary>
+    Friend Function RenumberGeographically(ByVal newpt As Integer, ByVal oldpt As Integer, ByVal num3 As Integer, ByVal ln As Long, ByVal TotNum As Integer, ByVal NumbersArray() As Double, ByVal NumbersKey() As Short, ByVal InvFailed As String, ByRef NCorStr As String) As Boolean
+        Dim Azm As Double, ToNorth As Double, ToEast As Double, Dist As Double, Flag As Short, fs As Short, i As Integer, ff As Short
+        Dim Direction As Double, Distance As Double, num2 As Integer, kk As Integer
+        Dim FromNorth As Double, FromEast As Double, Ang As Double, OldSSN As Integer
+
         ReadRecord(DesFile, Flag, newpt)
-        If Flag > 0 Then NCorStr = "Starting point not found!" : GoTo Err_Renumber
+        If Flag > 0 Then NCorStr = "Starting point not found!" : Return False
         ToNorth = DMSToRad(Desc.Latitude)
         ToEast = DMSToRad(Desc.Longitude)
         ReadRecord(DesFile, Flag, oldpt)
-        If Flag > 0 Then NCorStr = "Ending point not found!" : GoTo Err_Renumber
+        If Flag > 0 Then NCorStr = "Ending point not found!" : Return False
         FromNorth = DMSToRad(Desc.Latitude)
         FromEast = DMSToRad(Desc.Longitude)
 
@@ -125,7 +148,7 @@ Partial Class frmMain
                 End If
 
                 FilePut(fs, Desc, NumbersKey(kk))
-                Print(ff, kk.ToString(), TAB(12), Strings.Left(Desc.Designation, 40))
+                Print(ff, NumbersKey(kk).ToString(), TAB(12), Strings.Left(Desc.Designation, 40))
                 Print(ff, TAB(53), Format(OldSSN, "0000"))
                 PrintLine(ff, TAB(65), Desc.SSNum)
             End If
@@ -141,22 +164,12 @@ Partial Class frmMain
         frmDescription.LoadSSNBox()
 
         If NCorStr <> "" Then
-            GoTo Err_Renumber
+            Return False
         Else
             ViewFile(InvFailed, True, 0, "Renumbered Marks", "P", False, False, False, "txt")
         End If
-
-        Exit Sub
-
-Err_Renumber:
-        ' With no argument, FileClose closes every file opened with FileOpen, including any left
-        ' open by the step that failed.
-        FileClose()
-        PB.Visible = False
-        ' The message shows the runtime error text, the text set in NCorStr, or both.
-        MsgBox(Err.Description & vbCrLf & NCorStr, vbExclamation)
-        SaveErrorInfo(Err.Description, NCorStr, Me.Name, sender.name)
-    End Sub
+        Return True
+    End Function
 
     Private Sub mnuRemStockPhrases_Click(sender As Object, e As EventArgs) Handles mnuRemStockPhrases.Click
         Dim RecNum As Integer, num As Integer, key As Short, n As String = "", ln As Integer

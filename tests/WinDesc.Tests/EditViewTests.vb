@@ -99,6 +99,23 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub GeographicRenumberReportNamesTheRecord()
+        Dim f As String = MakeDes(Path.Combine(Dir, "geo.des"), "1|AA0001|ONE", "2|AA0002|TWO", "3|AA0003|THREE", "4|AA0004|FOUR")
+        Dim st As Short, err As String = ""
+        For Each s As Short In {1S, 2S, 3S, 4S}
+            ReadRecord(f, st, s)
+            Desc.Latitude = (380000 + {0, 400, 100, 300}(s - 1)).ToString & ".00000"
+            Desc.Longitude = "0760000.00000"
+            WriteRecord(f, s, False, err)
+        Next
+        ' Along the line from 0001 to 0002 the marks lie in records 2, 4 (THREE), 5 and 3.
+        Dim ln As Long = Len(Desc), tot As Integer = CInt(FileLen(f) / ln), rpt As String = Path.Combine(Dir, "geo_Renum.txt")
+        Dim v(tot) As Double, k(tot) As Short
+        Assert.True(New frmMain().RenumberGeographically(1, 2, 0, ln, tot, v, k, rpt, err))
+        Assert.Equal("4", File.ReadAllLines(rpt).First(Function(l) l.Contains("THREE")).Split(" "c)(0))
+    End Sub
+
+    <Fact>
     Public Sub NotRecoveredMarksGoTo9000()
         Site()
         Dim err As String = ""
