@@ -428,28 +428,12 @@ ErrHandler:
     End Sub
 
     Private Sub mnuPosAcc_Click(sender As Object, e As EventArgs) Handles mnuPosAcc.Click
-        Dim arrSSNS(), arrPID() As String
         Dim intMatchCount As Short
         Dim strErrLoc As String = ""
-        Dim strInputStr As String = ""
 
-        ReDim arrPID(0)
-        ReDim arrSSNS(0)
-        ' Each step signals failure by a non-empty strErrLoc. The order is: collect PIDs, fetch
-        ' positions, reindex, and only then reload the serial-number box so it shows the updated
-        ' file.
         On Error GoTo errexit
+        If Not UpdatePosAndAcc(intMatchCount, strErrLoc) Then GoTo errexit
 
-        GetAllPids(DesFile, arrSSNS, arrPID, strInputStr, strErrLoc, False)
-        If strErrLoc <> "" Then GoTo errexit
-
-        GetPosElevAcc(DesFile, arrPID, strInputStr, intMatchCount, gblTimeOut, strErrLoc)
-        If strErrLoc <> "" Then GoTo errexit
-
-        ReIndex(DesFile, strErrLoc)
-        If strErrLoc <> "" Then GoTo errexit
-
-        frmDescription.LoadSSNBox()
         MsgBox(intMatchCount.ToString & " marks updated.")
         Exit Sub
 errexit:
@@ -457,6 +441,33 @@ errexit:
         MsgBox(Err.Description & vbCrLf & strErrLoc, MsgBoxStyle.Exclamation)
         SaveErrorInfo(Err.Description, strErrLoc, Me.Name, sender.name)
     End Sub
+
+    ''' <summary>The work of WebTools > Get > Pos &amp; Acc for GPS PIDs: the positions, ellipsoid
+    ''' heights and network accuracies of the marks with a PID are read from the NGS IDB into
+    ''' DesFile (intMatchCount marks updated), which is reindexed and reloaded in the SSN box;
+    ''' False where it stops for the caller's error report (strErrLoc).</summary>
+    Friend Function UpdatePosAndAcc(ByRef intMatchCount As Short, ByRef strErrLoc As String) As Boolean
+        Dim arrSSNS(), arrPID() As String
+        Dim strInputStr As String = ""
+
+        ReDim arrPID(0)
+        ReDim arrSSNS(0)
+        ' Each step signals failure by a non-empty strErrLoc. The order is: collect PIDs, fetch
+        ' positions, reindex, and only then reload the serial-number box so it shows the updated
+        ' file.
+
+        GetAllPids(DesFile, arrSSNS, arrPID, strInputStr, strErrLoc, False)
+        If strErrLoc <> "" Then Return False
+
+        GetPosElevAcc(DesFile, arrPID, strInputStr, intMatchCount, gblTimeOut, strErrLoc)
+        If strErrLoc <> "" Then Return False
+
+        ReIndex(DesFile, strErrLoc)
+        If strErrLoc <> "" Then Return False
+
+        frmDescription.LoadSSNBox()
+        Return True
+    End Function
 
     Private Sub mnuFileExpBBK_Click(sender As Object, e As EventArgs) Handles mnuFileExpBBK.Click
         'create a BBK file from the H and V tables
@@ -520,14 +531,7 @@ errexit:
             If intItemCount = 0 Then
                 strErrLoc = "No marks selected."
             Else
-                If MsgBox("Get positions, ellipsoid heights, and network acc from the NGS IDB?", MsgBoxStyle.YesNo, "Export GPS Project Files") = vbYes Then
-                    mnuGetPos_Click(sender, e)               'subrt to retrieve pos, ellav, netacc from IDB
-                    ' Reindexed after retrieval because the download can add serial numbers.
-                    ReIndex(DesFile, strErrLoc)  'in case ssns added
-                    If strErrLoc <> "" Then GoTo ErrHandler
-                End If
-                ExportBfl(strOutFile, strStaList, False, strErrLoc)  'create a BBK that has just H/V table positions and SSNs as notes
-                If strErrLoc <> "" Then GoTo ErrHandler
+                If Not ExportBBKRecs(strOutFile, strStaList, MsgBox("Get positions, ellipsoid heights, and network acc from the NGS IDB?", MsgBoxStyle.YesNo, "Export GPS Project Files") = vbYes, strErrLoc) Then GoTo ErrHandler
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 MsgBox("BBK File created!", , My.Application.Info.Title)
                 Exit Sub
@@ -541,6 +545,24 @@ ErrHandler:
         MsgBox(Err.Description & vbCrLf & strErrLoc, MsgBoxStyle.Exclamation)
         SaveErrorInfo(Err.Description, strErrLoc, Me.Name, sender.name)
     End Sub
+
+    ''' <summary>The work of File > Export > BBK File of *80*, *86* Recs after its question
+    ''' (blnGetIDB: Yes): the positions, ellipsoid heights and network accuracies are first read
+    ''' from the NGS IDB, then the *80* and *86* records of the listed SSNs (strStaList) are
+    ''' written to strOutFile; False where it stops for the handler's error report (strErrLoc).</summary>
+    Friend Function ExportBBKRecs(ByVal strOutFile As String, ByVal strStaList() As String, ByVal blnGetIDB As Boolean, ByRef strErrLoc As String) As Boolean
+        Dim intMatchCount As Short
+
+        If blnGetIDB Then
+            If Not UpdatePosAndAcc(intMatchCount, strErrLoc) Then Return False 'subrt to retrieve pos, ellav, netacc from IDB
+            ' Reindexed after retrieval because the download can add serial numbers.
+            ReIndex(DesFile, strErrLoc)  'in case ssns added
+            If strErrLoc <> "" Then Return False
+        End If
+        ExportBfl(strOutFile, strStaList, False, strErrLoc)  'create a BBK that has just H/V table positions and SSNs as notes
+        If strErrLoc <> "" Then Return False
+        Return True
+    End Function
     Public Sub CompleteActions(ByRef strDLFileName As String, blnX As Boolean, blnY As Boolean, blnZ As Boolean)
 
 

@@ -151,6 +151,18 @@ Public Class ExportMergePrintTests
         Assert.Equal(123.456, Val(a.OHt), 3)
     End Sub
 
+    ''' <summary>BBK File of *80*, *86* Recs answered Yes: a mark without an ellipsoid height gets the
+    ''' one of the NGS IDB in its *86* record (columns 46-52, in mm), as its question says.</summary>
+    <Fact>
+    Public Sub BbkFileAnsweredYesCarriesTheIdbEllipsoidHeight()
+        MakeDes(Path.Combine(Dir, "e.des"), "1|HV0047|TOWER BASE")
+        Dim bbk As String = Path.Combine(Dir, "e_bbk.txt"), err As String = ""
+        Assert.True(New frmMain().ExportBBKRecs(bbk, {"0001"}, True, err), err)
+        Dim l() As String = File.ReadAllLines(bbk)
+        Assert.Equal("*86*0001", Mid(l(2), 7, 8))
+        Assert.Equal("-22456", Trim(Mid(l(2), 46, 7)))
+    End Sub
+
     <Fact>
     Public Sub MergeAppendsTheMarksAndRenumbersThemWhenSSNsAreDisregarded()
         Dim other As String = MakeDes(Path.Combine(Dir, "other.des"), "1|CD5678|BROWN")
