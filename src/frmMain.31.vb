@@ -2,22 +2,9 @@ Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
 
     Public Sub mnuNeighborForAll_Click(sender As Object, e As EventArgs) Handles mnuNeighborForAll.Click
-        Dim v1 As String = ""
-        Dim Inf() As String
-        Dim st1 As String = "", co1 As String = ""
-        Dim TempLat() As String, TempLong() As String, p() As Integer
         Dim RVal As Double
-        Dim RecNum As Integer, Id As Integer, J As Integer, K As Integer, NumRec As Integer
-        Dim RecSize As Integer, IDes As String = ""
-        Dim l1 As Double, fname As String = ""
-        Dim Az1 As Double, Az2 As Double, dist As Double, Pdist As Double, bDist As Double
-        Dim CLat As Double, CLong As Double, NLong As Double
-        'Create a string of neighbors for each point in survey.
-        Dim temp() As String, kount As Integer
-        Dim Temp1() As String, inOb As Object
+        Dim fname As String = ""
         Dim incTBM As Boolean, Out As String = ""
-        Dim NbrFile As String = GetPathFNameWOExt(DesFile) & ".nbr"
-        Dim Desc1 As String = "", NLongStr As String = ""
         On Error GoTo ErrHand
         ' Val gives 0 for blank, cancelled or non-numeric input, so all of these select the
         ' 2000 m maximum.
@@ -42,6 +29,33 @@ Partial Friend Class frmMain
             incTBM = False
             Out = Out & "   Include TBMs: No"
         End If
+        If Not NeighborsForAll(RVal, incTBM, Out, fname) Then GoTo ErrHand
+        Exit Sub
+ErrHand:
+        FileClose()
+        MsgBox(Err.Description & vbCrLf & fname, vbExclamation)
+        Call SaveErrorInfo(Err.Description, fname, Me.Name, sender.name)
+    End Sub
+
+    ''' <summary>The work of WebTools > Neighbor for all Marks after its questions (RVal the radius
+    ''' in km, incTBM, Out the report's first line): the neighbors of each mark of DesFile are read
+    ''' from the NGS IDB and listed under the mark's own row in the .nbr report, which is shown in
+    ''' the viewer; False where it stops for the handler's error report (fname).</summary>
+    Friend Function NeighborsForAll(ByVal RVal As Double, ByVal incTBM As Boolean, ByVal Out As String, ByRef fname As String) As Boolean
+        Dim v1 As String = ""
+        Dim Inf() As String
+        Dim st1 As String = "", co1 As String = ""
+        Dim TempLat() As String, TempLong() As String, p() As Integer
+        Dim RecNum As Integer, Id As Integer, J As Integer, K As Integer, NumRec As Integer
+        Dim RecSize As Integer, IDes As String = ""
+        Dim l1 As Double
+        Dim Az1 As Double, Az2 As Double, dist As Double, Pdist As Double, bDist As Double
+        Dim CLat As Double, CLong As Double, NLong As Double
+        'Create a string of neighbors for each point in survey.
+        Dim temp() As String, kount As Integer
+        Dim Temp1() As String, inOb As Object
+        Dim NbrFile As String = GetPathFNameWOExt(DesFile) & ".nbr"
+        Dim Desc1 As String = "", NLongStr As String = ""
         Out = Out & "   Report Date: " & Now.ToString("HH:mm:ss") & " " & Today.ToString("ddd dd MMMM yyyy") & ControlChars.NewLine
         RecSize = Len(Desc)
         ' The record count is the file length divided by the fixed structure size, and CInt
@@ -77,7 +91,7 @@ Partial Friend Class frmMain
         Call GetNeighborsForAllJSON(TempLat, TempLong, temp, fname, True)
         PB.Visible = False
         If fname <> "" Then
-            GoTo ErrHand
+            Return False
         End If
 
         'display results to user:
@@ -89,6 +103,7 @@ Partial Friend Class frmMain
             FileGet(Id, Desc, RecordNumber(p(K)))
             st1 = Desc.State
             co1 = Strings.Trim(Desc.County)
+            v1 = ""
             Call GetStateCo(st1, co1, v1)
             If mnuOptUID.Checked = False Then
                 Out = Out & "Neighbors of ssn:  " & Desc.SSNum & ControlChars.NewLine
@@ -241,15 +256,11 @@ Partial Friend Class frmMain
         FileClose()
 
         STF(NbrFile, Out, fname)
-        If fname <> "" Then GoTo ErrHand
+        If fname <> "" Then Return False
 
         ViewFile(NbrFile, True, 0, "Neighbors", "N", False, False, False, "txt")
-        Exit Sub
-ErrHand:
-        FileClose()
-        MsgBox(Err.Description & vbCrLf & fname, vbExclamation)
-        Call SaveErrorInfo(Err.Description, fname, Me.Name, sender.name)
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' Distance and UID layouts are mutually exclusive. Clicking either item swaps both, and

@@ -130,6 +130,27 @@ Public Class WebToolsTests
         Assert.Equal("HV0041", Split(rows(0), "|")(1))
         Assert.True(Split(nb(0), vbCrLf).Length > 4)
     End Sub
+
+    ''' <summary>Neighbor for all Marks: the CNT column of a mark without state and county stays
+    ''' blank, not the county code of the mark listed before it; that mark has its own.</summary>
+    <Fact>
+    Public Sub NeighborsForAllLeaveTheCountyOfAMarkWithoutOneBlank()
+        Dim f As String = MakeDes(Path.Combine(Dir, "cnt.des"), "1|HW0101|BEACH 1957", "2||NEW MARK")
+        Dim st As Short, isNew As Boolean, err As String = ""
+        ReadRecord(f, st, 1)
+        Desc.State = "MD" : Desc.County = "WORCESTER" : Desc.Hemi1 = "N" : Desc.Latitude = "381952.20000" : Desc.Hemi2 = "W" : Desc.Longitude = "0750506.80000"
+        WriteRecord(f, 1, isNew, err)
+        ReadRecord(f, st, 2)
+        Desc.Hemi1 = "N" : Desc.Latitude = "382215.12345" : Desc.Hemi2 = "W" : Desc.Longitude = "0753612.54321"
+        WriteRecord(f, 2, isNew, err)
+        Assert.True(New frmMain().NeighborsForAll(2, True, "", err), err)
+        Application.OpenForms.OfType(Of frmEdit).Last(Function(v) v.Text = "Neighbors").Close()
+        ' A mark's own row is the third line after its "Neighbors of ssn:" line; CNT is its 13th field.
+        Dim l() As String = File.ReadAllLines(Path.ChangeExtension(f, ".nbr"))
+        Dim cnt = Function(ssn As String) Split(l(Array.IndexOf(l, "Neighbors of ssn:  " & ssn) + 3), "|")(12)
+        Assert.Equal("047", cnt("0001"))
+        Assert.Equal("   ", cnt("0002"))
+    End Sub
     ''' <summary>Runs a frmEdit right-click item on the PID selected in its text; returns the text
     ''' of the report window it opens.</summary>
     Private Function EditMenu(ByVal item As String, ByVal pid As String) As String
