@@ -186,8 +186,53 @@ Partial Module modIntData
     End Sub
 
 
+    ''' <summary>The World Magnetic Model's declination in degrees (east positive) today at height 0 at
+    ''' dblLat (north positive) and dblLon (east positive), from SupportFilePath WMM.COF (0 without it).</summary>
     Public Function MagneticDeclination(dblLat As Double, dblLon As Double) As Double
-        Return 0
+        Const A As Double = 6378.137, E2 As Double = 0.00669437999014, Re As Double = 6371.2
+        Dim g(12, 12) As Double, h(12, 12) As Double, P(12, 12) As Double, dP(12, 12) As Double
+        Dim strFile As String = SupportFilePath & "WMM.COF"
+        If Not IO.File.Exists(strFile) Then Return 0
+        Dim arrLines() As String = IO.File.ReadAllLines(strFile)
+        ' Years since the model epoch (first line), for the secular variation.
+        Dim dblT As Double = Today.Year + (Today.DayOfYear - 1) / If(Date.IsLeapYear(Today.Year), 366, 365) - Val(arrLines(0))
+        For Each strLine As String In arrLines.Skip(1)
+            Dim arr() As String = strLine.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+            If UBound(arr) < 5 Then Exit For
+            g(CInt(arr(0)), CInt(arr(1))) = Val(arr(2)) + dblT * Val(arr(4))
+            h(CInt(arr(0)), CInt(arr(1))) = Val(arr(3)) + dblT * Val(arr(5))
+        Next
+        ' Geodetic (WGS84) to geocentric latitude and radius.
+        Dim dblPhi As Double = dblLat * Math.PI / 180, dblLam As Double = dblLon * Math.PI / 180
+        Dim dblRc As Double = A / Math.Sqrt(1 - E2 * Math.Sin(dblPhi) ^ 2)
+        Dim dblZ As Double = dblRc * (1 - E2) * Math.Sin(dblPhi)
+        Dim dblR As Double = Math.Sqrt((dblRc * Math.Cos(dblPhi)) ^ 2 + dblZ ^ 2)
+        Dim dblPhiC As Double = Math.Asin(dblZ / dblR)
+        Dim ct As Double = Math.Sin(dblPhiC), st As Double = Math.Cos(dblPhiC)
+        Dim X As Double, Y As Double, Z As Double, k As Double, ar As Double, c As Double, s As Double
+        ' Schmidt semi-normalized P(n,m) and dP/dtheta, summed into the geocentric X (north), Y (east), Z (down).
+        P(0, 0) = 1
+        For n As Integer = 1 To 12
+            ar = (Re / dblR) ^ (n + 2)
+            For m As Integer = 0 To n
+                If m = n Then
+                    k = If(n = 1, 1, Math.Sqrt((2 * n - 1) / (2 * n)))
+                    P(n, n) = k * st * P(n - 1, n - 1)
+                    dP(n, n) = k * (st * dP(n - 1, n - 1) + ct * P(n - 1, n - 1))
+                Else
+                    k = Math.Sqrt((n - 1) ^ 2 - m ^ 2)
+                    P(n, m) = ((2 * n - 1) * ct * P(n - 1, m) - If(n > 1, k * P(n - 2, m), 0)) / Math.Sqrt(n ^ 2 - m ^ 2)
+                    dP(n, m) = ((2 * n - 1) * (ct * dP(n - 1, m) - st * P(n - 1, m)) - If(n > 1, k * dP(n - 2, m), 0)) / Math.Sqrt(n ^ 2 - m ^ 2)
+                End If
+                c = Math.Cos(m * dblLam) : s = Math.Sin(m * dblLam)
+                X += ar * (g(n, m) * c + h(n, m) * s) * dP(n, m)
+                Y += ar * m * (g(n, m) * s - h(n, m) * c) * P(n, m) / st
+                Z -= ar * (n + 1) * (g(n, m) * c + h(n, m) * s) * P(n, m)
+            Next
+        Next
+        ' X rotated from geocentric to geodetic; Y stays.
+        X = X * Math.Cos(dblPhiC - dblPhi) - Z * Math.Sin(dblPhiC - dblPhi)
+        Return Math.Atan2(Y, X) * 180 / Math.PI
     End Function
 
     Public Sub ParseHTMLCorsWebPage(ByRef strHTML As String, ByRef strState As String, ByRef arrCORSID() As String,

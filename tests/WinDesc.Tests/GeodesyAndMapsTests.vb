@@ -146,6 +146,13 @@ Public Class GeodesyAndMapsTests
         Assert.Equal(Math.PI, az(0), 9)
         Assert.Equal(55505.358, dist(1), 3)
     End Sub
+
+    <Fact>
+    Public Sub MagneticDeclinationIsTheWorldMagneticModels()
+        ' 38 23 01 N, 075 35 01 W: WMM2025 (npm magvar) gives -11.37 on 2026-12-15, -11.33 in 2030.
+        Dim dblDec As Double = MagneticDeclination(38 + 23 / 60 + 1 / 3600, -(75 + 35 / 60 + 1 / 3600))
+        Assert.InRange(dblDec, -11.37 - 0.5, -11.37 + 0.5)
+    End Sub
 End Class
 
 ''' <summary>DevTools &gt; Centroid on the stand-in's CORS lists (the handler's state box and folder
