@@ -203,7 +203,7 @@ Partial Module modIntData
             h(CInt(arr(0)), CInt(arr(1))) = Val(arr(3)) + dblT * Val(arr(5))
         Next
         ' Geodetic (WGS84) to geocentric latitude and radius.
-        Dim dblPhi As Double = dblLat * Math.PI / 180, dblLam As Double = dblLon * Math.PI / 180
+        Dim dblPhi As Double = DegToRad(dblLat), dblLam As Double = DegToRad(dblLon)
         Dim dblRc As Double = A / Math.Sqrt(1 - E2 * Math.Sin(dblPhi) ^ 2)
         Dim dblZ As Double = dblRc * (1 - E2) * Math.Sin(dblPhi)
         Dim dblR As Double = Math.Sqrt((dblRc * Math.Cos(dblPhi)) ^ 2 + dblZ ^ 2)
@@ -232,7 +232,7 @@ Partial Module modIntData
         Next
         ' X rotated from geocentric to geodetic; Y stays.
         X = X * Math.Cos(dblPhiC - dblPhi) - Z * Math.Sin(dblPhiC - dblPhi)
-        Return Math.Atan2(Y, X) * 180 / Math.PI
+        Return RadToDeg(Math.Atan2(Y, X))
     End Function
 
     Public Sub ParseHTMLCorsWebPage(ByRef strHTML As String, ByRef strState As String, ByRef arrCORSID() As String,
