@@ -136,32 +136,9 @@ ErrHandler:
     End Sub
 
     Private Sub mnuCreateGPSProjRpt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCreateGPSProjRpt.Click
-        Dim BFileData() As String, obsDate As Date
-
-        Dim StateCounty As String = ""
         Dim BFileFName As String = ""
         Dim BFileDirectory As String = ""
-        Dim RptFileName As String = ""
         Dim StatusMSG As String = ""
-
-        Dim Col As Short
-        Dim CenterCol As Short
-        Dim GeneralInfoText As String = ""
-        Dim AdminData As String = ""
-        Dim FieldData As String = ""
-        Dim StatsText As String = ""
-        Dim PosText As String = ""
-
-
-        Dim ObservingAgency As String = ""
-        Dim SubmitName As String = ""
-        Dim ObsDate2 As String = ""
-        Dim RecType As String = ""
-        Dim RptTextArray(10) As String
-        Dim ddchar1 As String = ""
-        Dim HZDLNum As String = ""
-        Dim ASDate As String = ""
-
 
         On Error GoTo ErrHandler
 
@@ -187,6 +164,43 @@ ErrHandler:
         Cursor.Current = Cursors.WaitCursor
 
         BFileFName = OFD1.FileName
+        If Not CreateGPSProjRpt(BFileFName, StatusMSG) Then GoTo ErrHandler
+
+Exit Sub
+ErrHandler:
+        FileClose()
+        MsgBox(Err.Description & vbCrLf & StatusMSG, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, StatusMSG, Me.Name, "mnuCreateGPLSProjRpt.click")
+    End Sub
+
+    ''' <summary>The work of DevTools > Create > GPS Project Report on the B-file BFileFName: the
+    ''' report's title page written to &lt;B-file&gt;-rpt.txt beside it and shown; False (with
+    ''' StatusMSG) when the B-file cannot be read.</summary>
+    Friend Function CreateGPSProjRpt(ByVal BFileFName As String, ByRef StatusMSG As String) As Boolean
+        Dim BFileData() As String, obsDate As Date
+
+        Dim StateCounty As String = ""
+        Dim BFileDirectory As String = ""
+        Dim RptFileName As String = ""
+
+        Dim Col As Short
+        Dim CenterCol As Short
+        Dim GeneralInfoText As String = ""
+        Dim AdminData As String = ""
+        Dim FieldData As String = ""
+        Dim StatsText As String = ""
+        Dim PosText As String = ""
+
+
+        Dim ObservingAgency As String = ""
+        Dim SubmitName As String = ""
+        Dim ObsDate2 As String = ""
+        Dim RecType As String = ""
+        Dim RptTextArray(10) As String
+        Dim ddchar1 As String = ""
+        Dim HZDLNum As String = ""
+        Dim ASDate As String = ""
+
         BFileDirectory = System.IO.Path.GetDirectoryName(BFileFName)
         RptFileName = GetPathFNameWOExt(BFileFName) & "-rpt.txt"
         SaveSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", BFileDirectory)
@@ -196,7 +210,7 @@ ErrHandler:
         ' abandoned.
         FTA(BFileFName, BFileData, StateCounty, StatusMSG, False)
         If StatusMSG <> "" Then
-            GoTo ErrHandler
+            Return False
         End If
 
 
@@ -300,12 +314,11 @@ ErrHandler:
         GeneralInfoText = Space(5) & "Number of CORS Stations:      "
         GeneralInfoText = Space(5) & "Total Number of Stations:     "
 
-Exit Sub
-ErrHandler:
-        FileClose()
-        MsgBox(Err.Description & vbCrLf & StatusMSG, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, StatusMSG, Me.Name, "mnuCreateGPLSProjRpt.click")
-    End Sub
+        File.WriteAllText(RptFileName, RptTextArray(1))
+        Cursor.Current = Cursors.Default
+        ViewFile(RptFileName, True, 0, "GPS Project Report", "P", False, False, False, "txt")
+        Return True
+    End Function
 
 
     Private Sub mnuCheckPhotos_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCheckPhotos.Click

@@ -323,4 +323,17 @@ Public Class NgsAndDevToolsTests
         Assert.Contains(vbCrLf & vbCrLf & "RECOVERED IN GOOD CONDITION.", d.HistoricalText)
         Assert.Equal({"HV0041", "MILL POND"}, {Mark(2).Pid, Trim(Mark(2).Designation)})
     End Sub
+
+    <Fact>
+    Public Sub GpsProjectReportWritesTheCentredTitlePage()
+        Dim bf As String = Path.Combine(Dir, "bridge"), err As String = ""
+        File.WriteAllLines(bf, {"000010*AA*HZTLOBS GPS   " & "MARYLAND STATE HIGHWAY ADMIN".PadRight(48) & "20260315",
+            "000020*10*Annapolis Bridge Survey (OP: GZ1001)", "000030*25*EDMI", "000040*80*V1", "000050*80*V2"})
+        Assert.True(New frmMain().CreateGPSProjRpt(bf, err))
+        Dim rpt() As String = File.ReadAllLines(bf & "-rpt.txt")
+        Assert.Contains(Space(28) & "ANNAPOLIS BRIDGE SURVEY", rpt)
+        Assert.Contains(Space(34) & "FINAL REPORT", rpt)
+        Assert.Contains(Space(35) & "03/15/2026", rpt)
+        Assert.Contains("FINAL REPORT", Viewer("GPS Project Report").txtEdit.Text)
+    End Sub
 End Class
