@@ -16,7 +16,7 @@ Public Class JsonPost
         Try
 
             test.Headers("content-type") = "application/json"
-            Dim data As Byte() = Encoding.Default.GetBytes(Newtonsoft.Json.JsonConvert.SerializeObject(dictData, Newtonsoft.Json.Formatting.Indented))
+            Dim data As Byte() = Encoding.UTF8.GetBytes(Newtonsoft.Json.JsonConvert.SerializeObject(dictData, Newtonsoft.Json.Formatting.Indented))
             Dim response As Byte()
             response = test.UploadData(urlToPost, "post", data)
             Dim str As String = Encoding.Default.GetString(response)
@@ -24,6 +24,7 @@ Public Class JsonPost
             test.Dispose()
             Return True
         Catch ex As Exception
+            test.Dispose()
             Console.WriteLine(ex.Message)
         End Try
         Return False
