@@ -22,6 +22,7 @@ Friend Class dlgDelimAndType
 		Call FTA(strFile, arrFile, Path_Renamed, File_Renamed, False)
 		If File_Renamed = "" Then Exit Sub
 		
+		Exit Sub
 ErrHandler: 
 		FileClose()
 		MsgBox(Err.Description & vbCrLf & File_Renamed, MsgBoxStyle.OkOnly)
@@ -176,13 +177,13 @@ ErrHandler:
 				Me.Tag = ""
 				Me.Hide()
 			Case Keys.F1
-				Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\" & "Windesc.chm\ToolsPositionsDelimited.htm")
+				Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\" & "Windesc.chm", HelpNavigator.Topic, "ToolsPositionsDelimited.htm")
 			Case Keys.C
 				' Copy, paste and cut act on the whole Text of the active control, not on a
 				' selection. SuppressKeyPress stops the control from acting on the key a second
 				' time.
 				If CtrlDown AndAlso (TypeOf ActiveCTRL Is TextBox Or TypeOf ActiveCTRL Is ComboBox Or TypeOf ActiveCTRL Is ListBox) Then
-					My.Computer.Clipboard.SetText(ActiveCTRL.Text)
+					If ActiveCTRL.Text <> "" Then My.Computer.Clipboard.SetText(ActiveCTRL.Text)
 					e.SuppressKeyPress = True
 				End If
 			Case Keys.V
@@ -192,7 +193,7 @@ ErrHandler:
 				End If
 			Case Keys.X
 				If CtrlDown AndAlso (TypeOf ActiveCTRL Is TextBox Or TypeOf ActiveCTRL Is ComboBox Or TypeOf ActiveCTRL Is ListBox) Then
-					My.Computer.Clipboard.SetText(ActiveCTRL.Text)
+					If ActiveCTRL.Text <> "" Then My.Computer.Clipboard.SetText(ActiveCTRL.Text)
 					ActiveCTRL.Text = ""
 					e.SuppressKeyPress = True
 				End If
