@@ -70,7 +70,7 @@ Partial Friend Class dlgPicData
                         LoadDescFromIDB(arrIDBData(intDbRecIndex), "", "", True, False, True, False, strIDBErr)
                     Else
                         ' Both buttons are disabled while the lookup runs. The error handler
-                        ' re-enables only OK, so Cancel stays disabled if GetMkData raises.
+                        ' re-enables both if GetMkData raises.
                         OKButton.Enabled = False
                         btnCancel.Enabled = False
                         GetMkData(txtPid.Text, strIDBErr, False, False)
@@ -173,9 +173,9 @@ Partial Friend Class dlgPicData
                         OKButton.Enabled = True
 
 
-                        ' This early exit skips the cursor reset, the strLastPID update, the
-                        ' lat/lon lock and the frmMain.Hide further down.
-                        If strIDBErr <> sNull Then Exit Sub
+                        ' On an error the message is shown and parsing is skipped; the rest of
+                        ' the load still runs.
+                        If strIDBErr <> sNull Then MsgBox(strIDBErr) : GoTo PhotoListDone
 
                         ' Line breaks are removed before splitting so a file name is never cut by
                         ' a CR or LF.
@@ -208,6 +208,7 @@ Partial Friend Class dlgPicData
                     End If
                 End If
 
+PhotoListDone:
                 ' The first photo is selected by default. The photo controls stay hidden when the
                 ' list is empty.
                 If cboIDBPhotos.Items.Count > 0 Then
@@ -296,7 +297,7 @@ ErrHandler:
         ' Closes any file left open by the DAT read when the error came from there.
         FileClose()
 
-        OKButton.Enabled = True
+        OKButton.Enabled = True : btnCancel.Enabled = True
         Cursor.Current = Cursors.Default
         MsgBox(Err.Description & vbCrLf & strIDBErr)
         SaveErrorInfo(Err.Description, strIDBErr, Me.Name, "LoadData")
@@ -375,10 +376,10 @@ ErrHandler:
         ' numbers.
         Select Case cboSetClass.Text
             'Number set with drilled pipe
-            Case "7", "9", "07", "09", "15" To "17", "21", "45" To "50", "55" To "60"
+            Case "7", "9", "07", "09", "15" To "17", "21", "46" To "49", "50", "56" To "59", "60"
                 lblSetPhrase.Visible = False : txtSetPhrase.Visible = False
                 cboFPRCode.Visible = True : txtFPRDist.Visible = True : cboFPRUnits.Visible = True
-            Case "65", "66", "80"
+            Case "66", "80"
                 lblSetPhrase.Visible = False : txtSetPhrase.Visible = False
                 cboFPRCode.Visible = False
                 txtFPRDist.Visible = False : cboFPRUnits.Visible = False
@@ -406,9 +407,9 @@ ErrHandler:
             ShowHide(False, False, False, blnEnableStamping)
         Else
             Select Case cboSetClass.Text
-                Case "7", "9", "07", "09", "15" To "17", "45" To "50", "55" To "60"
+                Case "7", "9", "07", "09", "15" To "17", "21", "46" To "49", "50", "56" To "59", "60"
                     blnEnablePhrase = False : blnEnableStamping = True
-                Case "21", "66", "80"
+                Case "66", "80"
                     blnEnablePhrase = False : blnEnableStamping = False
                 Case Else
                     blnEnablePhrase = True : blnEnableStamping = False
