@@ -213,7 +213,7 @@ VewNeigh_Err:
         ' The header columns line up with the fixed-width neighbour lines, with a rule 132
         ' characters wide.
         strTblHdr = strTblHdr & "PID   |DIST |DIRECTION|" & Fmt3("DESIGNATION", 30) & "|SET BY|DATE SET|M |S |C|REC BY|DATE REC|ST|CNT|STAMPING" & vbNewLine
-        strTblHdr = strTblHdr & StrDup(132, "-")
+        strTblHdr = strTblHdr & StrDup(132, "-") & vbNewLine
         strTblHdr = strTblHdr & strLine
 
         ViewFile(strTblHdr, False, 1, "Neighbors", "P", False, False, False, "txt")
@@ -285,16 +285,16 @@ get_nb:
                         Next lngRow2
                         ' Blocks the UI thread for about one second after each server deletion
                         ' before starting the next.
-                        Dim start As Double = DateAndTime.Timer
-                        Do While DateAndTime.Timer - start < 1.0
+                        Dim start As Date = Now
+                        Do While Now < start.AddSeconds(1.0)
                         Loop
                     Next
 
                     cboIDBPhotos.Items.Clear()
                     cboIDBPhotos.Visible = False
                     Cursor.Current = Cursors.Default
-                    Exit Sub
                 End If
+                Exit Sub
             ElseIf intShift = 2 And IsValidPhotoLoader() Then
                 DelPhotoOnServer(strPid, strPhotoNm, strServerMsg, strMsg)
                 If strMsg = "" Then
@@ -310,8 +310,8 @@ get_nb:
                     ' message is shown, but the local entries have already been removed.
                     If strServerMsg = "Success" Or strServerMsg = "Sucess" Then
                         MsgBox("Photo deleted from Survey file server!")
-                        Exit Sub
                     End If
+                    Exit Sub
                 Else
                     GoTo DispPhotoError
                 End If
