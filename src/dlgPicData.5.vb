@@ -201,6 +201,8 @@ ErrHandler:
         FileClose()
         MsgBox(Err.Description & vbCrLf & strSrc)
         SaveErrorInfo(Err.Description, strSrc, Me.Name, sender.name)
+        If frmPix IsNot Nothing Then frmPix.Dispose()
+        Me.TopMost = oldTopMost
     End Sub
 
 
