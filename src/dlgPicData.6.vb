@@ -18,9 +18,8 @@ Partial Friend Class dlgPicData
         ' For these set classes, the set phrase is cleared before it is compared or saved.
         Select Case cboSetClass.Text
             Case "", "0"
-            ' These ranges compare as text, not numbers, so any entry that sorts between the
-            ' bounds also matches; for example "155" falls within "15" To "17".
-            Case "7", "9", "07", "09", "15" To "17", "21", "46" To "50", "56" To "60", "66", "80"
+            ' Each listed value is matched as exact text.
+            Case "7", "9", "07", "09", "15", "16", "17", "21", "46", "47", "48", "49", "50", "56", "57", "58", "59", "60", "66", "80"
                 txtSetPhrase.Text = ""
         End Select
 
@@ -137,7 +136,7 @@ Partial Friend Class dlgPicData
                     ' classes, blnSaveIDB is still set, so the record is rewritten with the old
                     ' RFP values.
                     Select Case cboSetClass.Text
-                        Case "7", "9", "07", "09", "15" To "17", "46" To "50", "56" To "60"
+                        Case "7", "9", "07", "09", "15", "16", "17", "46", "47", "48", "49", "50", "56", "57", "58", "59", "60"
                             If cboFPRCode.Text = "F" Then
                                 FileOpen(intfilenum, gblAppDataFolder & "FPFile.txt", OpenMode.Append)
                                 PrintLine(intfilenum, Desc.PID & "|" & Format(Val(Desc.UID), "00000000") & "|F")
