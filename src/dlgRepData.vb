@@ -295,7 +295,7 @@ ErrHandler:
 
                 ' The help topic is addressed inside the compiled help file, which is expected in
                 ' the application directory.
-                Call System.Windows.Forms.Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\Windesc.chm\" & "ReplaceData.htm")
+                Call System.Windows.Forms.Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\Windesc.chm", System.Windows.Forms.HelpNavigator.Topic, "ReplaceData.htm")
 
             Case System.Windows.Forms.Keys.C ' ctrl+c = copy
 
@@ -305,7 +305,7 @@ ErrHandler:
 
                         ' Copies the control's whole Text, not just the selection.
                         ' SuppressKeyPress stops the control from also handling the key itself.
-                        My.Computer.Clipboard.SetText(ActiveCtrl.Text)
+                        If ActiveCtrl.Text <> "" Then My.Computer.Clipboard.SetText(ActiveCtrl.Text)
                         e.SuppressKeyPress = True
 
                     End If
@@ -331,7 +331,7 @@ ErrHandler:
 
                     If TypeOf ActiveCtrl Is System.Windows.Forms.TextBox Or TypeOf ActiveCtrl Is System.Windows.Forms.ComboBox Or TypeOf ActiveCtrl Is System.Windows.Forms.ListBox Then
 
-                        My.Computer.Clipboard.SetText(ActiveCtrl.Text)
+                        If ActiveCtrl.Text <> "" Then My.Computer.Clipboard.SetText(ActiveCtrl.Text)
                         ActiveCtrl.Text = ""
                         e.SuppressKeyPress = True
 
