@@ -28,7 +28,7 @@ Public Class dlgReplace
                     If TypeOf Active Is TextBox Or TypeOf Active Is ComboBox Or TypeOf Active Is ListBox Then
                         ' Copies the whole field text, not the selection. Clipboard.SetText throws
                         ' on empty text.
-                        My.Computer.Clipboard.SetText(Active.Text)
+                        If Active.Text <> "" Then My.Computer.Clipboard.SetText(Active.Text)
                         ' Keeps the control from also handling the key.
                         e.SuppressKeyPress = True
                     End If
@@ -44,7 +44,7 @@ Public Class dlgReplace
             Case Keys.X
                 If ctrlDwn Then
                     If TypeOf Active Is TextBox Or TypeOf Active Is ComboBox Or TypeOf Active Is ListBox Then
-                        My.Computer.Clipboard.SetText(Active.Text)
+                        If Active.Text <> "" Then My.Computer.Clipboard.SetText(Active.Text)
                         Active.Text = ""
                         e.SuppressKeyPress = True
                     End If
