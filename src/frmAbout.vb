@@ -117,7 +117,7 @@ Partial Friend Class frmAbout
         frmTreeView.strPath = "Software\VB and VBA Program Settings\" & My.Application.Info.Title
         frmTreeView.TreeView1.Nodes.Add(New TreeNode(My.Application.Info.Title))
 
-        EnumRegKeys("Software\VB and VBA Program Settings\" & My.Application.Info.Title, frmTreeView.TreeView1.Nodes(0))
+        EnumRegKeys("Software\VB and VBA Program Settings\" & My.Application.Info.Title, frmTreeView.TreeView1.Nodes(frmTreeView.TreeView1.Nodes.Count - 1))
 
         frmTreeView.TreeView1.ExpandAll()
         frmTreeView.Show()
@@ -148,6 +148,7 @@ Partial Friend Class frmAbout
                     node = node.Parent
                 Next
             End If
+            If Key IsNot Nothing Then Key.Close()
         End Try
     End Sub
     Private Sub btnClearReg_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnClearReg.Click
@@ -195,7 +196,7 @@ L0:
         frmTreeView.strPath = "Software\Microsoft\Internet Explorer\Main\FeatureControl"
         frmTreeView.TreeView1.Nodes.Add(New TreeNode(My.Application.Info.Title))
 
-        EnumRegKeys(strPath, frmTreeView.TreeView1.Nodes(0))
+        EnumRegKeys(strPath, frmTreeView.TreeView1.Nodes(frmTreeView.TreeView1.Nodes.Count - 1))
 
         frmTreeView.TreeView1.ExpandAll()
 
