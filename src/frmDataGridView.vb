@@ -15,8 +15,8 @@ Public Class frmDataGridView
 
         Dim Okay As Boolean
         Dim Msg As String = ""
-        Dim frmImage0 As New frmImage
-        Dim frmImage2 As New frmImage
+        Dim frmImage0 As frmImage = Nothing
+        Dim frmImage2 As frmImage = Nothing
         Dim PicTime As String = ""
         Dim PicLongRef As String = ""
         Dim PicDateTime As String = ""
@@ -32,9 +32,6 @@ Public Class frmDataGridView
 
         On Error GoTo ErrHandler
 
-        frmImage2.Name = "frmImage2"
-        frmImage0.Name = "FrmImage3"
-
         ' Columns are addressed by position: 1 and 4 are the view icons, 2 and 5 hold the drive
         ' and web file names, and 3 is the web delete checkbox.
         If e.ColumnIndex = 1 Then
@@ -42,6 +39,8 @@ Public Class frmDataGridView
             If (DGV.Rows(e.RowIndex).Cells(2).Value.ToString = "") Then Exit Sub
             ' Msg names the current step so the error handler can say where it failed.
             Msg = "LoadPic problem"
+            frmImage0 = New frmImage
+            frmImage0.Name = "FrmImage3"
 
             With frmImage0
                 frmImage0.PicFName = DGV.Rows(e.RowIndex).Cells(2).Value.ToString
@@ -63,6 +62,7 @@ Public Class frmDataGridView
                 frmImage0.Close()
                 frmImage0 = Nothing
             End If
+            If frmImage0 IsNot Nothing Then frmImage0.Dispose()
 
         ElseIf e.ColumnIndex = 4 Then
 
@@ -77,6 +77,8 @@ Public Class frmDataGridView
                 GoTo ErrHandler
             End If
 
+            frmImage2 = New frmImage
+            frmImage2.Name = "frmImage2"
             Cursor.Current = Cursors.WaitCursor
             GetIntPhotoFile(pid, "", gblAppDataFolder, IDBFName, Msg)
             ' A non-empty Msg is how the download reports failure.
@@ -99,6 +101,7 @@ Public Class frmDataGridView
                 frmImage2.Close()
                 frmImage2 = Nothing
             End If
+            If frmImage2 IsNot Nothing Then frmImage2.Dispose()
         End If
 
         Exit Sub
@@ -106,6 +109,8 @@ Public Class frmDataGridView
 ErrHandler:
         ' FileClose with no arguments closes every file opened with FileOpen.
         FileClose()
+        If frmImage0 IsNot Nothing Then frmImage0.Dispose()
+        If frmImage2 IsNot Nothing Then frmImage2.Dispose()
         Cursor.Current = Cursors.Default
         MsgBox(Err.Description & vbCrLf & Msg)
 
@@ -128,7 +133,7 @@ ErrHandler:
         If btnSelect.Text = "Select All" Then
             For Each row As DataGridViewRow In DGV.Rows
                 'Only for rows w/ image
-                If (row.Cells(5).Value Is "") Then 'go to next
+                If (Convert.ToString(row.Cells(5).Value) = "") Then 'go to next
                 Else
                     row.Cells(3).Value = True
                 End If
