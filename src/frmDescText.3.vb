@@ -33,8 +33,8 @@ Partial Friend Class frmDescText
         End If
 
         With dlgSplashMsg
-            .Top = (Top + Height - dlgSplashMsg.Height) \ 2
-            .Left = (Left + Width - dlgSplashMsg.Width) \ 2
+            .Top = Top + (Height - dlgSplashMsg.Height) \ 2
+            .Left = Left + (Width - dlgSplashMsg.Width) \ 2
             .lblMsg.Text = "Unloading spelling checker..."
             .Show()
             .Refresh()
@@ -42,7 +42,7 @@ Partial Friend Class frmDescText
         ' DoEvents lets the splash message paint before the spelling form is closed.
         System.Windows.Forms.Application.DoEvents()
 
-        frmDescription.ToolStripStatusLabel1.Text = "Spelling Checked: YES"
+        If frmSpellIt.Tag <> "Canceled" Then frmDescription.ToolStripStatusLabel1.Text = "Spelling Checked: YES"
         frmSpellIt.Close()
         dlgSplashMsg.Close()
         Exit Sub
@@ -440,7 +440,7 @@ ErrHndlr:
 
     Sub mnuCopy_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCopy.Click
         My.Computer.Clipboard.Clear()
-        My.Computer.Clipboard.SetText(txtViewFile.SelectedText)
+        If txtViewFile.SelectionLength > 0 Then My.Computer.Clipboard.SetText(txtViewFile.SelectedText)
     End Sub
 
     Sub mnuCourt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCourt.Click
@@ -477,12 +477,13 @@ ErrHndlr:
         Exit Sub
 
 ErrHndlr:
+        If hCustTmp <> 0 Then FileClose(hCustTmp)
         MsgBox("Could not open 'CustomTemp.txt' File!")
     End Sub
 
     Sub mnuCut_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCut.Click
         My.Computer.Clipboard.Clear()
-        My.Computer.Clipboard.SetText(txtViewFile.SelectedText)
+        If txtViewFile.SelectionLength > 0 Then My.Computer.Clipboard.SetText(txtViewFile.SelectedText)
         txtViewFile.SelectedText = ""
     End Sub
 
@@ -571,6 +572,7 @@ ErrHndlr:
         Exit Sub
 
 ErrHndlr:
+        If hOwnTmp <> 0 Then FileClose(hOwnTmp)
         MsgBox("Could not open 'OwnershipTemp.txt' File!")
     End Sub
 
