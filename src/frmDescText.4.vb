@@ -363,7 +363,11 @@ ErrHandler:
             mnuUndo.Enabled = True
             FTA(strFN, SearchRt, strLast, strText, False)
             ' FTA reports a read failure by leaving a non-empty strText.
-            If strText <> "" Then GoTo errhandler
+            If strText <> "" Then
+                FileClose()
+                MsgBox(strText)
+                Exit Sub
+            End If
             ParseGoogleRoute(frmDescription.txtDesignation.Text, SearchRt, DirectionsText, strText)
             If strText <> "" Then
                 MsgBox(strText)
