@@ -38,12 +38,12 @@ Partial Friend Class frmDescText
 		TempLat = Trim(frmPosition.txtLatitude.Text)
 		
 		' A latitude typed as DDMMSS.ss has its point at position 7; "394512.34" becomes
-		' "39-45-12.3 ". Any other form is cleared.
+		' "39-45-12.3 ". Any other form is kept as typed.
 		i = InStr(1, TempLat, ".")
 		If i = 7 Then
 			TempLat = Microsoft.VisualBasic.Left(TempLat, 2) & "-" & Mid(TempLat, 3, 2) & "-" & Mid(TempLat, 5, 4) & " "
 		Else
-			TempLat = ""
+			TempLat = Trim(frmPosition.txtLatitude.Text)
 		End If
 			
 		TempLong = Trim(frmPosition.txtLongitude.Text)
