@@ -20,7 +20,7 @@ Partial Friend Class frmDescText
         Dim CurPos As Integer = txtViewFile.SelectionStart
         ' The right-hand part is cut to the trimmed text length. If the caret sits past the last
         ' non-blank character, LenR is clamped to 0 and nothing follows the phrase.
-        LenR = Len(Trim(txtViewFile.Text)) - CurPos
+        LenR = Len(RTrim(txtViewFile.Text)) - CurPos
         If LenR < 0 Then LenR = 0
         strL = Strings.Left(txtViewFile.Text, CurPos)
         strR = Mid(txtViewFile.Text, CurPos + 1, LenR)
@@ -365,13 +365,13 @@ L0:
         On Error GoTo L0
         Select Case e.KeyCode
             Case Keys.C
-                If Key = 1 Then 'ctrl
+                If Key = 2 Then 'ctrl
                     My.Computer.Clipboard.Clear()
                     My.Computer.Clipboard.SetText(txtViewHist.SelectedText)
                     e.Handled = True
                 End If
             Case Keys.I
-                If Key = 1 Then 'ctrl
+                If Key = 2 Then 'ctrl
                     Dim s(0) As String
                     Dim Txt As String = txtViewHist.Text
                     Dim TxtO As String = ""
