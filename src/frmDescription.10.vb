@@ -143,10 +143,12 @@ Error_:
         Else
             If cboDRCode.Text = "N" Then
                 If Strings.Right(DesFile, 7) <> "-ma.des" Then
-                    cboMonAgcyGrp.Text = " "
-                    cboMonAgcy.Text = Space(6)
-                    txtDateSet.Text = Space(8)
-                    txtSetCOP.Text = Space(3)
+                    If Desc.Restart <> "Y" Then
+                        cboMonAgcyGrp.Text = " "
+                        cboMonAgcy.Text = Space(6)
+                        txtDateSet.Text = Space(8)
+                        txtSetCOP.Text = Space(3)
+                    End If
                     cboCondition.Text = "N"
                     cboRecCode.Text = " "
                 End If
@@ -377,12 +379,12 @@ Error_:
             .VSource = Fmt3(frmPosition.cboVSource.Text, 1)
             .VTech = Fmt3(frmPosition.cboVTech.Text, 1)
         End With
-        ' After a write error, the message is replaced by the locking process name. If none is
-        ' found, the save carries on as successful.
+        ' After a write error, the locking process name is added to the message and the save
+        ' stops there.
         WriteRecord(DesFile, SSN, stay, str4YrDataErrors)
         If str4YrDataErrors <> "" Then
-            str4YrDataErrors = GetLockingProcessName(DesFile)
-            If str4YrDataErrors <> "" Then GoTo Errors
+            str4YrDataErrors = str4YrDataErrors & vbCrLf & GetLockingProcessName(DesFile)
+            GoTo Errors
         End If
         LastSSN = SSN
         frmMain.blnChangesMadeToFile = True
