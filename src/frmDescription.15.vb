@@ -62,7 +62,7 @@ Partial Friend Class frmDescription
                 'sridE and then deletes in the form, the old date information remains and causes problems. So,
                 'after bypassing the setting of each DescTYpe above (for each type of mark), go back and reset that to
                 'nothing. In this way if any date data has been entered we know it's for the current record only                    11-29-11
-                If sender.name Is cboCondition Then
+                If sender.name = "cboCondition" Then
                     If Trim(cboSSN.Text) <> "" And Trim(cboDRCode.Text) <> "" Then
                         SetDescType()
                         cboSurfCat.Focus()
