@@ -91,6 +91,11 @@ Partial Friend Class frmDescription
             Next
         Else
             cboSSN.Items.Clear()
+            frmGPPC.cboSource.Items.Clear()
+            frmGPPC.cboDestination.Items.Clear()
+            frmGeoInv.cboSSN.Items.Clear()
+            frmGeoInv.cboToSSN.Items.Clear()
+            frmListings.lstChoices.Items.Clear()
             LastSSN = 0
         End If
         System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -428,7 +433,7 @@ On Error GoTo ErrHandler
         ' Elevation alone is not enough to go on. At least one of Heading, Position or Text must
         ' be checked.
         If (Not (Heading) And Not (Position) And Not (Text)) Then Exit Sub
-        SaveSetting(My.Application.Info.Title, "Settings", "LastDatDirectory", frmMain.OFD1.InitialDirectory)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastDatDirectory", System.IO.Path.GetDirectoryName(frmMain.OFD1.FileName))
         SaveSetting(My.Application.Info.Title, "Settings", "LastDatFullName", frmMain.OFD1.FileName)
         DsDataFileName = frmMain.OFD1.FileName
 
