@@ -8,7 +8,8 @@ Partial Friend Class frmDescription
 
         Dim frm As frmBrowser
 
-        frm = New frmBrowser
+        frm = TryCast(System.Windows.Forms.Application.OpenForms("frmGEOCACBrowser"), frmBrowser)
+        If frm Is Nothing Then frm = New frmBrowser
         frm.Name = "frmGEOCACBrowser"
         If frm.Visible = True Then
             frm.cboAddress.Text = "http://www.geocaching.com/mark/details.aspx?PID=" & txtPid.Text
@@ -62,7 +63,7 @@ Partial Friend Class frmDescription
         ' If the dialog leaves its Tag empty, the fetch ends without changing the record.
         If dlgIntOpt.Tag = "" Then Exit Sub
 
-        If hpos = False And vpos = False And vdat = False Then
+        If hpos = False And vpos = False And vdat = False And pdat = False Then
             Exit Sub
         End If
 
@@ -74,7 +75,7 @@ ErrTrap:
         ' FileClose with no arguments closes every file opened with FileOpen.
         FileClose()
         Cursor.Current = Cursors.Default
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+        MsgBox(Err.Description & vbCrLf & gblMessage, MsgBoxStyle.Exclamation)
         SaveErrorInfo(Err.Description, gblMessage, Me.Name, sender.name)
 
     End Sub
@@ -499,6 +500,7 @@ ErrTrap:
         sIn = "Start Google Earth"
 
         Call StartGoogleEarth(kmlFile, gblMessage)
+        If gblMessage <> "" Then GoTo ErrTrap
 
         Exit Sub
 
