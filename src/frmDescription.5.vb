@@ -59,11 +59,11 @@ Partial Friend Class frmDescription
 
         ' Timer counts seconds since midnight. This busy loop holds the UI thread for about one
         ' second with the button disabled, so repeated clicks cannot step through several records
-        ' at once.
+        ' at once. Past midnight Timer starts again from 0, which ends the wait.
         CurItem = Microsoft.VisualBasic.Timer + 1
 Wait:
         'Wait 1 second
-        If Microsoft.VisualBasic.Timer < CurItem Then GoTo Wait
+        If Microsoft.VisualBasic.Timer < CurItem And Microsoft.VisualBasic.Timer > CurItem - 2 Then GoTo Wait
 
         cmdNextSSN.Enabled = True
 
@@ -192,7 +192,7 @@ ErrorHandler:
             ElseIf isValidPID(txtPid.Text) And cboCondition.Text = "P" Then
             ElseIf blnInHse Then
             Else
-                Response = MsgBox("Descriptive text is blank." & vbNewLine & "Continue?", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, My.Application.Info.Title)
+                Response = MsgBox("Descriptive text is blank." & vbNewLine & "Continue?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, My.Application.Info.Title)
                 If Response = MsgBoxResult.No Then
                     blnErrors = True
                     Exit Sub
@@ -204,7 +204,7 @@ ErrorHandler:
 
         If strError <> "" Then
             ' Text-check warnings can be overridden by answering Yes.
-            Response = MsgBox(strError & vbNewLine & "Continue?", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Save")
+            Response = MsgBox(strError & vbNewLine & "Continue?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "Save")
             If Response = MsgBoxResult.No Then
                 blnErrors = True
                 Exit Sub
@@ -390,7 +390,7 @@ ErrorHandler:
         'Unload this form
         SaveFormLocationSize(Me)
         SaveSetting(My.Application.Info.Title, "Settings", "LastPhotoDir", gblPhotoDir)
-        frmPosition.Close()
+        If Not Me.Visible Then frmPosition.Close()
 
         ' The prompt appears only when the form is visible. A hidden form closes without asking.
         If Me.Visible Then
@@ -456,7 +456,7 @@ ErrorHandler:
 
         FileNum = FreeFile()
         FileOpen(FileNum, SupportFilePath & "Cors.dat", OpenMode.Input)
-        Result = InputString(1, LOF(FileNum))
+        Result = InputString(FileNum, LOF(FileNum))
         FileClose(FileNum)
 
         ' The match is case-sensitive and needs a line break right after the ID. IDs that are not
@@ -563,10 +563,10 @@ ErrorHandler:
         Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
         Dim Result As String = ""
 
-        PreviousChar = Strings.Right(txtDesignation.Text, 1)
+        PreviousChar = Strings.Right(CType(eventSender, Control).Text, 1)
 
         ' At 50 characters every key except Backspace is refused with this message.
-        If Len(txtDesignation.Text) = 50 Then Result = "Maximum 50 characters allowed!"
+        If Len(CType(eventSender, Control).Text) = 50 Then Result = "Maximum 50 characters allowed!"
 
         Select Case KeyAscii
             'Control key
@@ -599,7 +599,7 @@ ErrorHandler:
                 End If
             Case 46
                 ' A decimal must come right after a digit, so "12.5" is allowed and "A." is not.
-                If PreviousChar = "" OrElse Asc(PreviousChar) < 48 Or Asc(PreviousChar) > 57 Then
+                If PreviousChar = "" OrElse (Asc(PreviousChar) < 48 Or Asc(PreviousChar) > 57) Then
                     Result = "A digit must precede a decimal!"
                 End If
                 If PreviousChar = "." Then
