@@ -82,14 +82,15 @@ Partial Class frmDescription
         Dim DictChange As Boolean
         Dim DString As String = ""
 
-        ' Errors here are skipped silently. A failed dictionary read can leave UDict empty,
-        ' and then every word prompts.
+        ' Errors here are skipped silently. A failed read of an existing dictionary ends the
+        ' check before any word prompts.
         On Error Resume Next
 
         txtSetPhrase.Text = UCase(txtSetPhrase.Text)
 
         'Load spelling file
         FTS(SupportFilePath & "UserDictionary.txt", UDict, Result)
+        If Result <> "" And System.IO.File.Exists(SupportFilePath & "UserDictionary.txt") Then Exit Sub
         UDict = Trim(UDict)
         ' Spaces become line breaks so that each dictionary word sits on its own line when the
         ' text is written back; for example "rod pipe" becomes "rod", CrLf, "pipe".
@@ -116,7 +117,7 @@ Partial Class frmDescription
             End If
 
             'Check for correct spelling
-            If InStr(1, UDict, LCase(Spellings(i))) = 0 Then
+            If InStr(1, vbCrLf & UDict & vbCrLf, vbCrLf & LCase(Spellings(i)) & vbCrLf) = 0 Then
                 Answer = MsgBox("Word: " & Spellings(i) & " not found in user dictionary and may" & vbCrLf & "not be spelled correctly.  Add it?", MsgBoxStyle.YesNo)
                 ' 6 is the Yes result of MsgBox, so a word is added only after two Yes
                 ' answers.
@@ -400,7 +401,7 @@ Partial Class frmDescription
                             lblStamp.Visible = True
                             txtStamp.Visible = True
                             fraTidal.Visible = True
-                            fraRodPipe.Visible = True
+                            fraRodPipe.Visible = (RodPipe = 1)
                             ' Unlike cboSurfCat_Leave, a designation containing "RESET" also
                             ' shows the reset frame. fraReset is only ever switched on here,
                             ' so otherwise it keeps its previous state.
@@ -456,8 +457,8 @@ Partial Class frmDescription
                     ' LastSSN advances only when the load finishes. After an error it keeps
                     ' the old value, so leaving the field again retries the load.
                     LastSSN = SaveSSN
-                    cmdNextSSN.Enabled = True
                 End If
+                cmdNextSSN.Enabled = True
             End If
         End If
         Exit Sub
