@@ -322,6 +322,7 @@ Partial Friend Class frmDescription
         End If
 
         'designation
+        Good = False
         CatCode = Trim(txtDesignation.Text)
         ' Each Replace pass turns pairs of blanks into one. Runs of up to four blanks collapse to
         ' one (4 → 2 → 1). A run of five ends as two (5 → 3 → 2) and is reported by the
@@ -409,7 +410,7 @@ Partial Friend Class frmDescription
                         Good = True
                     End If
                 End If
-                If VB.Left(s, 10) = "BENCHMARK " Or InStr(1, s, " BENCH MARK ") > 0 _
+                If VB.Left(s, 11) = "BENCH MARK " Or InStr(1, s, " BENCH MARK ") > 0 _
                  Or VB.Right(s, 11) = " BENCH MARK" Then
                     If Not InStr(1, s, "TIDAL") > 0 Then
                         BadData = BadData & "The words 'BENCH MARK' should not appear in " &
