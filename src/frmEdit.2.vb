@@ -72,10 +72,11 @@ Partial Friend Class frmEdit
 
         ' InStr is 1-based and returns 0 when no match remains. Both texts are uppercased so the
         ' match ignores case. The search begins just after the previous match.
-        txtEdit.SelectionStart = InStr((lngStart + 1), UCase(txtEdit.Text), UCase(strFind), CompareMethod.Binary)
+        Dim lngFound As Integer = InStr((lngStart + 1), UCase(txtEdit.Text), UCase(strFind), CompareMethod.Binary)
+        If lngFound = 0 Then Exit Sub
+        txtEdit.SelectionStart = lngFound
         If txtEdit.SelectionStart >= 1 Then
-            ' Converts the 1-based InStr position to the 0-based SelectionStart. A value of 0 is
-            ' left as it is.
+            ' Converts the 1-based InStr position to the 0-based SelectionStart.
             txtEdit.SelectionStart = txtEdit.SelectionStart - 1
         End If
 
@@ -95,6 +96,7 @@ Partial Friend Class frmEdit
     Private Sub cmdReplace_Click(ByVal sender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdReplace.Click
 
         txtEdit.SelectedText = txtReplace.Text
+        lngStart = txtEdit.SelectionStart
         ' Replaces the current selection, then selects the next match, so repeated clicks walk
         ' through the text.
         cmdFindNext_Click(cmdFindNext, New System.EventArgs())
@@ -102,7 +104,7 @@ Partial Friend Class frmEdit
     Private Sub cmdReplaceAll_Click(ByVal sender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdReplaceAll.Click
 
         'The user should be warned that this action cannot be undone
-        Dim i = MsgBox("This will replace all occurrences!" & vbCrLf & "Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2)
+        Dim i = MsgBox("This will replace all occurrences!" & vbCrLf & "Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2)
         ' DefaultButton2 makes No the default, so pressing Enter leaves the text unchanged.
         If i = MsgBoxResult.No Then
             Exit Sub
