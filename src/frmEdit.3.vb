@@ -3,8 +3,11 @@ Imports System.IO
 Partial Friend Class frmEdit
     Inherits System.Windows.Forms.Form
 
+    Private blnBaseTaken As Boolean
+
     Private Sub frmEdit_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         On Error GoTo ErrHandler
+        Dim intBaseLen As Integer = OrgTextLen
 
         ' Load shows mnuRecomp for Translev, but Activated runs after Load and on every refocus,
         ' so only the Linebyline rule below decides whether it stays visible.
@@ -30,8 +33,8 @@ Partial Friend Class frmEdit
             Me.mnuWrapText.Visible = True
             Me.sb.Visible = True
             Me.pnlOkCancel.Visible = False
-            ' This is the baseline for change detection. It is taken again on every activation, so
-            ' later comparisons are against the text as it stood at the last activation.
+            ' This is the baseline for change detection. It is taken on the first activation only;
+            ' later activations put the earlier value back below.
             OrgTextLen = Len(Me.txtEdit.Text)
             Me.MaximizeBox = True
         ElseIf EditFileMode = "Edit" Then
@@ -133,6 +136,8 @@ Partial Friend Class frmEdit
             OrgTextLen = Len(Me.txtEdit.Text)
             Me.MaximizeBox = False
         End If
+
+        If blnBaseTaken Then OrgTextLen = intBaseLen Else blnBaseTaken = True
 
         'This seems to change the caption when multiple forms of this type are invoked
         If File.Exists(EditFileName) Then Me.Text = EditFileName
@@ -408,9 +413,10 @@ ErrHandler:
                 mnuSaveFile_Click(Me.mnuSaveFile, New System.EventArgs)
             End If
         End If
-        ' This is reset before Close, which raises FormClosing; that handler still compares
-        ' lengths on its own.
+        ' This is reset before Close, which raises FormClosing; the baseline is matched too so
+        ' that handler does not ask again.
         ChangesNotSaved = False
+        OrgTextLen = Len(txtEdit.Text)
         Me.Close()
 
     End Sub
