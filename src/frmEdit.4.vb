@@ -112,6 +112,8 @@ Partial Friend Class frmEdit
                         dblNewBX1 = Val(Mid$(arrdata(intBand), 86, 7))
                         dblNewTotal = dblNewTotal + (dblDSRSize - dblimage + dblNewAX1 - dblNewBX1) / 2
                     Else
+                        ' Without these fields the line adds no AX1 - BX1; BX1 stays for the "N" line test.
+                        dblNewAX1 = dblNewBX1
                         dblNewTotal = dblNewTotal + (dblDSRSize - dblimage)
                     End If
                     If intSetPtr Mod 2 = 1 Then
@@ -292,6 +294,7 @@ SaveAsError:
         ChangesNotSaved = False
         Exit Sub
 SaveErr:
+        FileClose()
         MsgBox(Err.Description & vbCrLf & strSaveMessage, MsgBoxStyle.OkOnly, "Save File")
     End Sub
 
@@ -340,9 +343,7 @@ SortError:
         On Error Resume Next
         If txtEdit.CanUndo Then
             txtEdit.Undo()
-            ' Clearing the undo buffer right after Undo allows only one step back. Redo becomes
-            ' the only way forward.
-            txtEdit.ClearUndo()
+            ' The menu offers only one step back. Redo becomes the only way forward.
             mnuUndo.Enabled = False
             mnuRedo.Enabled = True
         End If
@@ -527,9 +528,9 @@ SortError:
         If intHeight < scnPrimary.WorkingArea.Height Then
             Me.Height = intHeight
             If blnCenterHeight = True Then
-                Me.Top = (scnPrimary.WorkingArea.Height - intHeight) \ 2
-            ElseIf (scnPrimary.WorkingArea.Height - intHeight) > Me.Top Then
-                Me.Top = scnPrimary.WorkingArea.Height - intHeight
+                Me.Top = scnPrimary.WorkingArea.Y + (scnPrimary.WorkingArea.Height - intHeight) \ 2
+            ElseIf (scnPrimary.WorkingArea.Bottom - intHeight) > Me.Top Then
+                Me.Top = scnPrimary.WorkingArea.Bottom - intHeight
             End If
         Else 'height is too big
             Me.Height = scnPrimary.WorkingArea.Height
