@@ -137,8 +137,8 @@ ErrHandler:
         ' Desc is cleared first so a new record does not inherit fields from the last mark read.
         ClearDescVariable()
         ReadRecord(DesFile, SSn, ToSSN)
-        ' A zero returned means no record exists for ToSSN, so WriteRecord is told to add one
-        ' rather than replace it.
+        ' A zero returned means a record exists for ToSSN, so WriteRecord is told to replace it
+        ' rather than add one.
         If SSn = 0 Then
             ExistRec = False
         Else
@@ -156,7 +156,7 @@ ErrHandler:
             .HTech = "E"
         End With
         WriteRecord(DesFile, ToSSN, ExistRec, ErrMsg)
-        If ErrMsg <> "" Then Exit Sub
+        If ErrMsg <> "" Then GoTo ErrHandler
         ' The index is rebuilt after the write so later reads can find the saved mark.
         ReIndex(DesFile, ErrMsg)
         If ErrMsg <> "" Then GoTo ErrHandler
@@ -198,7 +198,7 @@ ErrHandler:
                 Me.Close()
 
             Case Keys.F1 'Help
-                Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\Windesc.chm\GeoFwdInv.htm")
+                Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\Windesc.chm", HelpNavigator.Topic, "GeoFwdInv.htm")
 
             Case Keys.C 'Ctrl-C - copy
                 If CTRL Then
