@@ -39,7 +39,7 @@ Partial Friend Class frmImage
             strOldName = System.IO.Path.GetFileName(PicFName)
 
             strNewName = InputBox("Enter new name:", "Rename Photo", strOldName)
-            If strNewName = "" Then Exit Sub
+            If strNewName = "" Then Me.TopMost = blnSave : Exit Sub
             strNewName = FixPicName(strNewName)
             strNewName = strPhotoDir & strNewName
             ' If the rename fails, the handler runs before PicFName changes, so it keeps the old
@@ -165,8 +165,8 @@ ErrorHandler:
 
         ' Replace is case-sensitive here, so only an upper-case ".JPG" is changed.
         PicFName = Replace(PicFName, ".JPG", ".jpg")
-        ' This copies the file as it exists on disk, not the image shown in Picture2.
-        FileCopy(PicFName, frmMain.SFD1.FileName)
+        ' This writes the image shown in Picture2, including any edits, as JPEG.
+        Picture2.Image.Save(frmMain.SFD1.FileName, ImageFormat.Jpeg)
 
         blnSaved = True
         cboPicViewer.Items.Clear()
@@ -341,7 +341,7 @@ ErrorHandler:
                 intLblHt = 20
                 ' Grows only while the result stays within the portrait limit; e.g. 1003 becomes
                 ' 1023.
-                If m_PicHt < 1004 Then
+                If m_PicHt <= 1004 Then
                     m_PicHt += 20                                           'added 10-5-06 for portrait photos
                     Picture2.Height = m_PicHt
                     RSize()
@@ -402,6 +402,8 @@ ErrorHandler:
         RSize()
         Picture2.Refresh()
         Graphic1.Dispose()
+        sfFormat.Dispose()
+        Font1.Dispose()
 
         ' PerformClick runs mnuSaveNExit_Click, which overwrites the file on disk.
         If MsgBox("Save and Exit?", MsgBoxStyle.YesNo, "Label") = MsgBoxResult.Yes Then
@@ -413,6 +415,9 @@ ErrorHandler:
         FileClose()
         MsgBox(Err.Description & vbCrLf & Err_Renamed)
         SaveErrorInfo(Err.Description, Err_Renamed, Me.Name, Sender.name)
+        If Graphic1 IsNot Nothing Then Graphic1.Dispose()
+        If sfFormat IsNot Nothing Then sfFormat.Dispose()
+        Font1.Dispose()
     End Sub
     Private Sub mnuEditMirror_Click(sender As Object, e As EventArgs) Handles mnuEditMirror.Click
         Dim blnTop As Boolean = Me.TopMost
@@ -420,7 +425,10 @@ ErrorHandler:
         Dim intThick As Integer
         ' Any label is stripped first so the label strip is not mirrored into the new border.
         intLabelHt = GetLabelHeight()
-        If intLabelHt = 0 Or intLabelHt = 1 Then intLabelHt = GetBlackLabelHeight()
+        If intLabelHt = 0 Or intLabelHt = 1 Then
+            intLabelHt = GetBlackLabelHeight()
+            If intLabelHt = 15 Then intLabelHt = 16
+        End If
         Try
             If intLabelHt > 0 Then
                 m_PicHt -= intLabelHt                                         'Trim off previous label
@@ -540,7 +548,7 @@ ErrorHandler:
         Me.TopMost = True
         ' Keeps the aspect ratio by also cutting width, split evenly across both sides; e.g.
         ' 1024x768 trimming 30 cuts 40 in width, starts at x=20 and leaves 994x738.
-        If blnMaintainRatio Then
+        If blnMaintainRatio And intTrimAmt < m_PicHt Then
             intTrimWidth = CShort(intTrimAmt / dblRatio)
             m_PicWd -= intTrimWidth
             intTrimWidth = CShort(intTrimWidth / 2)
