@@ -85,6 +85,7 @@ Partial Friend Class frmImage
         ' With \, both operands are converted to Long first and 0.72 rounds to 1, so the image is
         ' drawn at its own size. A 4000 x 3000 photo fills the 4000 x 3000 bitmap exactly.
         LeGraph.DrawImage(TempBitmap, 0, 0, TempBitmap.Width \ PicScale, TempBitmap.Height \ PicScale)
+        LeGraph.Dispose()
         TempBitmap.Dispose()
         Me.Picture2.Image = m_Bitmap
         ' PicSize is the pixel count, e.g. 450 x 450 gives 202500.
@@ -232,6 +233,7 @@ Partial Friend Class frmImage
                     F_Scale = mTop / Intnum
                     W_Scale = CInt(m_Bitmap.Width * F_Scale)
                     m_Bitmap = ScaleImage(m_Bitmap, m_Bitmap.Height, W_Scale)
+                    m_PicWd = m_Bitmap.Width
                     Me.Picture2.Image = m_Bitmap
                     Me.PicSize = m_PicWd * m_PicHt
                     blnStretch = False
@@ -273,6 +275,12 @@ Partial Friend Class frmImage
                 End If
                 m_Bitmap = Cropit(m_Bitmap, mIntnum - (m_PicWd / 2), _
                                         mBot - (m_PicWd / 2), m_PicWd, m_PicHt)
+                If m_Bitmap Is Nothing Then
+                    m_Bitmap = Picture2.Image
+                    m_PicWd = m_Bitmap.Width
+                    m_PicHt = m_Bitmap.Height
+                    Exit Sub
+                End If
                 m_PicWd = 450
                 m_PicHt = 450
                 m_Bitmap = ImgResize(m_Bitmap, 0, 0, CType(m_PicWd, Short), CType(m_PicHt, Short))
@@ -317,6 +325,12 @@ Partial Friend Class frmImage
                 End If
                 m_Bitmap = Cropit(m_Bitmap, mIntnum - (m_PicWd / 2), _
                                         mBot - (m_PicWd / 2), m_PicWd, m_PicHt)
+                If m_Bitmap Is Nothing Then
+                    m_Bitmap = Picture2.Image
+                    m_PicWd = m_Bitmap.Width
+                    m_PicHt = m_Bitmap.Height
+                    Exit Sub
+                End If
                 m_PicWd = 450
                 m_PicHt = 450
                 m_Bitmap = ImgResize(m_Bitmap, 0, 0, CType(m_PicWd, Short), CType(m_PicHt, Short))
@@ -384,6 +398,12 @@ Partial Friend Class frmImage
                 m_PicHt = m_PicWd
                 m_Bitmap = Cropit(m_Bitmap, mIntnum - (m_PicWd / 2), _
                                         mBot - (m_PicWd / 2), m_PicWd, m_PicHt)
+                If m_Bitmap Is Nothing Then
+                    m_Bitmap = Picture2.Image
+                    m_PicWd = m_Bitmap.Width
+                    m_PicHt = m_Bitmap.Height
+                    Exit Sub
+                End If
                 m_PicWd = 600
                 m_PicHt = 600
                 m_Bitmap = ImgResize(m_Bitmap, 0, 0, CType(m_PicWd, Short), CType(m_PicHt, Short))
@@ -409,19 +429,24 @@ Partial Friend Class frmImage
         Dim MyRect As Rectangle
         Dim MyFormat As StringFormat
         Dim mSize As SizeF
-        Dim MyBrush As Brush
+        Dim MyBrush As Brush = Nothing
         Dim arrows(6) As Point
         Dim APen As New Pen(m_ArrowClr)
         Dim BrushClr As Color
 
-        If m_Drawing = False Then Exit Sub
+        If m_Drawing = False Then
+            mFont.Dispose()
+            APen.Dispose()
+            Exit Sub
+        End If
         m_X2 = e.X                'Record new corner to draw when move fired
         m_Y2 = e.Y
+        Dim G As Graphics = Picture2.CreateGraphics
 
         Select Case m_Drawmode
             Case 1, 6
-                DrawForm(Picture2.CreateGraphics)
-                Picture2.CreateGraphics.DrawLine(System.Drawing.Pens.Red, m_X1, m_Y1, m_X2, m_Y2)
+                DrawForm(G)
+                G.DrawLine(System.Drawing.Pens.Red, m_X1, m_Y1, m_X2, m_Y2)
                 If m_Drawmode = 1 Then
                     ' A distance over 32767 overflows Short and goes to the error handler.
                     Distance = CShort(Math.Sqrt((m_X2 - m_X1) ^ 2 + (m_Y2 - m_Y1) ^ 2))
@@ -434,11 +459,11 @@ Partial Friend Class frmImage
                     Me.Text = "Spin angle = " & Angle.ToString("0.0") & " Degrees"
                 End If
             Case 2  'To Erase
-                Picture2.CreateGraphics.FillRectangle(Brushes.White, m_X1, m_Y1, _
+                G.FillRectangle(Brushes.White, m_X1, m_Y1, _
                                CInt(m_X2 - m_X1), CInt(m_Y2 - m_Y1))
             Case 3
                 MyBrush = New SolidBrush(m_ArrowClr)
-                DrawForm(Picture2.CreateGraphics)
+                DrawForm(G)
                 ' The tip is at the cursor, with a head 15 pixels long and 10 wide and a 2 pixel
                 ' wide shaft ending 40 pixels back. For any other m_ArrowDir the remaining points
                 ' stay at 0,0.
@@ -473,34 +498,34 @@ Partial Friend Class frmImage
                         arrows(5) = New Point(m_X2 - 10, m_Y2 - 1)
                         arrows(6) = New Point(m_X2 - 15, m_Y2 - 5)
                 End Select
-                Picture2.CreateGraphics.DrawPolygon(APen, arrows)
-                Picture2.CreateGraphics.FillPolygon(MyBrush, arrows)
+                G.DrawPolygon(APen, arrows)
+                G.FillPolygon(MyBrush, arrows)
 
 
             Case 4
-                If m_Label = "" Then Exit Sub
-                DrawForm(Picture2.CreateGraphics)
+                If m_Label = "" Then Exit Select
+                DrawForm(G)
                 MyFormat = New StringFormat
                 MyFormat.Alignment = StringAlignment.Center
                 mSize = New SizeF
-                mSize = Picture2.CreateGraphics.MeasureString(m_Label, mFont)
+                mSize = G.MeasureString(m_Label, mFont)
                 ' The box is centred on the cursor and is 20 pixels high. Its width is the text
                 ' width plus 20.
                 MyRect = New Rectangle(CInt(m_X2 - mSize.Width \ 2), _
                             m_Y2 - 10, CInt(mSize.Width + 20), 20)
-                Picture2.CreateGraphics.FillRectangle(Brushes.White, MyRect)
-                Picture2.CreateGraphics.DrawString(m_Label, mFont, _
+                G.FillRectangle(Brushes.White, MyRect)
+                G.DrawString(m_Label, mFont, _
                       Brushes.Black, MyRect, MyFormat)
             Case 5  'Move photo
-                DrawForm(Picture2.CreateGraphics)
-                Picture2.CreateGraphics.DrawRectangle(System.Drawing.Pens.Red, CInt(m_X2 - m_X1 + m_XOffset + m_Rect.Left), _
+                DrawForm(G)
+                G.DrawRectangle(System.Drawing.Pens.Red, CInt(m_X2 - m_X1 + m_XOffset + m_Rect.Left), _
                                                       CInt(m_Y2 - m_Y1 + m_YOffset + m_Rect.Top), m_Rect.Width, m_Rect.Height)
 
             Case 8
                 If m_Drawing Then
                     MyBrush = New SolidBrush(m_PixClr)
                     ' This paints a 3 x 3 square centred on the cursor.
-                    Picture2.CreateGraphics.FillRectangle(MyBrush, CInt(m_X2 - 1), CInt(m_Y2 - 1), 3, 3)
+                    G.FillRectangle(MyBrush, CInt(m_X2 - 1), CInt(m_Y2 - 1), 3, 3)
                 End If
             Case 18
                 ' Mouse coordinates are used directly as bitmap pixels. A point outside the bitmap
@@ -515,19 +540,27 @@ Partial Friend Class frmImage
                         "  Brightness=" & BrushClr.GetBrightness.ToString("0.00")
             Case 19 'Shadow crop
                 If m_Drawing Then
-                    DrawForm(Picture2.CreateGraphics)
-                    Picture2.CreateGraphics.DrawRectangle(System.Drawing.Pens.Red, CInt(m_X1), CInt(m_Y1), CInt(m_X2 - m_X1), CInt(m_Y2 - m_Y1))
+                    DrawForm(G)
+                    G.DrawRectangle(System.Drawing.Pens.Red, CInt(m_X1), CInt(m_Y1), CInt(m_X2 - m_X1), CInt(m_Y2 - m_Y1))
                 End If
             Case 7
                 Exit Select
             Case Else
 
         End Select
+        G.Dispose()
+        mFont.Dispose()
+        APen.Dispose()
+        If Not MyBrush Is Nothing Then MyBrush.Dispose()
         Exit Sub
 
 L4:
         MsgBox(Err.Description & vbCrLf & "(frmImage.Picture2_MousteMove)")
         Call SaveErrorInfo(Err.Description, "", Me.Name, Sender.name)
+        If Not G Is Nothing Then G.Dispose()
+        If Not mFont Is Nothing Then mFont.Dispose()
+        If Not APen Is Nothing Then APen.Dispose()
+        If Not MyBrush Is Nothing Then MyBrush.Dispose()
 
     End Sub
 
