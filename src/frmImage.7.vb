@@ -31,9 +31,9 @@ Partial Class frmImage
         blnTopMost = Me.TopMost
         On Error Resume Next
 
-        ' With Or and <=, both sides must be strictly larger: an 801x601 image passes, but 800x900
+        ' With Or and <, each side must be at least the crop size: an 800x600 image passes, but 799x900
         ' is refused.
-        If m_PicWd <= 800 Or m_PicHt <= 600 Then
+        If m_PicWd < 800 Or m_PicHt < 600 Then
             MsgBox("Image to small to crop to 800x600!")
             Exit Sub
         End If
@@ -49,7 +49,9 @@ Partial Class frmImage
         m_Rect = New Rectangle((m_PicWd - 800) / 2, (m_PicHt - 600) / 2, 800, 600)
 
         'Show the selection
-        Me.Picture2.CreateGraphics.DrawRectangle(System.Drawing.Pens.Red, m_Rect)
+        Dim g As System.Drawing.Graphics = Me.Picture2.CreateGraphics
+        g.DrawRectangle(System.Drawing.Pens.Red, m_Rect)
+        g.Dispose()
 
         ' The red box is drawn straight onto the control and disappears on the next repaint. The
         ' selection lives on in m_Rect and this mode.
@@ -68,7 +70,7 @@ Partial Class frmImage
         blnTopMost = Me.TopMost
         On Error Resume Next
 
-        If m_PicWd <= 600 Or m_PicHt <= 800 Then
+        If m_PicWd < 600 Or m_PicHt < 800 Then
             MsgBox("Image to small to crop to 600x800!")
             Exit Sub
         End If
@@ -80,7 +82,9 @@ Partial Class frmImage
         m_Rect = New Rectangle((m_PicWd - 600) / 2, (m_PicHt - 800) / 2, 600, 800)
 
         'Show the selection
-        Me.Picture2.CreateGraphics.DrawRectangle(System.Drawing.Pens.Red, m_Rect)
+        Dim g As System.Drawing.Graphics = Me.Picture2.CreateGraphics
+        g.DrawRectangle(System.Drawing.Pens.Red, m_Rect)
+        g.Dispose()
 
         m_Drawmode = 5
 
@@ -256,8 +260,8 @@ Partial Class frmImage
 
         Try
 
-            ' This turn has no black-label fallback, and a result of 1 still trims one row.
-            If topy > 0 Then
+            ' This turn has no black-label fallback; a result of 1 means no label and trims nothing.
+            If topy > 1 Then
                 m_PicHt = m_PicHt - topy
                 m_Bitmap = Me.Cropit(m_Bitmap, 0, 0, m_PicWd, m_PicHt)
                 Picture2.Image = m_Bitmap
@@ -305,9 +309,17 @@ Partial Class frmImage
         'Inform operator of what to do next
         Do
             input = InputBox("Enter width,height in pixels", "Crop Custom", "450,450")
+            If input = "" Then
+                Me.TopMost = blnTopMost
+                Exit Sub
+            End If
+            If InStr(input, ",") = 0 Then
+                MsgBox("Invalid width,height!", MsgBoxStyle.Exclamation)
+                Continue Do
+            End If
             ' Val reads only the leading number of each part, so "450,450" gives 450 and 450.
-            ' Input without a comma, including the empty string from Cancel, gives Left a length
-            ' of -1. That raises an error, which ends in PROC_ERR.
+            ' The empty string from Cancel leaves the prompt, and input without a comma asks
+            ' again.
             width = Val(Strings.Left(input, InStr(input, ",") - 1))
             height = Val(Mid(input, InStr(input, ",") + 1))
             ' The prompt repeats until both sides are above 0 and no larger than the image. A size
@@ -330,7 +342,9 @@ Partial Class frmImage
         m_Rect = New Rectangle((m_PicWd - width) / 2, (m_PicHt - height) / 2, width, height)
 
         'Show the selection
-        Me.Picture2.CreateGraphics.DrawRectangle(System.Drawing.Pens.Red, m_Rect)
+        Dim g As System.Drawing.Graphics = Me.Picture2.CreateGraphics
+        g.DrawRectangle(System.Drawing.Pens.Red, m_Rect)
+        g.Dispose()
         m_Drawmode = 5
 
         Me.TopMost = blnTopMost
@@ -352,7 +366,7 @@ PROC_ERR:
 
         On Error GoTo PROC_ERR
 
-        If topy2 > 0 Then
+        If topy2 > 1 Then
             m_PicHt = m_PicHt - topy2
             m_Bitmap = Me.Cropit(m_Bitmap, 0, 0, m_PicWd, m_PicHt)
             Picture2.Image = m_Bitmap
@@ -368,6 +382,7 @@ PROC_ERR:
             ' Rightx, so Rightx must be at least 1 to stay inside the image.
             Rightx = 1
         End If
+        If Bottomy = 0 Then Bottomy = 1
 
         Me.m_PicHt = Me.m_PicHt - (topy + Bottomy)
         Me.m_PicWd = Me.m_PicWd - (leftx + Rightx)
@@ -443,7 +458,7 @@ PROC_ERR:
 
         If IsValidPhotoName(Item) Then
             'access the web and auto login by passing the necessary stuff
-            PhotoUrl = PhotoUrl & PicPid & "&o=" & Path.GetFileName(PicFName) & "&n=" & Item & "&c=" & "YOUR_API_KEY"
+            PhotoUrl = PhotoUrl & Uri.EscapeDataString(PicPid) & "&o=" & Uri.EscapeDataString(Path.GetFileName(PicFName)) & "&n=" & Uri.EscapeDataString(Item) & "&c=" & "YOUR_API_KEY"
             GetIntData(PhotoUrl, resp, gblTimeOut, 0, strMsg)
             If strMsg <> "" Then GoTo PROC_ERR
             ' Only the exact reply "Success" followed by a line feed counts. Any other reply shows
