@@ -113,7 +113,7 @@ SkipIDB:
 
         'save the last dsc directory and the last dsc full name
         SaveSetting(My.Application.Info.Title, "Settings", "LastDscDirectory", ChosenFile)
-        SaveSetting(My.Application.Info.Title, "Settings", "LastDscFullName", ChosenFile)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastDscFullName", FullPath)
 
         ' A zero-length report means nothing was found, so it is deleted instead of shown.
         If FileLen(ErrFileName) = 0 Then
@@ -217,7 +217,7 @@ ErrHandler:
 
         If frmListings.lstChoices.SelectedItems.Count = 0 Then Exit Sub
 
-        resp = MsgBox("This will delete all selected descriptions from the .des file!" & vbCrLf & "Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Delete Descriptions")
+        resp = MsgBox("This will delete all selected descriptions from the .des file!" & vbCrLf & "Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.DefaultButton2, "Delete Descriptions")
         ' 7 is the No answer.
         If resp = 7 Then Exit Sub
 
