@@ -404,7 +404,7 @@ Partial Friend Class frmMain
             If intCnt = 0 Then
                 Cursor.Current = Cursors.Default
                 If MsgBox("No vertical marks were selected!", _
-                MsgBoxStyle.Critical, My.Application.Info.Title) = MsgBoxResult.Abort Then
+                MsgBoxStyle.AbortRetryIgnore, My.Application.Info.Title) = MsgBoxResult.Abort Then
                     If IsFormLoaded((frmListings.Name)) Then
                         frmListings.Close()
                     End If
@@ -600,11 +600,13 @@ Partial Friend Class frmMain
         Print(intSnapHFreeFile, TAB(45), Fmt3(ReplyLat, 11) & Desc.Hemi1)
         Print(intSnapHFreeFile, Fmt3(ReplyLong, 12) & Desc.Hemi2)
         ' The ellipsoid height and the "E" flag are written only when the height is non-zero.
-        ' Otherwise the record is left open and the next PrintLine ends it.
+        ' Otherwise the record is ended with an empty PrintLine.
         If sngEHt <> 0 Then
             strVOrder = sngEHt.ToString("######0")
             Print(intSnapHFreeFile, TAB(70), Fmt(strVOrder, "######0"))
             PrintLine(intSnapHFreeFile, TAB(77), "E")
+        Else
+            PrintLine(intSnapHFreeFile, "")
         End If
 
         ' These fixed option records follow the constraint records in every control file.
