@@ -24,7 +24,7 @@ Partial Friend Class frmMain
             .FileName = GetSetting(My.Application.Info.Title, "Settings", "LastDesFullName", "")
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "")
             .DefaultExt = "txt"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
 
         End With
 
