@@ -29,6 +29,7 @@ Partial Friend Class frmMain
         On Error GoTo errHandler
 
         GetHighestSSN(vd)
+        If vd <> "" Then GoTo errHandler
         s = "Enter Starting SSN:" + vbLf + "(Highest SSN used - " + Str(HighSSN) + ")"
         ' Cancel or non-numeric input gives 0 from Val, and that ends the import below.
         SSN = Val(InputBox(s, "Input From Internet", Str(HighSSN + 1)))
@@ -64,7 +65,7 @@ Partial Friend Class frmMain
 
         ' An empty Tag on the options dialog ends the import before anything is fetched.
         If dlgIntOpt.Tag = "" Then Exit Sub
-        If fBat = False And GetHist = False And HDataAvail = False Then Exit Sub
+        If fBat = False And GetHist = False And VDataAvail = False And HDataAvail = False Then Exit Sub
 
         With frmEdit
             .WindowState = FormWindowState.Normal
@@ -288,9 +289,9 @@ Partial Friend Class frmMain
                 If HDataAvail = True Then
 
                     For k = LBound(intHistData) To UBound(intHistData)
-                        ' Entries are matched on the first 6 characters against Desc.Pid, which
-                        ' only the heading block sets in this loop.
-                        If Desc.Pid = Strings.Left(intHistData(k), 6) Then
+                        ' Entries are matched on the first 6 characters against the PID of this
+                        ' record.
+                        If PIDList(i) = Strings.Left(intHistData(k), 6) Then
                             dirStr = Split(intHistData(k), "|")
                             HText = HText + "---------- Report Date: " + dirStr(1) + "  Cond: " + dirStr(2)
                             HText = HText + "  Agency: " + dirStr(3) + "  COP: " + dirStr(4) + " ----------" + vbCrLf
@@ -319,6 +320,7 @@ Partial Friend Class frmMain
 
                 'Write record for one PID
                 WriteRecord(DesFile, SSN, NewBatch, vd)
+                If vd <> "" Then GoTo errHandler
                 ' Clearing after the write keeps fields from one PID from carrying into the next
                 ' record.
                 ClearDescVariable()
@@ -373,6 +375,7 @@ errHandler:
         On Error GoTo errHandler
 
         GetHighestSSN(vd)
+        If vd <> "" Then GoTo errHandler
         PB.Visible = False
 
         Dim s As String = "Enter Starting SSN:" + vbLf + "(Highest SSN used - " + Str(HighSSN) + ")"
