@@ -30,7 +30,7 @@ Partial Friend Class frmMain
 			.Title = "Open Description File"
 			.InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory")
 			.DefaultExt = "des"
-			.ShowDialog()
+			If .ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
 		End With
 
 		FileName = OFD1.FileName
@@ -246,7 +246,7 @@ Error_Handler:
 					OneLine = VB.Left(OneLine, iEndOfLine)
 					Desc.Designation = Mid(OneLine, 14)
 				ElseIf VB.Left(OneLine, 10) = "<STAMPING>" Then
-					iEndOfLine = InStr(14, OneLine, "</") - 1
+					iEndOfLine = InStr(11, OneLine, "</") - 1
 					OneLine = VB.Left(OneLine, iEndOfLine)
 					Desc.Stamping = Mid(OneLine, 11)
 				ElseIf VB.Left(OneLine, 20) = "<MONUMENT_TYPE CODE=" Then
@@ -288,6 +288,7 @@ Error_Handler:
 				ElseIf VB.Left(OneLine, 16) = "</MARK_METADATA>" Then
 					' write the record
 					WriteRecord(DesFile, pidtobefound, NoGoodPID, TempHighSSN)
+					If TempHighSSN <> "" Then Exit Sub
 				End If
 			Next ArraySplitCounter
 		Next
