@@ -30,6 +30,7 @@ Partial Friend Class frmMain
         strProjid = UCase(strProjid)
 
         GetHighestSSN(strFile)
+        If strFile <> "" Then GoTo ErrHand
         strNumPts = "Enter Starting SSN:" & vbLf & "(Highest SSN used - " & Str(HighSSN) & ")"
         If HighSSN < 1 Then
             lngX = 1001
@@ -133,6 +134,7 @@ Partial Friend Class frmMain
 
         'Get DS_DATA; then test to see if any data was returned
         GetIntDsdata1(arrIDs, strMarks, strPasteInfo, 240, strFile)
+        If strFile <> "" Then GoTo ErrHand
         ' An empty result with no error message is still treated as a failure.
         If strMarks = "" And strFile = "" Then
             strFile = "No data returned!"
