@@ -91,10 +91,9 @@ Partial Friend Class frmMain
         For i = LBound(OFD1.FileNames) To UBound(OFD1.FileNames)
             mnuName = FileIO.FileSystem.GetName(OFD1.FileNames(i))
             PB.Value += 1
-            MarkCount += 1
 
             ' Empty files and names not starting with a valid PID are skipped. They still advance
-            ' the progress bar and MarkCount.
+            ' the progress bar.
             If FileLen(OFD1.FileNames(i)) <> 0 And isValidPID(Strings.Left(mnuName, 6)) Then
 
                 FTA(OFD1.FileNames(i), Rec, CurName, tmp, False)
@@ -258,6 +257,7 @@ Partial Friend Class frmMain
                 End Select
                 If tmp <> "" Then GoTo ErrHandler
                 HighSSN = SSN
+                MarkCount += 1
             End If
         Next
 
@@ -274,7 +274,7 @@ Partial Friend Class frmMain
         ToolStripStatusLabel1.Text = ""
         Cursor = Cursors.Default
 
-        MsgBox((MarkCount + 1).ToString & " Marks imported and formatted.")
+        MsgBox(MarkCount.ToString & " Marks imported and formatted.")
 
 
         Exit Sub
@@ -377,6 +377,7 @@ ErrHandler:
         If dlgTypeControl.Tag = "" Then Exit Sub
 
         GetHighestSSN(ErrString)
+        If ErrString <> "" Then GoTo ErrHandler
         Dim msg As String = "Enter Starting SSN:" & vbLf & "(Highest SSN used - " & Str(HighSSN) & ")"
         ' A cancelled or non-numeric entry gives Val 0 and exits. A value above the Short range
         ' raises an error and goes to the handler.
