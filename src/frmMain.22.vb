@@ -152,8 +152,11 @@ Partial Friend Class frmMain
         If MsgBox(Str(strt) + " marks found." + vbCrLf + "Continue?", vbYesNo, "Get Descriptions from NGS") = vbNo Then Exit Sub
 
         GetHighestSSN(msg)
+        If Not msg = "" Then GoTo 1
         Dim inputSSN As String = "Enter Starting SSN:" + vbLf + "(Highest SSN used - " + HighSSN.ToString() + ")"
         ssn = Val(InputBox(inputSSN, "Input From .dat", (HighSSN + 1).ToString()))
+        ' A cancelled or non-numeric entry gives 0, which ends the import.
+        If ssn = 0 Then Exit Sub
 
         Cursor.Current = Cursors.WaitCursor
 
@@ -311,6 +314,7 @@ Partial Friend Class frmMain
         If dlgTypeControl.Tag = "" Then Exit Sub
 
         GetHighestSSN(msg)
+        If Not msg = "" Then GoTo 1
         inputSSN = "Enter Starting SSN:" + vbLf + "(Highest SSN used - " + Str(HighSSN) + ")"
         ssn = Val(InputBox(inputSSN, "Input From .dat", Str(HighSSN + 1)))
         ' A cancelled or non-numeric entry gives 0, which ends the import.
@@ -362,6 +366,9 @@ Partial Friend Class frmMain
 
         If dsData = "" And msg = "" Then
             msg = "No data returned!"
+            GoTo 1
+        End If
+        If Not msg = "" Then
             GoTo 1
         End If
         dsData = Replace(dsData, Chr(13), "")
