@@ -396,11 +396,13 @@ ErrorRoutine:
             ' Runs di from 0 to 9999, so RecordNumber needs at least 10000 entries.
             di = di + 1
         Loop While di <= 9999
-        ' The closing record repeats the last sequence number instead of taking a new one.
+        ' The closing record takes the next sequence number.
+        ls = ls + 10
         Print(posfileb, (ls.ToString("000000")))
         PrintLine(posfileb, ("*" & cPreiousHorzOrder & "*"))
         ln = ln + 10
-        ' The position file's closing record has no sequence number.
+        ' The position file's closing record takes the next sequence number.
+        Print(posfilen, (ln.ToString("000000")))
         PrintLine(posfilen, ("*" & cPreiousHorzOrder & "*")) 'line
         FileClose(intFile, posfileb, posfilen)
     End Sub
