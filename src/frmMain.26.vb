@@ -93,7 +93,7 @@ Partial Class frmMain
                 ' existing file.
                 ResultNum = MsgBox("*** Warning *** File " + Path.GetFileName(DesFile) + " exists!" & vbCrLf &
                     "If you continue, the original .des file will be overwritten!" & vbCrLf &
-                    "Are you absolutely sure you want to do this?", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo +
+                    "Are you absolutely sure you want to do this?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo +
                     MsgBoxStyle.DefaultButton2, "Open .dsc file")
                 If ResultNum = 7 Then
                     Exit Sub
