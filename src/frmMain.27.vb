@@ -272,6 +272,7 @@ ErrorRoutine:
                 PB.Visible = False
                 Exit Sub
             End If
+            If YesNo = MsgBoxResult.Ignore Then Exit Do
         Loop
 
         Call GetIDBDataForAllJson(IDBDescRec, PosLine, gblTimeOut, ErrCode, False)
