@@ -231,7 +231,7 @@ SaveError:
             .FileName = GetSetting(My.Application.Info.Title, "Settings", "LastDatFullName", "")
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDatDirectory", "")
             .DefaultExt = "dat"
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         End With
 
         DatFile = OFD1.FileName
@@ -264,7 +264,7 @@ SaveError:
 
         'Save the directory and filename
 
-        SaveSetting(My.Application.Info.Title, "Settings", "LastDatDirectory", OFD1.InitialDirectory)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastDatDirectory", Path.GetDirectoryName(OFD1.FileName))
         SaveSetting(My.Application.Info.Title, "Settings", "LastDatFullName", OFD1.FileName)
 
         frmOptions.cboChoices.Items.Clear()
@@ -392,8 +392,12 @@ SaveError:
 
             HSSNFileName = "Enter Starting SSN:" & vbLf & "(Highest SSN used - " & Str(HighestSSN) & ")"
 
-            ' Val of an empty or non-numeric reply gives 0.
+            ' Val of an empty or non-numeric reply gives 0, which ends the import.
             SSN = Val(InputBox(HSSNFileName, "Input From .dat", Str(HighestSSN + 1)))
+            If SSN = 0 Then
+                FileClose(DatFileNumber)
+                Exit Sub
+            End If
 
             ToolStripStatusLabel1.Text = "Loading data..." 'Display status
             PB.Maximum = MarksToExport                     'Set progress bar
@@ -512,7 +516,7 @@ Cleanup:
             .FileName = GetSetting(My.Application.Info.Title, "Settings", "LastDesFullName", "")
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "")
             .DefaultExt = "lst"
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         End With
 
         ' ImportBlueBook reads the file to import from BbkFile, so it must be set first.
@@ -554,7 +558,7 @@ ERH:
         ' The number of towns to list comes from settings, with a default of 3.
         NumTowns = CType(Val(GetSetting(My.Application.Info.Title, "Settings", "NumTowns", "3")), Short)
 
-        AppendDesc = CType(MsgBox("Warning!" & vbNewLine & "This will insert approximate location text in all 'D', 'R-F', and 'R-T' Descriptions!" & vbNewLine & "Towns.txt file must be up-to-date!" & vbNewLine & "Continue?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Insert Approximate Locations"), Short)
+        AppendDesc = CType(MsgBox("Warning!" & vbNewLine & "This will insert approximate location text in all 'D', 'R-F', and 'R-T' Descriptions!" & vbNewLine & "Towns.txt file must be up-to-date!" & vbNewLine & "Continue?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "Insert Approximate Locations"), Short)
 
         If AppendDesc = MsgBoxResult.No Then Exit Sub
 
