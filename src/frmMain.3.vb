@@ -41,7 +41,7 @@ Partial Friend Class frmMain
         ' county, so C:\Data\marks.dat with county Los Alamos becomes
         ' C:\Data\marks-Los_Alamos.kml.
         GEFile = Strings.Left(DesFile, Len(DesFile) - 4) & "-" & County & ".kml"
-        GEFile = Replace(GEFile, " ", "_")
+        GEFile = Path.Combine(Path.GetDirectoryName(GEFile), Replace(Path.GetFileName(GEFile), " ", "_"))
         NewDir = Path.GetDirectoryName(DesFile) & "\"
 
         GetLatLonLimits(DesFile, LatMin, LonMin, LatMax, LonMax, Lon, LatHem, LonHem, LatDeg, LonDEg)
@@ -92,10 +92,10 @@ Partial Friend Class frmMain
         My.Application.DoEvents()
         StartGoogleEarth(GEFile, tmpstr)
         If tmpstr <> "" Then GoTo Err_Renamed
-        Dim StTime As Single = DateAndTime.Timer
+        Dim dtWaitEnd As Date = Now.AddSeconds(12)
         ' This loop gives no time to the message loop, so the form does not repaint or respond for
         ' 12 seconds after the viewer is started.
-        Do Until DateAndTime.Timer - StTime >= 12
+        Do Until Now >= dtWaitEnd
         Loop
         Cursor.Current = Cursors.Default
         Refresh()
@@ -161,8 +161,9 @@ Err_Renamed:
         ToolStripStatusLabel1.Text = "Starting Google Earth"
         My.Application.DoEvents()
         StartGoogleEarth(GEFile, tmpstr)
-        Dim TikNow As Single = DateAndTime.Timer
-        Do Until DateAndTime.Timer - TikNow >= 12
+        If tmpstr <> "" Then GoTo Err_Renamed
+        Dim dtWaitEnd As Date = Now.AddSeconds(12)
+        Do Until Now >= dtWaitEnd
         Loop
         Cursor.Current = Cursors.Default
         Refresh()
