@@ -162,16 +162,16 @@ ErrHand:
             Next
 
             If mnuOptUID.Checked = False Then
-                ' Column 8 is where the distance text starts, so neighbours are ordered by the
-                ' km text.
-                SortStringList(Temp1, 8)
+                ' Column 8 is where the distance text starts; neighbours are ordered by its value
+                ' (padded for the comparison only), so 12.345 comes after 2.000.
+                Array.Sort(Temp1, Function(a As String, b As String) String.CompareOrdinal(Format(Val(Mid(a, 8)), "00000.000") & Mid(a, 8), Format(Val(Mid(b, 8)), "00000.000") & Mid(b, 8)))
 
                 For J = LBound(Temp1) To UBound(Temp1)
-                    ' Columns 8 to 11 hold the km text, cut to four characters. For example,
-                    ' 400 m gives RVal 0.4, and a neighbour at "0.405" reads as 0.40, so it is
-                    ' kept. Distances of 10 km or more are six characters wide and would shift
-                    ' this window.
-                    If Temp1(J) <> "" And Val(Mid(Temp1(J), 8, 4)) <= RVal Then
+                    ' The km text starts at column 8 and Val reads it up to the next "|". For
+                    ' example, 400 m gives RVal 0.4, and a neighbour at "0.405" reads as 0.405,
+                    ' so it is left out. Distances of 10 km or more are six characters wide and
+                    ' shift the later columns.
+                    If Temp1(J) <> "" And Val(Mid(Temp1(J), 8)) <= RVal Then
                         'check for TBM criteria:
 
                         If incTBM = False And Mid$(Temp1(J), 24, 4) = "TBM " Then
