@@ -23,7 +23,7 @@ Partial Friend Class frmMain
             .FileName = GetSetting(My.Application.Info.Title, "Settings", "LastDesFullName", "")
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "")
             .DefaultExt = "txt"
-            .ShowDialog()
+            If .ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
         End With
 
         Cursor.Current = Cursors.WaitCursor
@@ -126,8 +126,9 @@ ErrHand:
         If strTemp <> "" Then GoTo ErrHand
 
         strPrompt = "Enter Starting SSN" & vbLf & "(Highest SSN used - " & Str(HighSSN) & ")"
-        ' Val of an empty reply, as on Cancel, gives 0, so the numbering then starts at 0000.
+        ' Val of an empty reply, as on Cancel, gives 0, which ends the import.
         dblSSN = Val(InputBox(strPrompt, "Input From .dat", Str(HighSSN + 1)))
+        If dblSSN = 0 Then Exit Sub
 
         Cursor.Current = Cursors.WaitCursor
         strAppServer = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
