@@ -287,13 +287,14 @@ ErrHandler:
             End If
 
             sbStatusBar.Items(0).Text = "Creating file..."
+            ReDim aryInfo(UBound(tmpary))
             For i = LBound(tmpary) To UBound(tmpary)
                 If Microsoft.VisualBasic.Left(tmpary(i), 3) = "<p>" Then
-                    ReDim Preserve aryInfo(ii + 1)
                     aryInfo(ii) = Mid(tmpary(i), 4, 4)
                     ii = ii + 1
                 End If
             Next i
+            ReDim Preserve aryInfo(ii - 1)
             ATF(CorsFile, aryInfo, "DOS", MsgStr, 0)
             PB.Visible = False
             Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -355,6 +356,7 @@ ErrHandler:
 
         If Not isValidPID(boxStr) Then
             MsgStr = "Invalid PID!"
+            GoTo ErrHandler
         End If
 
         HHFromBoxScore(boxStr, htmlFile, gblTimeOut, MsgStr)
@@ -396,7 +398,7 @@ ErrHandler:                                        'user pressed the Cancel butt
             .FileName = ""
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "")
             .DefaultExt = "dat"
-            .ShowDialog()
+            If .ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
         End With 'OFD1
 
         FileName = OFD1.FileName
