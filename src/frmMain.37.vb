@@ -10,7 +10,7 @@ Partial Friend Class frmMain
         Dim E2, N2, E1, N1 As Double, Ihems As String = "", Ilhems As String = ""
         Dim EmlDate As String = "", LClr As String = "", LUnits As String = "", FNum As Integer
         Dim Files5() As String, GEFile As String = "", Line As String = "", Lrecl As Integer, PhotoDir As String = ""
-        Dim Fls() As String, Itm As Object, VMlngNum As String = "", StartTime As Single
+        Dim Fls() As String, Itm As Object, VMlngNum As String = "", StartTime As Date
         Dim TraLines() As String
 
         On Error GoTo ErrHandler 'Set error handler
@@ -121,9 +121,9 @@ Partial Friend Class frmMain
             RemDupsAndBlanksInArray(TraLines, True, False)
 
             For I = LBound(TraLines) To UBound(TraLines)
-                ' The rebuilt "0005 0012" is read at positions 2 and 6: "005 " gives 5 and "0012"
+                ' The rebuilt "0005 0012" is read at positions 1 and 6: "0005" gives 5 and "0012"
                 ' gives 12.
-                II = Val(Mid(TraLines(I), 2, 4)) '  Read record II
+                II = Val(Mid(TraLines(I), 1, 4)) '  Read record II
                 Idum = Val(Mid(TraLines(I), 6, 4))
                 ' Only Ilon(0) gets a hemisphere sign above; the per-record longitudes are negated
                 ' here instead, so both ends of a line must be passed as -Ilon.
@@ -165,7 +165,7 @@ Partial Friend Class frmMain
             RemDupsAndBlanksInArray(TraLines, True, False)
 
             For I = LBound(TraLines) To UBound(TraLines)
-                II = Val(Mid(TraLines(I), 2, 4)) '  Read record II
+                II = Val(Mid(TraLines(I), 1, 4)) '  Read record II
                 Idum = Val(Mid(TraLines(I), 6, 4))
                 GooglePlotLine(FMH, GE(II) + " - " + GE(Idum), Ilat(II), -Ilon(II), Ilat(Idum), -Ilon(Idum), "WhtLin", ErrFile, False)
             Next I
@@ -183,9 +183,9 @@ Partial Friend Class frmMain
         StartGoogleEarth(GEFile, ErrFile)
         If ErrFile <> "" Then GoTo ErrHandler
 
-        StartTime = DateAndTime.Timer 'StartTime serves only as a delay
+        StartTime = Now 'StartTime serves only as a delay
         ' No DoEvents runs in this loop, so the form is not repainted during the 12-second wait.
-        Do Until DateAndTime.Timer - StartTime >= 12
+        Do Until Now >= StartTime.AddSeconds(12)
         Loop
 
         Cursor.Current = Cursors.Default
@@ -207,8 +207,8 @@ ErrHandler:
     Public Sub mnuViewInx_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuViewInx.Click
         Dim Errfile As String = "", EF As Date
         On Error GoTo ErrHandler
-        Cursor = Cursors.WaitCursor
         If DesFile = "" Then Exit Sub
+        Cursor = Cursors.WaitCursor
         ' The description file's write time is kept so that updating photo status and exporting
         ' the index do not show as an edit.
         EF = FileDateTime(DesFile)
