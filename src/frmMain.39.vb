@@ -105,9 +105,13 @@ Partial Friend Class frmMain
             Else
 
                 ' Defaults.txt comes from SupportFilePath, which the ini may have changed.
-                FTA(SupportFilePath & "Defaults.txt", tmpArray, tmpInput, ErrMsg, False)
+                Dim tmpErr As String = ""
 
-                If Not (ErrMsg = "") Then
+                FTA(SupportFilePath & "Defaults.txt", tmpArray, tmpInput, tmpErr, False)
+
+                If Not (tmpErr = "") Then
+
+                    ErrMsg = ErrMsg & tmpErr
 
                     Exit Sub
 
