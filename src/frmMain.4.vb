@@ -74,8 +74,10 @@ Partial Friend Class frmMain
                         Desc.Lon27 = Mid(A(30), 2)
                         Desc.Hemi1 = Microsoft.VisualBasic.Left(A(29), 1)
                         Desc.Hemi2 = Microsoft.VisualBasic.Left(A(30), 1)
+                        State = Desc.State
                         Nadcon2783(Desc.Lat27, Desc.Lon27, Desc.Latitude, Desc.Longitude, State, gblTimeOut, buff)
                         If buff = "" Then
+                            Desc.HDat = "83"
                             FilePut(DRec, Desc, i)
                         End If
                     End If
@@ -198,9 +200,7 @@ GetErrInfo:
             .FileName = ""
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory")       'Last directory opened
             .DefaultExt = "ld"
-            ' The dialog result is not checked. On cancel FileName stays "", so FileOpen raises
-            ' and control goes to GetErrInfo.
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
 
         LoadFile = OFD1.FileName
@@ -223,7 +223,7 @@ GetErrInfo:
                     C = "D" & C
                     If Len(C) <> 192 Then
                         Print(ErrFile, "Invalid project header record - ")
-                        PrintLine(ErrFile, "length = " & (Len(C) + 1).ToString("####"))
+                        PrintLine(ErrFile, "length = " & Len(C).ToString("####"))
                     End If
                 ' Records other than "@" are read only to move past their bodies, and C is not
                 ' used afterwards. An unknown code consumes one byte, and the next byte is read as
