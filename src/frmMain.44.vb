@@ -35,7 +35,7 @@ Partial Friend Class frmMain
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", _
             "LastBFileDirectory", "")
             .DefaultExt = "bfl"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
 
         'Get the file name.
@@ -210,7 +210,7 @@ WarningErrorHandler:
 
         Response = MsgBox("Warning!" & vbCrLf & _
         "This will delete current text in all Descriptions!" & vbCrLf & _
-        "Continue?", CType(vbYesNo + vbQuestion + vbCritical, _
+        "Continue?", CType(vbYesNo + vbCritical, _
         MsgBoxStyle), "Delete Current Text")
         If Response = vbNo Then Exit Sub
 
@@ -386,7 +386,7 @@ WarningErrorHandler:
             FileClose(intFileNum)
 
             If mnubyDesig.Checked Then
-                SortStringList(aryList, 6)
+                SortStringList(aryList, 13)
             Else
                 SortStringList(aryList, 1)
             End If
@@ -463,6 +463,7 @@ WarningErrorHandler:
 
 WarningErrorHandler:
 
+        FileClose()
         MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 
         SaveErrorInfo(Err.Description, "", Me.Name, _
