@@ -331,7 +331,7 @@ ErrHandler:
                 If Desc.SurfSetPhrase = "HEADWALL" Then
                     If InStr(Desc.HistoricalText, "BOX CULVERT") > 0 Then
                         Desc.SurfSetPhrase = "BOX CULVERT HEADWALL"
-                    ElseIf Desc.SurfSetPhrase = "CULVERT" Then
+                    ElseIf InStr(Desc.HistoricalText, "CULVERT") > 0 Then
                         Desc.SurfSetPhrase = "CULVERT HEADWALL"
                     End If
                 End If
