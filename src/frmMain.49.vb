@@ -22,7 +22,7 @@ Partial Friend Class frmMain
             .FileName = GetSetting(My.Application.Info.Title, "Settings", "LastBFileName", "")
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", "")
             .DefaultExt = "bfl"
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         End With
 
         BFileName = OFD1.FileName
@@ -31,6 +31,7 @@ Partial Friend Class frmMain
 
         'write the file array to disk
         ATF(BFileName, fb, line_Renamed, ErrFile, 0)
+        If ErrFile <> "" Then GoTo ErrHandler
 
         MsgBox(NumChanged.ToString & " Ortho Hts Updated.")
         Exit Sub
