@@ -118,6 +118,7 @@ Partial Friend Class frmMain
 
             'Show the final results in Google Earth
             StartGoogleEarth(strNbrFullFileName, strtemp)
+            If Not strtemp = "" Then GoTo L1
 
             Exit Sub
 
@@ -171,7 +172,7 @@ L1:
             .Title = "Open Towns File"
             .FileName = GetSetting(My.Application.Info.Title, "Settings", "LastDesFullName", "")
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "")
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
 
         'Full file name
@@ -180,7 +181,7 @@ L1:
         strTownsKmlDirectory = Path.GetDirectoryName(strFilename) & "\"
 
         'Remove the dot from the extension
-        strExt = Replace(Path.GetExtension(strFilename), ".", "")
+        strExt = LCase(Replace(Path.GetExtension(strFilename), ".", ""))
 
         'Check the file type
         Select Case strExt
@@ -506,11 +507,12 @@ L1:
             .FileName = ""
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "")
             .DefaultExt = "jpg"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
-        ' An empty file name makes FromFile raise an error, which goes to L0. GDI+ keeps the
-        ' chosen file locked while the image is in use.
+        ' GDI+ keeps the chosen file locked while the image is in use.
+        Dim imgOld As Image = Me.BackgroundImage
         Me.BackgroundImage = Image.FromFile(OFD1.FileName)
+        If imgOld IsNot Nothing Then imgOld.Dispose()
         SaveSetting(My.Application.Info.Title, "Settings", "LastPicture", OFD1.FileName)
 
         Exit Sub
@@ -531,7 +533,7 @@ L0:
         With OFD1
             .Filter = "All Files (*.*)|*.*"
             .Title = "Change File Modified Time"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
 
         dtDate = Now
