@@ -17,17 +17,17 @@ Partial Class frmMain
         'Grab a B-file
         On Error GoTo ErrHandler
         'pull the last used directory out of the registry
-        yPath = GetSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", "C\")
+        yPath = GetSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", "C:\")
         'in case the user deleted this directory or the registry info is corrupt, use C:\ instead
         If Directory.Exists(yPath) = False Then
-            yPath = "C\"
+            yPath = "C:\"
         End If
 
         With OFD1
             .Filter = "All Files (*)|*"
             .Title = "Open BFile"
             .InitialDirectory = yPath
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         End With
 
         'Let the user know you are working
@@ -84,7 +84,7 @@ ErrHandler:
         Dim CC() As String
         Dim ypid As String = ""
         Dim i As Integer, j As Integer
-        Dim JJC As Integer, BB1C As Integer, CCC As Integer
+        Dim JJC As Integer, BB1C As Integer, CCC As Integer, BB3C As Integer
         Dim xDesig As String = "", xSSN As String = "", x4CID As String = "", xSess As String = ""
         Dim xSt As String = "", xSp As String = "", xAntType As String = "", xAntSer As String = ""
         Dim xArpHi As String = "", xL1Hi As String = "", xRecSer As String = "", xRecType As String = ""
@@ -112,9 +112,9 @@ ErrHandler:
                     BB2(BB1C) = BB1(i)
                     BB1C += 1
                 Case "*72*"
-                    ReDim Preserve BB3(BB1C)
-                    BB3(BB1C) = BB1(i)
-                    BB1C += 1
+                    ReDim Preserve BB3(BB3C)
+                    BB3(BB3C) = BB1(i)
+                    BB3C += 1
                 Case "*80*"
                     ReDim Preserve CC(CCC)
                     CC(CCC) = BB1(i)
@@ -196,15 +196,15 @@ ErrHandler:
                         End If
 
                     Next j
-
-                    ' This moves i past the 25 and any run of 26 records. The start time is then
-                    ' read from the next record, and the stop time from the one after it. Because
-                    ' i has advanced, the outer loop does not rescan those records.
-                    i = i + 1
-                    Do While Mid(BB1(i), 7, 4) = "*26*"
-                        i = i + 1
-                    Loop
                 End If
+
+                ' This moves i past the 25 and any run of 26 records. The start time is then
+                ' read from the next record, and the stop time from the one after it. Because
+                ' i has advanced, the outer loop does not rescan those records.
+                i = i + 1
+                Do While Mid(BB1(i), 7, 4) = "*26*"
+                    i = i + 1
+                Loop
 
                 'start time
                 xSt = Mid(BB1(i), 21, 4)
