@@ -67,6 +67,8 @@ Partial Friend Class frmMain
             Call ViewFile(strHHPos, False, 0, "HH Positions In Historical Text", "N", False, False, False, "txt")
         End If
 
+        PB.Visible = False
+
         Exit Sub
 
 CRASH:
