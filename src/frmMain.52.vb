@@ -185,7 +185,7 @@ ErrHnd:
         Dim errMsg As String = ""
         Dim ACWebSearchString As String = ""
 
-        desDir = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "C\")
+        desDir = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "C:\")
 
         On Error GoTo errHnd
 
@@ -359,6 +359,7 @@ ErrHnd:
         ' Written only when at least one PID matched. desDir is joined directly, so it must end
         ' with a separator.
         If pidCntr > 0 Then Call ATF(desDir & "ZeroFRPPids.txt", ZeroFRPFile, "DOS", errMsg, 30)
+        If Not errMsg = "" Then GoTo errHnd
 
         Me.PB.Visible = False
         Me.ToolStripStatusLabel1.Text = ""
