@@ -110,9 +110,9 @@ ErrHandler:
                 Select Case Trim(RemNull(Desc.SurfSet))
                     Case "40", "41", "66"
                         If Desc.StabOver = "A" Then OK = True
-                    ' The ranges compare as text, not numbers, so "5" also falls between "46" and
-                    ' "65".
-                    Case "36", "37", "38", "39", "46" To "65"
+                    ' Codes are matched as text, so each code from "46" to "65" is listed
+                    ' separately.
+                    Case "36", "37", "38", "39", "46", "47", "48", "49", "50", "51", "52", "53", "54", "55", "56", "57", "58", "59", "60", "61", "62", "63", "64", "65"
                         If Desc.StabOver = "B" Then OK = True
                     ' Codes are matched as text, so the padded and unpadded forms are both listed.
                     Case "7", "07", "32", "34", "35", "45", "80"
@@ -136,6 +136,10 @@ ErrHandler:
         Compress(DesFile, Res)
         If Res = "" Then
             MsgBox(X.ToString & " Marks deleted!")
+            Exit Sub
+        Else
+            MsgBox(Res, MsgBoxStyle.Exclamation)
+            SaveErrorInfo(Res, "", Me.Name, "mnuDelMksCorrStab.click")
             Exit Sub
         End If
 ErrHandler:
