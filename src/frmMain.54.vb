@@ -85,13 +85,15 @@ Partial Friend Class frmMain
                         ' 01/01/1800 marks "no date found" and prints as 18000101.
                         dtCurRecovDate = CDate("01/01/1800")
                         dtLastRecvr = CDate("01/01/1800")
+                        sngYears = 0
                         intMax = UBound(arrIDB)
                         For intIDB = LBound(arrIDB) To intMax
                             ' The first 6 characters of each historical line are compared with the
                             ' record's PID.
                             If Strings.Left(arrIDB(intIDB), 6) = Desc.Pid Then
                                 Do Until intIDB = UBound(arrIDB)
-                                    If Strings.Left(arrIDB(intIDB + 1), 6) <> strLastPid Then Exit Do
+                                    If Strings.Left(arrIDB(intIDB + 1), 6) <> Desc.Pid Then Exit Do
+                                    intIDB = intIDB + 1
                                 Loop
                                 ' Historical lines hold the year in columns 8-11, the month in
                                 ' 12-13 and the day in 14-15. A blank month or day becomes 01, so
@@ -104,7 +106,7 @@ Partial Friend Class frmMain
                                 ''''''''''''''''''''
                                 If strOrderMark <> "UNK " Then
                                     strCurRecovDate = strCurRecovMM & "/" & strCurRecovDD & "/" & strOrderMark
-                                    If IsDate(strCurRecovDate) Then dtLastRecvr = CDate(strCurRecovDate)
+                                    SetIfMDYDate(strCurRecovDate, dtLastRecvr)
                                 End If
                                 ''''''''''''''''''''''''''''''
                                 strOrderMark = Strings.Left(Desc.RcvrDate, 4)
@@ -114,7 +116,7 @@ Partial Friend Class frmMain
                                     strCurRecovDD = Mid(Desc.RcvrDate, 7, 2)
                                     If strCurRecovDD = "  " Then strCurRecovDD = "01"
                                     strCurRecovDate = strCurRecovMM & "/" & strCurRecovDD & "/" & strOrderMark
-                                    If IsDate(strCurRecovDate) Then dtCurRecovDate = CDate(strCurRecovDate)
+                                    SetIfMDYDate(strCurRecovDate, dtCurRecovDate)
                                     ' Days are divided by 365.25 to give years. For example, 3653
                                     ' days gives 10.00.
                                     sngYears = DateDiff("d", dtLastRecvr, dtCurRecovDate, vbSunday, vbFirstJan1) / 365.25
@@ -128,7 +130,7 @@ Partial Friend Class frmMain
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 strDataTag = strRptStr & Join(arrRptStr, vbCrLf)
                 strRptStr = RemNull(strDataTag)
-                ViewFile(strRptStr, False, 0, "Recovery Time Intervals", "N", False, False, False, "txt")
+                ViewFile(strRptStr, False, 0, If(strViewTitle = "", "Recovery Time Intervals", "Recovery Time Intervals - " & strViewTitle), "N", False, False, False, "txt")
             End If
         End If
 
@@ -137,9 +139,16 @@ ErrHandler:
         ' FileClose with no arguments closes every file opened through FileOpen, so the
         ' random-access handle is released even if the loop fails partway.
         FileClose()
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-        SaveErrorInfo(Err.Description, "", Name, "mnuTimeInterval.Click")
+        MsgBox(Err.Description & vbCrLf & strMsg, MsgBoxStyle.Exclamation)
+        SaveErrorInfo(Err.Description, strMsg, Name, "mnuTimeInterval.Click")
 
+    End Sub
+
+    Private Sub SetIfMDYDate(strDate As String, ByRef dtTarget As Date)
+        Dim dtParsed As Date
+        If Date.TryParseExact(strDate, New String() {"MM/dd/yyyy", "M/d/yyyy"}, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AllowWhiteSpaces, dtParsed) Then
+            dtTarget = dtParsed
+        End If
     End Sub
 
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -433,6 +442,7 @@ ErrHandler:
             'strMsg  = returned error message or blank
             '-------------------------------------------------------------------------
             Centroid(sngLat, sngLon, sngLatC, sngLonC, sngdLats, sngdLons, strMsg)
+            If strMsg <> "" Then GoTo ErrHandler
             '-------------------------------------------------------------------------
 
             For intCtr = LBound(sngLat) To intMax
