@@ -67,7 +67,7 @@ ERR_TAG:
         Dim sFile(), sFormat As String
         Dim bSOPUS2K As Boolean
         Dim bError As Boolean
-        Dim i As Short
+        Dim i As Integer
         Dim dLat, dLon As Double
         Dim sNorS, sEorW, sNorth, sEast, sName As String
         Dim iPid As Short
@@ -87,6 +87,7 @@ ERR_TAG:
 
         'initialize HighSSN
         GetHighestSSN(sErrMsg)
+        If sErrMsg <> vbNullString Then Return True
         If HighSSN < iPid Then HighSSN = iPid
 
         ToolStripStatusLabel1.Text = "Searching .kml file..."
@@ -95,7 +96,7 @@ ERR_TAG:
         ' range.
         PB.Maximum = UBound(sFile) \ 10 + 1
 
-        ' i is a Short, so a file of more than 32767 lines overflows and ends up at ERR_TAG.
+        ' i is an Integer, so a file of more than 32767 lines is read in full.
         For i = LBound(sFile) To UBound(sFile)
             PB.Value = i \ 10
             sKmlLine = sFile(i)
