@@ -374,14 +374,14 @@ Err:
         Dim BVal As Integer = 0, K As Int32 = 0, J As Int32 = 0
 
         For J = LBound(Barray) To UBound(Barray)
-            If Mid(Barray(J), 7, 4) = "*25*" Then
+            If Mid(Barray(J), 7, 4) = "*25*" Or Mid(Barray(J), 7, 4) = "*80*" Then
                 K = Val(Mid$(Barray(J), 11, 4))
                 If K > BVal Then BVal = K
             End If
         Next J
 
-        ' These arrays are sized from *25* numbers only. An *80* record with a larger number
-        ' indexes past StnName and ends in Err.
+        ' These arrays are sized from both *25* and *80* numbers, so every record indexes
+        ' within StnName and SerfilPids.
         ReDim SerfilPids(BVal)
         ReDim StnName(BVal)
         For J = LBound(Barray) To UBound(Barray)
