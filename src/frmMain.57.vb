@@ -230,7 +230,7 @@ ErrHandler:
 
         ' DefaultButton2 makes No the default, so pressing Enter does not delete anything.
         Msg = MsgBox("This will delete all descriptions marked 'NO LOAD' from the .des file!" & vbCrLf _
-            & "Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "Delete Descriptions")
+            & "Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2, "Delete Descriptions")
 
         If Msg = MsgBoxResult.No Then Exit Sub
 
@@ -304,14 +304,15 @@ ErrHandler:
 
         If Not (isValidPID(pid)) Then
             errText = "Invald PID: " & pid
-            ' Both the invalid-PID case and any runtime error end here. Only errText is shown,
-            ' never Err.Description.
+            ' Both the invalid-PID case and any runtime error end here. errText is shown, or
+            ' Err.Description when errText is empty.
             GoTo ErrHandler
         End If
 
         'get datasheet
         url = BaseUrl & "/cgi-bin/ds_mark.prl?PidBox=" & pid
         Call GetIntData(url, HTML, gblTimeOut, 3, errText)
+        If errText <> "" Then GoTo ErrHandler
 
         'keep only the lines of the datasheet that begin with the PID
         dtext = Split(HTML, vbLf)
@@ -319,7 +320,7 @@ ErrHandler:
         For I1 = LBound(dtext) To UBound(dtext)
             If VB.Left(dtext(I1), 7) = " " & pid Then
                 'if there is a reference, concatenate it in the same line of text
-                If InStr(1, dtext(I1), "<a") > 0 Then
+                If InStr(1, dtext(I1), "<a href") > 0 Then
                     'add the reference to the text in the same line
                     posRefStart = InStr(1, dtext(I1), "<a href")
                     ' This points just past the ">" of the opening anchor tag. The line keeps its
@@ -340,6 +341,7 @@ ErrHandler:
 
         Exit Sub
 ErrHandler:
+        If errText = "" Then errText = Err.Description
         MsgBox(errText)
 
     End Sub
