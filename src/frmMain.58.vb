@@ -219,8 +219,8 @@ ErrHandler:
             ' Fields follow at fixed 1-based columns.
             Select Case Mid(BFileData(baseCol1), 7, 4)
                 Case "*10*" 'Designation
-                    ddchar1 = UCase(Mid(BFileData(baseCol1), 11, 1))
-                    Col = InStr(GeneralInfoText, "(", CompareMethod.Binary)
+                    ddchar1 = UCase(Mid(BFileData(baseCol1), 11))
+                    Col = InStr(ddchar1, "(", CompareMethod.Binary)
                     If Col > 0 Then
                         FieldData = Mid(ddchar1, Col + 1)
                         FieldData = Replace(FieldData, "OP: ", "")
@@ -349,6 +349,9 @@ ErrHandler:
         SaveSetting(My.Application.Info.Title, "Settings", "LastPhotoDir", gblPhotoDir)
 
         GetFileList(gblPhotoDir, "jpg", FileList, FilesReturned, False, StatusMsg)
+        If StatusMsg <> "" Then
+            GoTo ErrHandler
+        End If
 
 
         ' The maximum is the file count, so i+1 reaches it on the last file.
