@@ -180,6 +180,7 @@ PROC_ERR:    'error handler
         Dim strRcvrDate As String = "", DupeLoadDate As Boolean, strGbRcvrDate As String = "", strCurrDate300 As String = ""
         Dim strDirectory As String = Path.GetDirectoryName(DesFile), strAllPids() As String, strAllIdbData() As String, strIntHistData() As String, strAllDesignations() As String
         Dim strGbYr As String = "", strRcvrDateGid As String = "", strErrDest As String = "", strUL As String = ""
+        Dim strGbLine As String = ""
 
         ReDim strAllDesignations(0)
         ReDim strAllPids(0)
@@ -236,6 +237,9 @@ PROC_ERR:    'error handler
             If isValidPID(Desc.Pid) And Desc.LoadThisDesc <> "N" Then
                 strGbRcvrDate = ""
                 strRcvrDateGid = ""
+                strGbLine = ""
+                LastLdDt = Date.MinValue
+                ReDim strGbFields(31)
                 ' For a "D" code the monument date is the date checked. All other codes use the
                 ' recovery date.
                 If Desc.DRCode = "D" Then
@@ -256,6 +260,7 @@ PROC_ERR:    'error handler
                     ' it wins.
                     If InStr(1, strAllIdbData(ii), Desc.Pid) > 0 Then
                         strGbFields = Split(strAllIdbData(ii), "|")
+                        strGbLine = strAllIdbData(ii)
                         Exit For
                     End If
                 Next
@@ -309,7 +314,7 @@ PROC_ERR:    'error handler
                 GetLatLonFromText(strRXD, strLat, strLon, False, strErrMsg)
 
                 If strLat <> "" And DupeLoadDate Then
-                    strErrDest = strErrDest & strAllIdbData(4) & vbLf
+                    strErrDest = strErrDest & strGbLine & vbLf
                 End If
 
                 ' LastLdDt is the date from the last matching history line. If the mark has the
@@ -333,6 +338,9 @@ PROC_ERR:    'error handler
         FileClose(Line_Renamed)
         PB.Visible = False
         STF(DtCkFile, strSrc, strErrMsg)
+        If strErrMsg <> "" Then
+            GoTo PROC_ERR
+        End If
 
         ViewFile(DtCkFile, True, 0, "Load Date Check Report", "N", False, False, False, "txt")
         ' The warning is triggered by the exact marker text written earlier in the report, so the
@@ -372,9 +380,7 @@ PROC_ERR:    'error handler
             .FileName = ""
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "")
             .DefaultExt = "txt"
-            ' Cancelling leaves FileName empty, so File.Exists fails and the user sees "File not
-            ' found!".
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
             strSource = .FileName
         End With
 
@@ -449,7 +455,7 @@ PROC_ERR:    'error handler
         On Error GoTo PROC_ERR
         Msg = "Warning!" & vbCrLf & "This will convert all descriptions to recoveries and all text to Historical!" & vbCrLf & "Are you sure you want to continue?"
         ' DefaultButton2 makes No the default, so pressing Enter cancels the conversion.
-        nResp = MsgBox(Msg, MsgBoxStyle.Critical Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question, "Convert All Descriptions")
+        nResp = MsgBox(Msg, MsgBoxStyle.Critical Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Convert All Descriptions")
         ' Any answer other than Yes leaves the file untouched.
         If nResp <> MsgBoxResult.Yes Then
             Exit Sub
