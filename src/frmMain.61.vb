@@ -266,10 +266,10 @@ ErrHand:
         FSize = Len(Desc)
         TotFiles = FileLen(DesFile) / FSize
 
-        PB.Visible = True
         PB.Maximum = TotFiles
 
         If TotFiles > 1 Then
+            PB.Visible = True
             Fnum = FreeFile()
             FileOpen(Fnum, DesFile, OpenMode.Random, , , FSize)
             For cnt = 2 To TotFiles
@@ -316,10 +316,10 @@ ErrHand:
         FSize = Len(Desc)
         ES = FileLen(DesFile) / FSize
 
-        PB.Visible = True
         PB.Maximum = ES
 
         If ES > 1 Then
+            PB.Visible = True
             Fnum = FreeFile()
             FileOpen(Fnum, DesFile, OpenMode.Random, , , FSize)
             For cnt = 2 To ES
@@ -417,11 +417,11 @@ ErrHand:
         FSize = Len(Desc)
         TotalFiles = FileLen(DesFile) / FSize
 
-        PB.Visible = True
         PB.Maximum = TotalFiles
         PB.Value = 1
 
         If TotalFiles > 1 Then
+            PB.Visible = True
             TmpFnum = FreeFile()
             FileOpen(TmpFnum, DesFile, OpenMode.Random, , , FSize)
 
