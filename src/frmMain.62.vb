@@ -71,6 +71,7 @@ WTF:
         Dim ErrType As String
         Dim Msg1 As String
         Dim SDFFile As String
+        Dim ErrText As String
 
         Msg1 = "This will import all descriptions from a SDF file.  If an SSN matches an SSN in the .des file, the one in the .des file will be overwritten.  Continue?"
         ErrType = "E"
@@ -136,13 +137,14 @@ WTF:
 
 WTF1:
 
+        ErrText = Err.Description
         FileClose()
         ' Turns error trapping off so an error inside this handler cannot jump back to WTF1 and
         ' loop.
         On Error GoTo 0
 
-        MsgBox(Err.Description & vbNewLine & ErrDesc)
-        SaveErrorInfo(Err.Description, ErrDesc, Me.Name, sender.name, ErrType)
+        MsgBox(ErrText & vbNewLine & ErrDesc)
+        SaveErrorInfo(ErrText, ErrDesc, Me.Name, sender.name, ErrType)
     End Sub
     Private Sub mnuViewServerPhotos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuViewServerPhotos.Click
         If mnuViewServerPhotos.Checked = False Then
@@ -350,7 +352,7 @@ WTF:
             ' Removes each link tag while keeping its text. For example, `x <a href="u">AB1234</a>
             ' y` becomes `x AB1234 y`. Everything from "<a href" up to the first ">" is dropped,
             ' as is "</a>".
-            If InStr(1, ArrayS2(y), "<a") > 0 Then
+            If InStr(1, ArrayS2(y), "<a href") > 0 Then
                 I2 = InStr(1, ArrayS2(y), "<a href")
                 I3 = InStr(I2, ArrayS2(y), ">") + 1
                 PIDC = Mid(ArrayS2(y), I3)
@@ -454,7 +456,7 @@ WTF:
 
         For y = LBound(ArrayS2) To UBound(ArrayS2)
 
-            If InStr(1, ArrayS2(y), "<a") > 0 Then
+            If InStr(1, ArrayS2(y), "<a href") > 0 Then
                 I2 = InStr(1, ArrayS2(y), "<a href")
                 I3 = InStr(I2, ArrayS2(y), ">") + 1
                 PIDC = Mid(ArrayS2(y), I3)
