@@ -212,7 +212,7 @@ skipallwork:
                                     b = tstr
                                 Else
                                     If Val(tstr) > 0 Then
-                                        If b = "" Then Desc.Discrepancy = "Y" Else Desc.Discrepancy = ""
+                                        If b = "" Then Desc.Discrepancy = "Y"
                                     End If
                                 End If
                                 If Desc.Condition = "N" And AutoMark = False Then tstr = "" : b = ""
@@ -284,7 +284,7 @@ skipallwork:
                                     ' The database value is truncated, not rounded, to the file's
                                     ' two decimals: "12.3456" becomes "12.34".
                                     If NumDec(tstr, True) = 2 And NumDec(b, True) > 2 Then b = Strings.Left(b, InStr(b, ".") + 2)
-                                Else : Pidlist(31) = ""
+                                Else : Pidlist(31) = "" : b = ""
                                 End If
                                 If Trim(RemNull(Desc.Latitude)) = "" Then tstr = "" : b = ""
                             Case 32 : dataitem = "NAD 83 LON"
@@ -292,7 +292,7 @@ skipallwork:
                                     tstr = Trim(Desc.Hemi2 & Desc.Longitude)
                                     If Strings.Right(tstr, 1) = "." Then tstr = Strings.Left(tstr, 8)
                                     If NumDec(tstr, True) = 2 And NumDec(b, True) > 2 Then b = Strings.Left(b, InStr(b, ".") + 2)
-                                Else : Pidlist(32) = ""
+                                Else : Pidlist(32) = "" : b = ""
                                 End If
                                 If Trim(RemNull(Desc.Longitude)) = "" Then tstr = "" : b = ""
                             Case 33 : dataitem = "HORIZ SOURCE"
