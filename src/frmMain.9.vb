@@ -131,6 +131,7 @@ Partial Friend Class frmMain
                 Else
                     MsgBox("Invalid observation date!", MsgBoxStyle.OkOnly)
                     Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
+                    System.IO.File.SetLastWriteTime(DesFile, FDate)
                     Exit Sub
                 End If
                 Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
@@ -397,7 +398,7 @@ ErrHand:
             ' The built-in prompt is off because the check below asks instead and sends the old
             ' file to the Recycle Bin.
             .OverwritePrompt = False
-            .ShowDialog()
+            If .ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         End With
         If File.Exists(SFD1.FileName) Then
             Resp = MsgBox("File exists.  Overwrite?", MsgBoxStyle.YesNo, "NEW D-FILE")
