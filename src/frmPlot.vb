@@ -171,6 +171,7 @@ Friend Class frmPlot
         ElseIf Button = 2 Then
             'user clicked the right mouse key
             Inversing = False
+            blnStaListing = False
             If My.Application.Info.Title = "WinDesc" Then
                 FindClosestPt(X, Y, SnapPt)
                 ContextMenuStrip1.Show(Me, X, Y)
@@ -215,9 +216,10 @@ Friend Class frmPlot
             ' Refresh erases the previous rubber band. The new one is drawn straight onto the
             ' window and disappears at the next repaint.
             Refresh()
-            Dim P As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
-            P.DashStyle = Drawing2D.DashStyle.DashDotDot
-            CreateGraphics.DrawRectangle(P, DragX1, DragY1, DragX2 - DragX1, (DragY2 - DragY1))
+            Using P As New System.Drawing.Pen(System.Drawing.Color.Black, 1), G As System.Drawing.Graphics = CreateGraphics()
+                P.DashStyle = Drawing2D.DashStyle.DashDotDot
+                G.DrawRectangle(P, DragX1, DragY1, DragX2 - DragX1, (DragY2 - DragY1))
+            End Using
         End If
     End Sub
 
@@ -431,6 +433,7 @@ DiaErr1:
 
         'get point to search for
         SrchStr = InputBox("Enter point number, PID, or designation:", "Find Point")
+        If SrchStr = "" Then Exit Sub
 
         ' Non-numeric input gives Val 0, so TempPt stays 0 and falls through to the PID and
         ' designation searches unless LowPt is 0.
@@ -567,6 +570,7 @@ DiaErr1:
 
     Public Sub mnuPlot_Click(sender As Object, e As EventArgs) Handles mnuPlot.Click
         On Error GoTo DiaErr1
+        blnPrintProj = False
 
         'always repaint display
         Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -680,7 +684,7 @@ DiaErr1:
         ' Show the PrintDialog
         If frmMain.PD1.ShowDialog() <> DialogResult.OK Then Exit Sub
 
-        ' Hiding the menu keeps it out of the printed image. Print errors are caught and dropped,
+        ' Hiding the menu keeps it out of the printed image. Print errors are caught and shown,
         ' and Finally puts the menu back either way.
         Try
             ' hide the menu while the form is printed
@@ -690,6 +694,7 @@ DiaErr1:
             PrintForm1.Print()
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Print")
         Finally
             MainMenu1.Visible = True
         End Try
@@ -937,9 +942,7 @@ DiaErr1:
             If LatTicks(x) > 0 And LonTicks(x) > 0 And m_Res > 0 Then
 
                 x1 = CSng((LonTicks(x) - LowEast) / m_Res)
-                x1 += 20
                 y1 = CSng((HighNorth - LatTicks(x)) / m_Res)
-                y1 += 40
 
                 'draw cross
                 e.Graphics.DrawLine(P, x1 - 5, y1, x1 + 5, y1)
@@ -951,9 +954,7 @@ DiaErr1:
             If LatTicks(x) > 0 And LonTicks(x) > 0 And m_Res > 0 Then
 
                 x1 = CSng((LonTicks(x) - LowEast) / m_Res)
-                x1 += 20
                 y1 = CSng((HighNorth - LatTicks(x)) / m_Res)
-                y1 += 40
 
                 'latitude label
                 If x < 3 Then
@@ -1126,7 +1127,9 @@ DiaErr1:
             'loads plot file
             LoadPlotFile(Temp)
             If Temp <> "" Then
+                m_blnInitial = False
                 MsgBox(Temp, , "Load Plot File")
+                DisposeAll(BlackMapPen, BluePen, RedPen, PinkPen, GreenPen3, Brush1, Font7, Font10, Font12, SF)
                 Exit Sub
             End If
             Me.BackColor = Color.White
@@ -1413,17 +1416,25 @@ DiaErr1:
             Next CityNo
         End If
 
-        Me.Text = "North = " & (m_URect.Bottom + (CLng(m_URect.Height) \ 2)).ToString("##,###,###") &
+        Me.Text = "North = " & (m_URect.Top - (CLng(m_URect.Height) \ 2)).ToString("##,###,###") &
               "  East = " & (m_URect.Left + (CLng(m_URect.Width) \ 2)).ToString("##,###,###") &
               "  Zoom factor=" & Str(m_ZF)
 
+        DisposeAll(BlackMapPen, BluePen, RedPen, PinkPen, GreenPen3, Brush1, Font7, Font10, Font12, SF)
         Exit Sub
 DiaErr1:
         Me.Cursor = System.Windows.Forms.Cursors.Default
         MsgBox(Err.Description, , "Plot")
         Call SaveErrorInfo(Err.Description, Temp, Me.Name, "OnPaint")
+        DisposeAll(BlackMapPen, BluePen, RedPen, PinkPen, GreenPen3, Brush1, Font7, Font10, Font12, SF)
 
 
+    End Sub
+
+    Private Sub DisposeAll(ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
     ''' <summary>
@@ -1520,6 +1531,7 @@ DiaErr1:
                 End If
 
                 FileClose(fileNo1)
+                If ErrMsg <> "" Then GoTo DiaErr1
                 ViewFile(gblAppDataFolder & "temp.$$$", True, 0, ("Preliminary Datasheet for " & Desc.Pid), "N", False, False, False, "txt")
             Case "GPPC"
                 With frmGPPC
@@ -1544,8 +1556,12 @@ DiaErr1:
                 MsgBox("Description deleted!")
                 Compress(DesFile, ErrMsg)
                 If ErrMsg <> "" Then GoTo DiaErr1
-                ' Refresh repaints from the arrays already loaded; the coordinate file is reread
-                ' only when m_blnInitial is set.
+                CreateUTMFile(ErrMsg)
+                If ErrMsg <> "" Then GoTo DiaErr1
+                LoadPlotFile(ErrMsg)
+                If ErrMsg <> "" Then GoTo DiaErr1
+                ' The coordinate file is rebuilt and reloaded into the arrays, so Refresh repaints
+                ' the new records in the current view.
                 Refresh()
         End Select
         Exit Sub
@@ -1623,10 +1639,13 @@ DiaErr1:
 
                     'compress changes
                     CompressDsdataFile(frmMain.DatFile, ErrMsg)
+                    If ErrMsg <> "" Then GoTo DiaErr1
                     ' The index and UTM file are rebuilt after compression, all reporting through
                     ' the same ErrMsg.
                     CreateMarkIndex(frmMain.DatFile, NdxFile, ErrMsg)
+                    If ErrMsg <> "" Then GoTo DiaErr1
                     CreateUTMFile2(ErrMsg)
+                    If ErrMsg <> "" Then GoTo DiaErr1
 
                     ' This redraws from the arrays in memory. The Plot item sets m_blnInitial and
                     ' reloads from the rebuilt file.
