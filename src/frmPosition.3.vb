@@ -53,7 +53,6 @@ Partial Class frmPosition
         Dim strFile As String = ""
         Dim dblY As Double = 0
         Dim dblZ As Double = 0
-        Dim strAbbrev As String = ""
         Dim strERDesc As String = ""
 
         ReDim aryData(0), aryXML(0)
@@ -265,7 +264,7 @@ Partial Class frmPosition
                         If InStr(1, strLenLine, "NAVD88", CompareMethod.Binary) > 9 Then cboVDatum.Text = "88"
                     ElseIf Strings.Left(strLenLine, Len("<PLANE_COORD_SPEC TYPE=""SPC""")) = "<PLANE_COORD_SPEC TYPE=""SPC""" Then
                         strZone = Mid(strLenLine, 36, 4)
-                        GetZonePar(strAbbrev, strZone, strERDesc)
+                        GetZonePar(cboZone_1.Text, strZone, strERDesc)
                     End If
                     If Strings.Left(strLenLine, Len("</POSITION>")) = "</POSITION>" Then blnPos = False
                 Next longIter
@@ -333,6 +332,7 @@ Partial Class frmPosition
                     MsgBox("Position required!")
                 Else
                     GetStCoSPCZone(strHemi1, strLat, strHemi2, strLong, strState, strStCo, strHGSPCE, strHGSPCN, gblTimeOut, strResults)
+                    If Not strResults = "" Then GoTo EH
                     GetZonePar(cboZone_1.Text, strHGSPCE, strERDesc)
                     GetZonePar(cboZone_2.Text, strHGSPCN, strERDesc)
                 End If
