@@ -150,9 +150,9 @@ Partial Friend Class frmPosition
 		Dim xPos As Integer
 		Dim yPos As Integer
 		If Button <> RIGHT_BUTTON Then Exit Sub
-		If eventSender Is Me.Name Then
-			xPos = eventArgs.X
-			yPos = eventArgs.Y
+		If eventSender Is Me Then
+			xPos = Me.Left + eventArgs.X
+			yPos = Me.Top + eventArgs.Y
 		Else
 			' Frame clicks arrive in frame coordinates. Adding the frame's and the form's
 			' positions moves the menu near the pointer.
@@ -319,7 +319,7 @@ Partial Friend Class frmPosition
 				KeyAscii = 0
 			Case System.Windows.Forms.Keys.D0 To System.Windows.Forms.Keys.D4
 				'do nothing
-			Case System.Windows.Forms.Keys.A, System.Windows.Forms.Keys.B, System.Windows.Forms.Keys.W
+			Case System.Windows.Forms.Keys.A, System.Windows.Forms.Keys.B, System.Windows.Forms.Keys.W, System.Windows.Forms.Keys.X
 				'do nothing
 			Case 97, 98, 119, 120 'a, b, w, x
 				KeyAscii = KeyAscii - 32
@@ -341,7 +341,7 @@ Partial Friend Class frmPosition
 				KeyAscii = 0
 			Case System.Windows.Forms.Keys.A, System.Windows.Forms.Keys.O, System.Windows.Forms.Keys.S
 				'do nothing
-			Case 97, 115 'a, s
+			Case 97, 111, 115 'a, o, s
 				KeyAscii = KeyAscii - 32
 			Case Else
 				Beep()
@@ -480,6 +480,7 @@ CALCULATE_APPROXIMATE_QUAD_NAME:
 			lonRad = 6.283185307179586 - lonRad
 			RadToDMS(lonRad, lon, 4, NumDec(Longitude, True), False, True)
 			txtLongitude.Text = lon
+			Longitude = lon
 			txtHemi2.Text = "W"
 		End If
 
