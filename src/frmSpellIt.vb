@@ -370,7 +370,7 @@ Err_cmdStart_Click:
                         Then
                         ' Copies the control's whole Text, not just the selection. Ctrl+X likewise
                         ' clears all of it.
-                        My.Computer.Clipboard.SetText(ctlActiveControl.Text)
+                        If ctlActiveControl.Text <> "" Then My.Computer.Clipboard.SetText(ctlActiveControl.Text)
                         e.SuppressKeyPress = True
                     End If
                 End If
@@ -394,7 +394,7 @@ Err_cmdStart_Click:
                         Or TypeOf ctlActiveControl Is ComboBox _
                         Or TypeOf ctlActiveControl Is ListBox _
                         Then
-                        My.Computer.Clipboard.SetText(ctlActiveControl.Text)
+                        If ctlActiveControl.Text <> "" Then My.Computer.Clipboard.SetText(ctlActiveControl.Text)
                         ctlActiveControl.Text = ""
                         e.SuppressKeyPress = True
                     End If
