@@ -50,7 +50,7 @@ Public Class frmTreeView
         ReadRegistryValue = ""  'assume blank for now
 
         Try
-            regKey = MainKey.OpenSubKey(sKey, True)
+            regKey = MainKey.OpenSubKey(sKey, False)
             If regKey Is Nothing Then
                 ' A missing subkey is thrown so it reaches the same message box as other read
                 ' errors.
@@ -61,6 +61,8 @@ Public Class frmTreeView
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error: Reading Registry Value", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If regKey IsNot Nothing Then regKey.Close()
         End Try
     End Function
 End Class
