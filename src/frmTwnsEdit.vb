@@ -72,7 +72,7 @@ Err_Handle:
             Case Keys.C
                 If ctrlCheck Then
                     If TypeOf src Is TextBox Or TypeOf src Is ComboBox Or TypeOf src Is ListBox Then
-                        My.Computer.Clipboard.SetText(src.Text)
+                        If src.Text <> "" Then My.Computer.Clipboard.SetText(src.Text)
                         ' Suppressing the key stops the control from acting on it a second time.
                         e.SuppressKeyPress = True
                     End If
@@ -89,7 +89,7 @@ Err_Handle:
             Case Keys.X
                 If ctrlCheck Then
                     If TypeOf src Is TextBox Or TypeOf src Is ComboBox Or TypeOf src Is ListBox Then
-                        My.Computer.Clipboard.SetText(src.Text)
+                        If src.Text <> "" Then My.Computer.Clipboard.SetText(src.Text)
                         src.Text = ""
                         e.SuppressKeyPress = True
                     End If
