@@ -82,7 +82,7 @@ Module modFU
                 Throw New Exception("Registry error")
             End If
             ' Get the existing value, if any
-            ExistingValueString = CStr(Registry.CurrentUser.OpenSubKey(RegPath).GetValue(AppName & ".exe"))
+            ExistingValueString = CStr(Registry.GetValue(RegRoot & RegPath, AppName & ".exe", Nothing))
             ' compare to the desired value
             If ExistingValueString Is Nothing OrElse Not CInt(ExistingValueString) = DesiredValue Then
                 ' set the required value
@@ -112,6 +112,7 @@ Module modFU
             ' Another process with this program's process name means a copy is already running.
             MessageBox.Show("Already running! - Exiting")
             Application.Exit()         ' quits the code and release all the resources
+            Environment.Exit(0)
         End If
 
         Dim objSplash As New frmELVIVEXSplash
@@ -390,7 +391,7 @@ SubEnd:
 
             ' A name without a dot gets ".txt" as its extension.
             If intDot = 0 Then
-                intDot = Len(strFileName)
+                intDot = Len(strFileName) + 1
                 strExt = ".txt"
             Else
                 strExt = Mid(strFileName, intDot)
@@ -400,7 +401,7 @@ SubEnd:
             FileOpen(intFF, strName & j.ToString & strExt, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
 
             For i = LBound(arrFile) To UBound(arrFile)
-                If (i + 1) Mod intMaxLines = 0 Then
+                If i > 0 AndAlso i Mod intMaxLines = 0 Then
                     FileClose(intFF)
                     j = j + 1
                     FileOpen(intFF, strName & j.ToString & strExt, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
@@ -498,6 +499,7 @@ WriteErr:
 
         For i = LBound(arrFileNames) To UBound(arrFileNames)
             If File.Exists(arrFileNames(i)) And arrFileNames(i) <> strCombFileName Then
+                arrStr = New String() {}
                 FTA(arrFileNames(i), arrStr, strCont, ErrMsg)
                 For j = LBound(arrStr) To UBound(arrStr)
                     If arrStr(j) <> "" And InStr(arrStr(j), "@") = 0 Then
@@ -735,7 +737,7 @@ WriteErr:
         If My.Computer.FileSystem.FileExists(strFilename) Then
             Dim Attrs As FileAttributes = File.GetAttributes(strFilename)
             If Attrs = FileAttributes.ReadOnly Then
-                strJunk = strFilename & " is read-only!"
+                Msg = strFilename & " is read-only!"
                 Exit Sub
             End If
         End If
@@ -1174,7 +1176,7 @@ SubErr:
     Public Sub SortFile(ByRef strFileName As String, ByRef ErrMsg As String)
 
         Dim boolCrLf As Boolean
-        Dim MM, intFF As Int16
+        Dim MM As Integer, intFF As Int16
         Dim strFileCon As String = ""
         Dim arrLines() As String
         Dim strPrevLine As String = ""
@@ -1340,7 +1342,7 @@ SubErr:
         On Error GoTo ErrEnd
 
         For Each f In My.Computer.FileSystem.GetFiles(strDirectory, FileIO.SearchOption.SearchTopLevelOnly)
-            If f = "" Then
+            If FileLen(f) = 0 Then
                 My.Computer.FileSystem.DeleteFile(f)
             End If
         Next
@@ -1362,12 +1364,12 @@ ErrEnd:
     End Function
 
     Public Function GetSpecFolder(ByVal strFolderType As String) As String
+        GetSpecFolder = ""
         Select Case strFolderType
             Case "SpecAppDir"
                 ' by start of user's Roaming directory
                 GetSpecFolder = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
         End Select
-        GetSpecFolder = ""
     End Function
 
     ''' <summary>
@@ -1657,6 +1659,7 @@ WriteErr:
         Dim strFT As String = ""
 
         FTA(strFileName, arrLines, strFT, ErrMsg)
+        If ErrMsg <> "" Then Exit Sub
 
         Dim nItems As Integer = UBound(arrLines) - 1
         ReDim Preserve arrLines(nItems)
@@ -2056,7 +2059,7 @@ SubErr:
                 Try
                     File.Move(arrFiles(MM), strNewName)
                 Catch
-                    If arrFiles(MM) = strNewName Then ' if the file still exists the directory still exists
+                    If File.Exists(strNewName) Then ' the destination already holds a file of that name
                         strJunk = strJunk & "File (" & strNewName & ") not moved.  File already exists." & vbCrLf
                     End If
 
