@@ -80,8 +80,9 @@ Module modFormUtil
             strLeft = "Left" & gblMonitors.ToString
             strWidth = "Width" & gblMonitors.ToString
             strHeight = "Height" & gblMonitors.ToString
-            ' SaveFormLocationSize writes one monitor's keys without a number ("Top", not "Top1").
-            If gblMonitors < 2 Then strTop = "Top" : strLeft = "Left" : strWidth = "Width" : strHeight = "Height"
+            ' SaveFormLocationSize writes the keys of one monitor, or of more than four, without a
+            ' number ("Top", not "Top1").
+            If gblMonitors < 2 Or gblMonitors > 4 Then strTop = "Top" : strLeft = "Left" : strWidth = "Width" : strHeight = "Height"
             oForm.Top = CInt(GetSetting(My.Application.Info.Title, oForm.Name, strTop, "0"))
             oForm.Left = CInt(GetSetting(My.Application.Info.Title, oForm.Name, strLeft, "0"))
             ' Values within 5 pixels of zero snap to the edge.
@@ -128,9 +129,9 @@ Module modFormUtil
         If oForm.Width > arrWidth(intMonitorNo) Then oForm.Width = arrWidth(intMonitorNo)
         If oForm.Height > arrHeight(intMonitorNo) Then oForm.Height = arrHeight(intMonitorNo)
         intBottom = oForm.Top + oForm.Height
-        ' The bottom is compared with the screen's height, not its lower edge; if it is over, the
+        ' The bottom is compared with the screen's lower edge; if it is over, the
         ' form moves up to the screen's top.
-        If intBottom > arrHeight(intMonitorNo) Then oForm.Top = arrTop(intMonitorNo)
+        If intBottom > arrTop(intMonitorNo) + arrHeight(intMonitorNo) Then oForm.Top = arrTop(intMonitorNo)
     End Sub
     Public Sub SaveFormLocationSize(ByRef oForm As Form)
         On Error Resume Next
@@ -388,9 +389,9 @@ bye:
 #Region "Shortcut Keys"
     Public Sub txtCutCopyPaste(ByVal TB As TextBox, ByVal e As System.Windows.Forms.KeyEventArgs, ByVal strOrigText As String)
         My.Computer.Clipboard.Clear()
-        ' Clipboard.SetText throws on an empty string, so with no selection the clipboard is left
-        ' cleared.
-        My.Computer.Clipboard.SetText(TB.SelectedText)
+        ' Clipboard.SetText throws on an empty string, so with no selection it is skipped and the
+        ' clipboard is left cleared.
+        If TB.SelectedText <> "" Then My.Computer.Clipboard.SetText(TB.SelectedText)
     End Sub
 
     Public Sub ScrollToLine(ByVal oForm As Form, ByVal RTB As System.Windows.Forms.RichTextBox, ByVal e As System.Windows.Forms.KeyEventArgs)
