@@ -26,7 +26,7 @@ Module modGPX
             .FileName = ""
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "")
             .DefaultExt = "gpx"
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             FName = .FileName
 
@@ -64,6 +64,8 @@ Module modGPX
         strRecAgcy = UCase(InputBox("Enter Agency Symbol:",
                        "Convert .gpx File to " & OutputFileType, strRecAgcy))
 
+        If strRecAgcy = "" Then Exit Sub
+
         SaveSetting(My.Application.Info.Title, "Settings", "RecAgcy", strRecAgcy)
 
         Call WriteGPXAsHH(FName, strOutputFName, strRecAgcy, OutputFileType, ErrMsg)
@@ -79,7 +81,7 @@ ErrHandler:
         ' With no argument, this closes every file opened through FileOpen, not only F.
         FileClose()
         If Err.Number = 32755 Then Exit Sub
-        MsgBox(Err.Description)
+        If ErrMsg <> "" Then MsgBox(ErrMsg) Else MsgBox(Err.Description)
 
     End Sub
 
@@ -363,7 +365,7 @@ ErrHandler:
     ''' </summary>
     Public Sub ChkGPXFile(ByRef strGPXFileName As String, ByRef ErrMsg As String)
 
-        Dim strGPXArray$() = {""}, strTemp$ = "", i As Int16
+        Dim strGPXArray$() = {""}, strTemp$ = "", i As Integer
         Dim PosFound As Boolean, PIDFound As Boolean, ValidPIDFound As Boolean
         Dim strNGS As String, CmtcFOund As Boolean, desccFOund As Boolean
 
@@ -394,6 +396,7 @@ ErrHandler:
 
         If PosFound = False Then ErrMsg$ = "No way point positions were found in the file."
         If PIDFound = False Then ErrMsg$ = ErrMsg$ & vbCrLf & "No PIDs were found in file within <name></name>."
+        If PIDFound = True And ValidPIDFound = False Then ErrMsg$ = ErrMsg$ & vbCrLf & "No valid PIDs were found in file within <name></name>."
 
         If desccFOund = False And CmtcFOund = False Then
             ErrMsg$ = ErrMsg$ & vbCrLf & "No designations were found in the file within <desc></desc> or <cmt></cmt>."
