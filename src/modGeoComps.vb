@@ -160,9 +160,9 @@ Module modGeoComps
             baz = baz - 2 * PI
         End If
 
-        ' Both points must be off the equator. If only one is on it, the defaults above are
+        ' At least one point must be off the equator. If both are on it, the defaults above are
         ' returned.
-        If Abs(sinu1) > 0.000000000000005 And Abs(sinu2) > 0.000000000000005 Then
+        If Abs(sinu1) > 0.000000000000005 Or Abs(sinu2) > 0.000000000000005 Then
             tanfaz = sinlam * cosu2 / (sinu2 * cosu1 - coslam * sinu1 * cosu2)
             tanbaz = sinlam * cosu1 / (sinu1 * cosu2 - coslam * sinu2 * cosu1)
             sinfaz = sinalf / cosu1
