@@ -53,7 +53,7 @@ Public Sub GetIntPhotoListForAll(ByRef arrPIDList() As String, ByRef arrPhotoDat
     ' An empty array lets the Length check below skip saving when no photos exist.
     ReDim arrPhotoData(-1)
 
-    If UBound(arrPIDList) > 5000 Then
+    If UBound(arrPIDList) >= 5000 Then
         ErrMsg = "Request exceeds 5000 PIDs"
         Exit Sub
     End If
@@ -207,8 +207,8 @@ Public Sub GetIntPhotoFile(ByVal strPid As String, ByVal strPhotoNum As String, 
         End If
         Dim Pos As Integer
         ' 10 is the length of "&filename=". The name is the text after it.
-        Pos = InStr(PhotoFile, "&filename=", vbBinaryCompare) + 10
-        PhotoFile = Mid$(PhotoFile, Pos)
+        Pos = InStr(strPhotoNum, "&filename=", vbBinaryCompare) + 10
+        PhotoFile = Mid$(strPhotoNum, Pos)
     Else
         If strPid = "" Then
             Call GetIntBinaryData(strPhotoNum, arrByte, 1, ErrMsg)
@@ -238,6 +238,7 @@ Public Sub GetIntPhotoFile(ByVal strPid As String, ByVal strPhotoNum As String, 
     Dim intFn As Integer
     intFn = FreeFile()
     ' strFolder is joined directly to the name, so it must end with a path separator.
+    System.IO.File.Delete(strFolder & PhotoFile)
     FileOpen(intFn, strFolder & PhotoFile, OpenMode.Binary, OpenAccess.Write, OpenShare.Shared)
     FilePut(intFn, arrByte)
     FileClose(intFn)
