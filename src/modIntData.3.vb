@@ -45,7 +45,7 @@ Partial Module modIntData
             ' This drops the trailing "+" left by the last PID.
             dat = Left(dat, Len(dat) - 1)
             dat = dat & "&output=json"
-            GetIntData(dat, s, gblTimeOut, E_WhereCall.IDBDataTotal, ErrMsg)
+            GetIntData(dat, s, intTimeOut, E_WhereCall.IDBDataTotal, ErrMsg)
             ' Both failure branches exit, so any error or empty reply ends batching, and the check
             ' after the loop then skips writing the files.
             If ErrMsg = "" And s <> "" Then 'GETTING GOOD DATA RETURNED.
@@ -100,7 +100,7 @@ Partial Module modIntData
             Next 'J.
 
             ' Batching stops past the last entry or at a blank entry.
-            If cnt + x > UBound(arrPids) Then Exit For
+            If cnt + x > UBound(arrPids) OrElse x + 99 >= UBound(arrPids) Then Exit For
             If arrPids(cnt + x) = "" Then Exit For
             If blnChangePB Then If cnt + x < frmMain.PB.Maximum Then frmMain.PB.Value = cnt + x
             frmMain.sbStatusBar.Items(0).Text = Str(x + 100) & " downloaded so far..."
@@ -161,7 +161,7 @@ Partial Module modIntData
                 If j + intSpot = UBound(arrPids) Then Exit For
             Next j
             BPid = Left(BPid, Len(BPid) - 1)
-            GetIntData(BPid, sPid, gblTimeOut, E_WhereCall.VDataTotal, ErrMsg)
+            GetIntData(BPid, sPid, intTimeOut, E_WhereCall.VDataTotal, ErrMsg)
             If ErrMsg = "" Then  'GETTING GOOD DATA RETURNED.
                 sPid = UCase(sPid)
                 ' The reply was upper-cased so the tag matches. This skips past the header row end
@@ -181,9 +181,9 @@ Partial Module modIntData
                 frmMain.sbStatusBar.Items(0).Text = ""
                 Exit For
             End If
-            ' After the inner loop exits, j still holds the last offset used, so this is true when
-            ' the batch reached the final entry.
-            If j + intSpot = UBound(arrPids) Then Exit For
+            ' After an early exit from the inner loop, j still holds the last offset used, so this is
+            ' true when the batch reached the final entry.
+            If j < 100 AndAlso j + intSpot = UBound(arrPids) Then Exit For
             If j + intSpot < frmMain.PB.Maximum Then frmMain.PB.Value = j + intSpot
             frmMain.sbStatusBar.Items(0).Text = Str(intSpot + 100) & " downloaded so far..."
             intSpot = intSpot + 100
@@ -310,11 +310,11 @@ Partial Module modIntData
         'Put back into Sorted order.
         For cnt As Integer = LBound(arrPids) To UBound(arrPids)
             For s As Integer = LBound(BadPids) To UBound(BadPids)
-                If Left(BadPids(s), 6) = Left(arrPids(cnt), 6) Then arrIDBVData(cnt) = BadPids(s) : Exit For
+                If Left(BadPids(s), 6) = Mid(arrPids(cnt), intWhereCallDesigPids, 6) Then arrIDBVData(cnt) = BadPids(s) : Exit For
             Next s
             ' A PID with no vertical row gets a placeholder holding the input entry and blank
             ' fields.
-            If Left(arrIDBVData(cnt), 6) <> Left(arrPids(cnt), 6) Then arrIDBVData(cnt) = arrPids(cnt) & "|        |          | | |  | | | | | |     | | | "
+            If Left(arrIDBVData(cnt), 6) <> Mid(arrPids(cnt), intWhereCallDesigPids, 6) Then arrIDBVData(cnt) = arrPids(cnt) & "|        |          | | |  | | | | | |     | | | "
         Next cnt
 
 NoUrl2:
