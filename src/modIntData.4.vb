@@ -315,8 +315,8 @@ Partial Module modIntData
     Public Sub HHFromBoxScore(ByRef strPID As String, ByRef strHH As String, ByVal intTimeOut As Integer, ByRef ErrMsg As String)
         Dim strData As String = ""
         Dim strURL As String
-        Dim i As Int16
-        Dim i1 As Int16
+        Dim i As Integer
+        Dim i1 As Integer
         Dim j As Int16
         Dim str1 As String
         Dim strRefPid As String
