@@ -38,7 +38,10 @@ Partial Module modIntData
 		ErrMsg = ""
 		
 		'Get child rm disk number and other attributes
-		GetIDBData(strChildPid, arrChildDesc, gblTimeOut, ErrMsg)
+		GetIDBData(strChildPid, arrChildDesc, intTimeOut, ErrMsg)
+		If ErrMsg <> "" Then
+			Exit Sub
+		End If
 		strSearch = Trim(arrChildDesc(2))
 		' Fields 31 and 32, minus their first character, become the search position for the
 		' neighbor query, as in GetChildren.
@@ -57,6 +60,9 @@ Partial Module modIntData
 		
 		'Look to the see if a level closure has been noted for the same site or a parent has been noted on other child elevation marks's disks.
 		GetNeighborJSON(CStr(strMyState), CStr(strMyCounty), arrParentDesc, intTimeOut, ErrMsg, False, False, False, False)
+		If ErrMsg <> "" Then
+			Exit Sub
+		End If
 		
 		'look for a parent first
 		For intCount = LBound(arrParentDesc) To UBound(arrParentDesc)
@@ -585,7 +591,7 @@ Partial Module modIntData
 				arrCtySt(intCount + intOffSet) = Mid(arrTemp(intCount), 30, 28)
 			Next intCount
 			
-			If intCount + intOffSet = UBound(arrLatLon27) Then
+			If intOffSet + 10 >= UBound(arrLatLon27) Then
 				
 				Exit Sub
 			Else
@@ -596,7 +602,7 @@ Partial Module modIntData
 				End If
 			End If
 			
-			If intCount + intOffSet > UBound(arrCtySt) Then
+			If intOffSet + 1 > UBound(arrCtySt) Then
 				Exit Sub
 			End If
 			
