@@ -54,7 +54,7 @@ Partial Module modIntData
             If Left(strData, 1) = "<" Then
                 '* Filter out any HTML formmatted text or other unusable lines.
             Else
-                strData = arrData(intCounter)
+                arrData(intCounter) = strData
                 PrintLine(intFile, strData)
                 ' The count includes every line not starting with '<', blank ones too, such as the
                 ' empty piece after a final line feed.
@@ -138,7 +138,7 @@ Partial Module modIntData
             strWebAddress = BaseUrl & "/get_rilist/rilist?ecode=238+242+243+244+245+246+800+843+845+853"
         End If
         frmMain.sbStatusBar.Items(0).Text = "Getting instrument data..."
-        GetIntData(strWebAddress, strData, gblTimeOut, 3, ErrMsg)
+        GetIntData(strWebAddress, strData, intTimeOut, 3, ErrMsg)
         frmMain.sbStatusBar.Items(0).Text = ""
         If ErrMsg <> "" Then Exit Sub
         ' CRLF is tried first so no carriage returns remain on the lines. A reply with no line
@@ -229,7 +229,7 @@ Partial Module modIntData
             strWebAddress = BaseUrl & "/get_rilist/rilist?ecode=300+395+396+397+398+399"
         End If
         frmMain.sbStatusBar.Items(0).Text = "Getting rod data..."
-        GetIntData(strWebAddress, strData, gblTimeOut, 3, ErrMsg)
+        GetIntData(strWebAddress, strData, intTimeOut, 3, ErrMsg)
         frmMain.sbStatusBar.Items(0).Text = ""
         If ErrMsg <> "" Then Exit Sub
         If InStr(strData, vbCrLf) > 0 Then
@@ -314,7 +314,7 @@ Partial Module modIntData
                         If Math.Abs(N) < 1.0 Then
                             Print(intFile, Format(Math.Abs(N), ".0000"))
                         Else
-                            Print(intFile, ",0000")
+                            Print(intFile, ".0000")
                         End If
                     End If
 
@@ -386,7 +386,7 @@ Partial Module modIntData
             strWebAddress = strWebAddress & strPidString
 
             GetIntData(strWebAddress, strTempData, intTimeOut, 1, ErrMsg)
-            If Left(strTempData, 10) = "The Operation Has Timed Out" Then
+            If InStr(1, strTempData, "The Operation Has Timed Out", CompareMethod.Text) = 1 Then
                 ErrMsg = "The Operation Has Timed Out"
                 Exit Sub
             End If
@@ -412,7 +412,7 @@ Partial Module modIntData
             End If
             ' When the inner loop runs to completion, intLine is left at 100, so intLine + x is
             ' the first index of the next batch.
-            If intLine + x = UBound(arrPidList) Then Exit For
+            If intLine < 100 AndAlso intLine + x = UBound(arrPidList) Then Exit For
             x = x + 100
             If intLine + x < frmMain.PB.Maximum Then
                 frmMain.PB.Value = intLine + x
