@@ -110,6 +110,7 @@ Partial Module modIntData
 
         Dim strData As String = ""
         GetIntData(strUrl, strData, gblTimeOut, 3, ErrMsg)
+        If ErrMsg <> "" Then Exit Sub
 
         Dim data As Object = JsonConvert.DeserializeObject(Of clsGeoidData)(strData)
         strGeoidht = data.geoidHeight
@@ -141,7 +142,7 @@ Partial Module modIntData
 
         ReDim arr(0)
         ErrMsg = ""
-        strStreetAddress = Replace(strStreetAddress, " ", "%20")
+        strStreetAddress = Uri.EscapeDataString(strStreetAddress)
         strUrl = strUrl & strStreetAddress
 
         GetIntData(strUrl, strHtml, gblTimeOut, 3, ErrMsg)
@@ -150,7 +151,7 @@ Partial Module modIntData
             For i = LBound(arr) To UBound(arr)
                 arr(i) = LTrim(arr(i))
 
-                If Left(arr(i), 5) = strSearch Then
+                If Left(arr(i), 4) = strSearch Then
                     x = Mid(arr(i), 6)
                     x = Replace(x, ",", "")
                     arr(i + 1) = LTrim(arr(i + 1))
@@ -172,14 +173,14 @@ Partial Module modIntData
 
         dblLat = dblPhiRad / Math.PI * 180
         dblLon = dblLamRad / Math.PI * 180
-        strLat = dblLat.ToString
-        strLon = dblLon.ToString
+        strLat = dblLat.ToString(System.Globalization.CultureInfo.InvariantCulture)
+        strLon = dblLon.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
         If strFeatureTypes = "" Then strFeatureTypes = "StreetAddress"
 
         If strOutputType = "" Then strOutputType = "pjson"
 
-        strUrl = strUrl & "f=" & strOutputType & "&" & strFeatureTypes & "&location=" & strLon & "," & strLat
+        strUrl = strUrl & "f=" & strOutputType & "&featureTypes=" & strFeatureTypes & "&location=" & strLon & "," & strLat
 
         GetIntData(strUrl, strData, 5, 0, ErrMsg)
 
@@ -513,7 +514,7 @@ Partial Module modIntData
         Dim strUrl As String
         If IsValidPhotoLoader() Then
             strPhotoName = IO.Path.GetFileName(strPhotoName)
-            strUrl = BaseUrl & "/ImageTools/DeleteImage?p=" & strPID & "&n=" & strPhotoName &
+            strUrl = BaseUrl & "/ImageTools/DeleteImage?p=" & strPID & "&n=" & Uri.EscapeDataString(strPhotoName) &
             "&c=YOUR_IMAGE_TOOLS_KEY&un=" & strUser & "&v=3.4"
             GetIntData(strUrl, strResult, gblTimeOut, 0, ErrMsg)
             strResult = Replace(strResult, vbLf, "")
@@ -534,8 +535,8 @@ Partial Module modIntData
                                    ByRef strResult As String, ByRef ErrMsg As String)
         Dim strUrl As String
         If IsValidPhotoLoader() Then
-            strUrl = "https://ngsweb.ngs.noaa.gov/ImageTools/RenameImage?p=" & strpid & "&o=" & strOldPhotoName & "&n=" _
-                   & strNewPhotoName & "&c=YOUR_IMAGE_TOOLS_KEY"
+            strUrl = "https://ngsweb.ngs.noaa.gov/ImageTools/RenameImage?p=" & Uri.EscapeDataString(strpid) & "&o=" & Uri.EscapeDataString(strOldPhotoName) & "&n=" _
+                   & Uri.EscapeDataString(strNewPhotoName) & "&c=YOUR_IMAGE_TOOLS_KEY"
             GetIntData(strUrl, strResult, gblTimeOut, 0, ErrMsg)
         Else
             ErrMsg = "You don't have permission to rename a photo!"
