@@ -75,10 +75,11 @@ Partial Module modIntData
             ' Run the process
             proc.Start()
 
-            ' Both streams are read to the end before WaitForExit, so curl isn't left waiting on a
-            ' full pipe.
+            ' Both streams are read to the end before WaitForExit, stderr concurrently with stdout,
+            ' so curl isn't left waiting on a full pipe.
+            Dim errTask As System.Threading.Tasks.Task(Of String) = proc.StandardError.ReadToEndAsync()
             Dim output As String = proc.StandardOutput.ReadToEnd()
-            Dim errorOutput As String = proc.StandardError.ReadToEnd()
+            Dim errorOutput As String = errTask.Result
 
             proc.WaitForExit()
 
@@ -92,6 +93,8 @@ Partial Module modIntData
 
         Catch ex As Exception
             ErrMsg = ex.Message
+        Finally
+            proc.Dispose()
         End Try
 
     End Sub
@@ -130,7 +133,7 @@ Partial Module modIntData
     End Sub
 
     Private Sub UploadFileCallback2(ByVal sender As Object, ByVal e As UploadFileCompletedEventArgs)
-        frmMain.sbStatusBar.Items(0).Text = System.Text.Encoding.Unicode.GetString(e.Result)
+        frmMain.sbStatusBar.Items(0).Text = System.Text.Encoding.UTF8.GetString(e.Result)
     End Sub
 
 End Module
