@@ -5,6 +5,7 @@ Imports System.ComponentModel
 Imports System.IO
 
 Imports System.Security.Principal
+Imports System.Text.RegularExpressions
 
 Partial Module modIntData
     Public gblTimeOut As Integer
@@ -50,10 +51,9 @@ Partial Module modIntData
         ' "ABC  1234" queries ecode=ABC and looks for "<td>1234".
         strURI = BaseUrl & "/get_rilist/rilist?ecode=" & Left(strCodeNSerial, 3)
         GetIntData(strURI, strIntData, intTimeOut, 3, ErrMsg)
-        ' This is a plain substring test, so a serial that begins another listed serial also
-        ' matches ("<td>12" is found in "<td>1234"). ErrMsg is not checked, so a failed request
-        ' gives False unless its error text contains the match.
-        If InStr(1, strIntData, "<td>" & Trim(Mid(strCodeNSerial, 4))) > 0 Then IsEquipInEDB = True
+        ' The serial must be followed by the next tag, so "<td>12" does not match "<td>1234".
+        ' A failed request gives False.
+        If ErrMsg = "" AndAlso Regex.IsMatch(strIntData, "<td>" & Regex.Escape(Trim(Mid(strCodeNSerial, 4))) & "\s*<") Then IsEquipInEDB = True
     End Function
 
     Public Sub GetIntData(ByVal strTXD As String, ByRef strRXD As String, ByVal intTimeOut As Integer, ByVal intRetrys As Integer, ByRef ErrMsg As String)
@@ -74,7 +74,6 @@ Partial Module modIntData
         Dim StartTime As Date = Now
         Dim ErrLogEntry As String = "STARTED: " & TimeOfDay.ToString("HH:mm:ss") & " " & Today.ToString("ddd dd MMMM yyyy") & vbCrLf
         Dim strStatus As String = ""
-        Dim PercSng As Single
         Dim request As HttpWebRequest
         Dim response As HttpWebResponse
         Dim reader As StreamReader
@@ -107,19 +106,19 @@ Partial Module modIntData
             ' SecurityProtocol is process-wide, so this setting applies to every later request in
             ' the program, not only this one.
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
-            request = DirectCast(WebRequest.Create(strTXD), HttpWebRequest)
-            request.Proxy.Credentials = CredentialCache.DefaultCredentials
-            request.UserAgent = "Mozilla/5.0 (Windows; U; MSIE 9.0; Windows NT 9.0; en-US)"
-
-            ' intTimeOut was raised to at least 30 above, so this is at least 30000 ms.
-            request.Timeout = intTimeOut * 1000
-            If request.Timeout = 0 Then request.Timeout = 100000
-
             ' Send data to host - Add retry code
             For i = 0 To intRetrys
                 ' ErrMsg is cleared on each attempt, so only the last attempt's message is
                 ' returned.
                 ErrMsg = ""
+
+                request = DirectCast(WebRequest.Create(strTXD), HttpWebRequest)
+                request.Proxy.Credentials = CredentialCache.DefaultCredentials
+                request.UserAgent = "Mozilla/5.0 (Windows; U; MSIE 9.0; Windows NT 9.0; en-US)"
+
+                ' intTimeOut was raised to at least 30 above, so this is at least 30000 ms.
+                request.Timeout = intTimeOut * 1000
+                If request.Timeout = 0 Then request.Timeout = 100000
 
                 ' Get responseStream and set
                 ' up a StreamReader to read the stream that comes from the server.
@@ -206,7 +205,7 @@ Partial Module modIntData
                     ' becomes 13.
                     i1 = InStr(1, strRXD, "Status 404 -") + 13
                     i2 = InStr(i1, strRXD, "<")
-                    ErrMsg = "The requested resource (" & Mid(strRXD, i1, i2 - i1) & ") is unavailable."
+                    ErrMsg = "The requested resource (" & If(i2 >= i1, Mid(strRXD, i1, i2 - i1), Mid(strRXD, i1)) & ") is unavailable."
                     Exit For
                 End If
 
@@ -329,8 +328,8 @@ Partial Module modIntData
                     intSecs += 15
                     frmMain.sbStatusBar.Items.Item(0).Text = "Unable to connect.  Retrying in " & intSecs.ToString & " sec..."
                     frmMain.Refresh()
-                    PercSng = DateAndTime.Timer + intSecs
-                    Do Until DateAndTime.Timer >= PercSng
+                    Dim dtWaitEnd As Date = Now.AddSeconds(intSecs)
+                    Do Until Now >= dtWaitEnd
                     Loop
                 End If
             Next i
@@ -416,16 +415,17 @@ L2:
         Dim ftpAuth As Net.FtpWebRequest
         Dim ftpResponse As FtpWebResponse
 
-        ftpAuth = WebRequest.Create(strURI & strRmtDir)
+        ftpAuth = WebRequest.Create(strURI & strRmtDir & "/" & strRmtFileName)
         ftpAuth.Timeout = intTimeOut * 1000
         ftpAuth.KeepAlive = blnKeepAlive
         ftpAuth.Credentials = New NetworkCredential(strUserName, strPassWord)
         ftpAuth.Proxy.Credentials = CredentialCache.DefaultCredentials
-        ' The size request is sent for the path strURI & strRmtDir. On any error ErrMsg is set and
-        ' lngFileSize keeps the value passed in.
+        ' The size request is sent for the path strURI & strRmtDir & "/" & strRmtFileName. On any
+        ' error ErrMsg is set and lngFileSize keeps the value passed in.
         ftpAuth.Method = WebRequestMethods.Ftp.GetFileSize
         ftpResponse = ftpAuth.GetResponse
         lngFileSize = ftpResponse.ContentLength
+        ftpResponse.Close()
 
         Exit Sub
 L0:
@@ -466,8 +466,10 @@ L0:
             WC.Headers.Add("User-Agent:Mozilla/5.0 (Windows; U; MSIE 9.0; Windows NT 9.0; en-US)")
             WC.Credentials = New NetworkCredential(strUserName, strPassword)
             If blnAsync Then
-                ' These handlers are added on every async call, so each call adds another pair to
-                ' the shared WC.
+                ' These handlers are removed and added again on every async call, so the shared WC
+                ' holds one pair.
+                RemoveHandler WC.DownloadProgressChanged, AddressOf DnLdPrgCH
+                RemoveHandler WC.DownloadFileCompleted, AddressOf DnLdCompleted
                 AddHandler WC.DownloadProgressChanged, AddressOf DnLdPrgCH
                 AddHandler WC.DownloadFileCompleted, AddressOf DnLdCompleted
                 frmMain.PB.Visible = True
@@ -481,7 +483,7 @@ L0:
                 frmMain.sbStatusBar.Items.Item(0).Text = "Downloading complete. "
             End If
         Catch
-            WC = Nothing
+            WC = New WebClient
 
             ErrMsg = "Unable to connect!"
             frmMain.PB.Visible = False
@@ -585,7 +587,8 @@ L0:
         request.Method = WebRequestMethods.Ftp.ListDirectory
 
         Try
-            Dim list As New StreamReader(request.GetResponse().GetResponseStream())
+            Using listResponse As FtpWebResponse = DirectCast(request.GetResponse(), FtpWebResponse)
+            Using list As New StreamReader(listResponse.GetResponseStream())
             ' echoing Wrox all over
             Dim sList As New List(Of String)
             ' line starts as "", so the first pass adds nothing and only reads. Entries that are
@@ -601,6 +604,8 @@ L0:
             End While
             ' arrLines is set only on success. On error it keeps the caller's array.
             arrLines = sList.ToArray
+            End Using
+            End Using
         Catch x As Exception
             ErrMsg = Err.Description
         End Try
@@ -632,6 +637,7 @@ L0:
             ' StatusDescription is the server's reply text for the delete. strStatus is not set
             ' when the request fails.
             strStatus = response.StatusDescription
+            response.Close()
         Catch x As Exception
             ErrMsg = Err.Description
         End Try
