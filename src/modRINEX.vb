@@ -200,6 +200,7 @@ ErrHandler:
         Dim iNewGList As Integer = 0
         Dim SatInfoDone As Boolean = False
         Dim NumSats As Integer
+        Dim NumCont As Integer
         Dim NumObs As Integer = 0
         Dim DelSat As Integer = 0
         Dim LastSat As String = ""
@@ -281,32 +282,34 @@ ErrHandler:
 
                 Else
                     'It's sat record time:
-                    If InStr(31, strLines(iloop1), "G") > 0 Then
-                        ' Only lines with a G at or after column 31 get here and are taken as
-                        ' epoch lines. Columns 30-32 hold the satellite count.
+                    If InStr(31, strLines(iloop1), "G") > 0 And Trim(Left(strLines(iloop1), 32)) <> "" Then
+                        ' Only lines with a G at or after column 31 and text in columns 1-32 get
+                        ' here and are taken as epoch lines. Columns 30-32 hold the satellite count.
                         NumSats = CInt(Val(Mid(strLines(iloop1), 30, 3)))
+                        ' Up to 12 ids per line; the rest of the list continues on following lines.
+                        NumCont = (NumSats - 1) \ 12
                         NewList = ""
                         iNewGList = 0
                         For iloop2 = 0 To NumSats - 1
                             ' Satellite ids take three columns each from column 33, e.g. the third
                             ' one (iloop2 = 2) sits in columns 39-41.
-                            i1 = 33 + iloop2 * 3
-                            LastSat = Mid(strLines(iloop1), i1, 3)
+                            i1 = 33 + (iloop2 Mod 12) * 3
+                            LastSat = Mid(strLines(iloop1 + iloop2 \ 12), i1, 3)
                             If Left(LastSat, 1) = "G" Then 'read a G satellite 
-                                If Trim(strLines(iloop1 + 1 + iloop2 * 2)) = "" Or Trim(strLines(iloop1 + 2 + iloop2 * 2)) = "" Then
+                                If (NumObs <= 5 AndAlso Trim(strLines(iloop1 + NumCont + 1 + iloop2)) = "") OrElse (NumObs > 5 AndAlso (Trim(strLines(iloop1 + NumCont + 1 + iloop2 * 2)) = "" Or Trim(strLines(iloop1 + NumCont + 2 + iloop2 * 2)) = "")) Then
                                     'del G sat
-                                    If NumObs < 5 Then
+                                    If NumObs <= 5 Then
                                         ' Readings are blanked, not removed, so the offsets of the
                                         ' remaining satellites in this epoch stay valid. With
-                                        ' fewer than 5 observation types satellite k owns the
-                                        ' single line iloop1+1+k.
-                                        strLines(iloop1 + 1 + iloop2) = ""
+                                        ' 5 or fewer observation types satellite k owns the
+                                        ' single line iloop1+NumCont+1+k.
+                                        strLines(iloop1 + NumCont + 1 + iloop2) = ""
                                     Else
-                                        ' With 5 or more observation types satellite k (0-based)
-                                        ' owns lines iloop1+1+2k and iloop1+2+2k, e.g. k = 3 owns
-                                        ' the 7th and 8th lines after the epoch line.
-                                        strLines(iloop1 + 1 + iloop2 * 2) = ""
-                                        strLines(iloop1 + 2 + iloop2 * 2) = ""
+                                        ' With more than 5 observation types satellite k (0-based)
+                                        ' owns lines iloop1+NumCont+1+2k and iloop1+NumCont+2+2k,
+                                        ' e.g. k = 3 owns the 7th and 8th lines after the satellite list.
+                                        strLines(iloop1 + NumCont + 1 + iloop2 * 2) = ""
+                                        strLines(iloop1 + NumCont + 2 + iloop2 * 2) = ""
                                     End If
                                     DelSat += 1
                                 Else
@@ -314,11 +317,11 @@ ErrHandler:
                                     iNewGList += 1
                                 End If
                             Else ' if not a G sat then delete it
-                                If NumObs < 5 Then
-                                    strLines(iloop1 + 1 + iloop2) = ""
+                                If NumObs <= 5 Then
+                                    strLines(iloop1 + NumCont + 1 + iloop2) = ""
                                 Else
-                                    strLines(iloop1 + 1 + iloop2 * 2) = ""
-                                    strLines(iloop1 + 2 + iloop2 * 2) = ""
+                                    strLines(iloop1 + NumCont + 1 + iloop2 * 2) = ""
+                                    strLines(iloop1 + NumCont + 2 + iloop2 * 2) = ""
                                 End If
                                 DelSat += 1
                             End If
@@ -326,7 +329,13 @@ ErrHandler:
                         ' The count written back covers only the G satellites that were kept.
                         Mid(strLines(iloop1), 30, 3) = Fmt(iNewGList, 3)
 
-                        Mid(strLines(iloop1), 33, Len(NewList)) = NewList
+                        For iloop2 = 0 To NumCont
+                            If iloop2 > 0 And Len(NewList) <= iloop2 * 36 Then
+                                strLines(iloop1 + iloop2) = ""
+                            Else
+                                Mid(strLines(iloop1 + iloop2), 33, Len(Mid(NewList, iloop2 * 36 + 1, 36))) = Mid(NewList, iloop2 * 36 + 1, 36)
+                            End If
+                        Next
                     End If 'G record
 
                 End If
@@ -474,6 +483,7 @@ ErrHandler:
             For i = loF To hiN 'each rinex file
 
                 frmMain.PB.Value = i
+                strLines = New String() {}
                 modFU.FTA(DateFiles(i), strLines, ext, ErrMsg, False)
 
                 ReportComplete = False
@@ -615,9 +625,6 @@ ErrHandler:
                     time_end = Space(27)
                 End If
 
-                ' The offline branch below reads latitude from columns 51-58 and longitude from
-                ' 61-69 of each row, so the widths of the fields before them decide what it picks
-                ' up.
                 RinexInfo(NumFiles) = Fmt3(DispLine, 40) & " " & publisher & "  " & recsn & "  " & rectype & "  " & antsn & "  " & antType & "  " & antDiffH & "  " & latstr & "  " & lonstr & "  " & time_start & "  " & time_end & "  " & TD & "  " & corsid
 
                 NumFiles += 1
@@ -635,6 +642,7 @@ ErrHandler:
             For i = loF To hiN 'each rinex file
 
                 frmMain.PB.Value = i
+                strLines = New String() {}
                 modFU.FTA(RINEXFiles(i), strLines, ext, ErrMsg, False)
 
                 ReportComplete = False
@@ -815,20 +823,20 @@ ErrHandler:
                             ' does not change the distance between the points.
                             GeoInv2(lat, -lon, lat2, -lon2, s12, ccw, s21, ErrMsg)
                             ' Each record is rebuilt as id padded to 6, |, distance divided by
-                            ' 1000 with three decimals, |, field 4; e.g. 2345.6 gives 2.346. The
-                            ' distance starts at column 8.
-                            IDBRecs(iloop1) = Fmt3(Fields(1), 6) & "|" & (s21 / 1000).ToString("0.000") & "|" & Fields(4)
+                            ' 1000 with three decimals, |, field 4; e.g. 2345.6 gives 00002.346. The
+                            ' distance starts at column 8 and takes nine characters.
+                            IDBRecs(iloop1) = Fmt3(Fields(1), 6) & "|" & (s21 / 1000).ToString("00000.000") & "|" & Fields(4)
                         End If
                     Next
                     ' At least two records are needed before a mark is appended.
                     If UBound(IDBRecs) > 0 Then
                         SortStringList(IDBRecs, 8) 'sort by distance
-                        ' An empty record sorts first, so row 1 is used instead. Column 14 is
-                        ' where field 4 begins when the distance has five characters, as in 2.346.
+                        ' An empty record sorts first, so row 1 is used instead. Column 18 is
+                        ' where field 4 begins after the nine-character distance, as in 00002.346.
                         If IDBRecs(0) = "" Then
-                            RinexInfo(i) += "  " & Left(IDBRecs(1), 6) & "  " & Mid(IDBRecs(1), 14)
+                            RinexInfo(i) += "  " & Left(IDBRecs(1), 6) & "  " & Mid(IDBRecs(1), 18)
                         Else
-                            RinexInfo(i) += "  " & Left(IDBRecs(0), 6) & "  " & Mid(IDBRecs(0), 14)
+                            RinexInfo(i) += "  " & Left(IDBRecs(0), 6) & "  " & Mid(IDBRecs(0), 18)
                         End If
                     End If
                 End If
@@ -836,8 +844,8 @@ ErrHandler:
         Else
             If DesFile <> "" Then
                 For i = 1 To UBound(RinexInfo)
-                    latstr = Mid(RinexInfo(i), 51, 8)
-                    lonstr = Mid(RinexInfo(i), 61, 9)
+                    latstr = LatList(i)
+                    lonstr = LonList(i)
                     ' 30 is passed as the search limit. The mark appended is whatever
                     ' ReadRecLatLon leaves in Desc.
                     ReadRecLatLon(latstr, lonstr, 30, ErrMsg)
@@ -970,7 +978,7 @@ ErrHandler:
 
         modFU.FTA(RecAntFilePath, RecAntLines, LastSeparator, ErrMsg, False)
         ' CRLF joins extra header lines into an existing element. It follows the separator
-        ' reported for ReceiverAntenna.dat.
+        ' of each RINEX file as it is read.
         If LastSeparator = "UNIX" Then CRLF = vbLf Else CRLF = vbCrLf
 
         If ErrMsg <> "" Then Exit Sub
@@ -1007,8 +1015,12 @@ ErrHandler:
         For iloop1 = LoP To HiP 'each rinex file
 
             frmMain.sbStatusBar.Items(0).Text = "Updating file " & RinexFiles(iloop1)
+            EndTOS = 0
+            MarkNumLine = 0
 
             modFU.FTA(RinexFiles(iloop1), RinexLines, LastSeparator, ErrMsg, False)
+            If ErrMsg <> "" Then Continue For
+            If LastSeparator = "UNIX" Then CRLF = vbLf Else CRLF = vbCrLf
 
             msg = msg & vbCrLf & "FILENAME" & Space(12) & RinexFiles(iloop1) & vbCrLf
 
@@ -1107,10 +1119,12 @@ ErrHandler:
                         ' remains.
                         Mid(RinexLines(desRecStart), 5, 16) = Space(16)
 
-                        msg = msg & "MARKER NUMBER       " & Mid(RinexLines(MarkNumLine), 1, 4) & Space(17) & Desc.SSNum & vbCrLf
-                        'Fix the marker number line
-                        Mid(RinexLines(MarkNumLine), 1, 4) = Desc.SSNum
-                        Mid(RinexLines(MarkNumLine), 5, 16) = Space(16)
+                        If MarkNumLine > 0 Then
+                            msg = msg & "MARKER NUMBER       " & Mid(RinexLines(MarkNumLine), 1, 4) & Space(17) & Desc.SSNum & vbCrLf
+                            'Fix the marker number line
+                            Mid(RinexLines(MarkNumLine), 1, 4) = Desc.SSNum
+                            Mid(RinexLines(MarkNumLine), 5, 16) = Space(16)
+                        End If
 
                         Exit For
                     End If
@@ -1145,7 +1159,7 @@ ErrHandler:
                     Else
                         ' The new comment is appended inside the element just before OBSERVER /
                         ' AGENCY, so it is written above that line without moving any saved index.
-                        RinexLines(RinexNum - 1) += vbCrLf & "THE FOLLOWING 5 LINES WERE EDITED BY WINDESC " & Format(Now(), "yyyyMMdd hh:mm") & " COMMENT"
+                        RinexLines(RinexNum - 1) += CRLF & "THE FOLLOWING 5 LINES WERE EDITED BY WINDESC " & Format(Now(), "yyyyMMdd hh:mm") & " COMMENT"
                     End If
 
                     If Trim(rectype) <> "" Then
