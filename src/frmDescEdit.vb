@@ -211,7 +211,7 @@ prg59b:
                 Me.Close()
 
             Case Keys.F1
-                Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\Windesc.chm\Replacingtext.htm")
+                Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\Windesc.chm", HelpNavigator.Topic, "Replacingtext.htm")
 
             Case Keys.F3
                 cmdFindNext_Click(cmdFindNext, New System.EventArgs())
@@ -223,7 +223,7 @@ prg59b:
                       Or TypeOf objControl Is System.Windows.Forms.ListBox Then
                         ' The whole Text of the active control is copied, not just its selection.
                         ' SuppressKeyPress keeps the control from acting on the key as well.
-                        My.Computer.Clipboard.SetText(objControl.Text)
+                        If objControl.Text <> "" Then My.Computer.Clipboard.SetText(objControl.Text)
                         eventArgs.SuppressKeyPress = True
                     End If
                 End If
@@ -243,7 +243,7 @@ prg59b:
                     If TypeOf objControl Is System.Windows.Forms.TextBox _
                       Or TypeOf objControl Is System.Windows.Forms.ComboBox _
                       Or TypeOf objControl Is System.Windows.Forms.ListBox Then
-                        My.Computer.Clipboard.SetText(objControl.Text)
+                        If objControl.Text <> "" Then My.Computer.Clipboard.SetText(objControl.Text)
                         objControl.Text = ""
                         eventArgs.SuppressKeyPress = True
                     End If
