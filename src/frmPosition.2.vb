@@ -141,7 +141,7 @@ EndError:
                     If TypeOf ActCtrl Is System.Windows.Forms.TextBox Or _
                     TypeOf ActCtrl Is System.Windows.Forms.ComboBox Or _
                     TypeOf ActCtrl Is System.Windows.Forms.ListBox Then
-                        My.Computer.Clipboard.SetText(ActCtrl.Text)
+                        If ActCtrl.Text <> "" Then My.Computer.Clipboard.SetText(ActCtrl.Text)
                         e.SuppressKeyPress = True
                     End If
                 End If
@@ -159,7 +159,7 @@ EndError:
                     If TypeOf ActCtrl Is System.Windows.Forms.TextBox Or _
                     TypeOf ActCtrl Is System.Windows.Forms.ComboBox Or _
                     TypeOf ActCtrl Is System.Windows.Forms.ListBox Then
-                        My.Computer.Clipboard.SetText(ActCtrl.Text)
+                        If ActCtrl.Text <> "" Then My.Computer.Clipboard.SetText(ActCtrl.Text)
                         ActCtrl.Text = ""
                         e.SuppressKeyPress = True
                     End If
