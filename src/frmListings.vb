@@ -31,7 +31,7 @@ Friend Class frmListings
 			Case System.Windows.Forms.Keys.Escape
 				Hide()
 			Case System.Windows.Forms.Keys.F1
-				System.Windows.Forms.Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\Windesc.chm\GeoFwdInv.htm")
+				System.Windows.Forms.Help.ShowHelp(Me, My.Application.Info.DirectoryPath & "\Windesc.chm", System.Windows.Forms.HelpNavigator.Topic, "GeoFwdInv.htm")
 			Case System.Windows.Forms.Keys.C
 				If ctrl = True Then
 					If (TypeOf ctl Is System.Windows.Forms.TextBox Or TypeOf ctl Is System.Windows.Forms.ComboBox Or TypeOf ctl Is System.Windows.Forms.ListBox) Then
