@@ -174,7 +174,8 @@ Fmt3(Line, 9) & "|"
         Next i
 
         Call RemBlanksInArray(Neighbors, ReducedList, ErrMsg)
-        Call SortStringList(ReducedList, 8)
+        ' Distances are ordered by value (padded for the comparison only), so 12.345 comes after 2.000.
+        If Not mnuOptUID.Checked Then Array.Sort(ReducedList, Function(a As String, b As String) String.CompareOrdinal(Format(Val(Mid(a, 8)), "00000.000") & Mid(a, 8), Format(Val(Mid(b, 8)), "00000.000") & Mid(b, 8))) Else Call SortStringList(ReducedList, 8)
 
         UBnds = UBound(ReducedList)
 
