@@ -314,10 +314,10 @@ DontPrint:
             .FileName = GetSetting(My.Application.Info.Title, "Settings", "LastBFileName", "")
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", "")
             .DefaultExt = "bfl"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
         Cursor.Current = Cursors.WaitCursor
-        SaveSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", OFD1.InitialDirectory)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", Path.GetDirectoryName(OFD1.FileName))
         SaveSetting(My.Application.Info.Title, "Settings", "LastBFileName", OFD1.FileName)
         DatFile = OFD1.FileName
         If File.Exists(DatFile) = False Then
@@ -361,10 +361,10 @@ Err_Handler:
             .FileName = GetSetting(My.Application.Info.Title, "Settings", "LastBFileName", "")
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", "")
             .DefaultExt = "bfl"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
         Cursor.Current = Cursors.WaitCursor
-        SaveSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", OFD1.InitialDirectory)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", Path.GetDirectoryName(OFD1.FileName))
         SaveSetting(My.Application.Info.Title, "Settings", "LastBFileName", OFD1.FileName)
         DatFile = OFD1.FileName
         If File.Exists(DatFile) = False Then
