@@ -19,13 +19,11 @@ Partial Friend Class frmMain
             .FileName = ""
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastRestartDirectory", "")
             .DefaultExt = "restart"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
 
         ' get the "Restart" directory
         TmpRestartName = OFD1.FileName
-        ' Cancelling the dialog leaves FileName empty, which makes GetDirectoryName throw and
-        ' lands in ErrorHandler before any settings are saved.
         TmpDir = System.IO.Path.GetDirectoryName(TmpRestartName) & "\"
         TmpString = System.IO.Path.GetFileNameWithoutExtension(OFD1.FileName)
 
@@ -41,7 +39,7 @@ Partial Friend Class frmMain
             .FileName = TmpString & ".des"
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "C:\")
             .DefaultExt = "des"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
 
         'Get file pathname and file name
