@@ -22,10 +22,10 @@ Partial Friend Class frmMain
             .Title = "Open Input File"
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastTxtDirectory", "")
             .DefaultExt = "csv"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
 
-        SaveSetting(My.Application.Info.Title, "Settings", "LastTxtDirectory", OFD1.InitialDirectory)             'save path for future use
+        SaveSetting(My.Application.Info.Title, "Settings", "LastTxtDirectory", Path.GetDirectoryName(OFD1.FileName))             'save path for future use
         SaveSetting(My.Application.Info.Title, "Settings", "LasttxtFullname", OFD1.FileName)                      'save path for future use
 
         strInFile = OFD1.FileName
@@ -35,10 +35,10 @@ Partial Friend Class frmMain
             .Title = "Create Towns.txt File"
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastTxtDirectory", "")
             .DefaultExt = "txt"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
 
-        SaveSetting(My.Application.Info.Title, "Settings", "LastTxtDirectory", OFD1.InitialDirectory)             'save path for future use
+        SaveSetting(My.Application.Info.Title, "Settings", "LastTxtDirectory", Path.GetDirectoryName(OFD1.FileName))             'save path for future use
         SaveSetting(My.Application.Info.Title, "Settings", "LasttxtFullname", OFD1.FileName)                      'save path for future use
         If strInFile = strOutFile Then
             MsgBox("Invalid output file name!")
@@ -493,7 +493,7 @@ errexit:
             .DefaultExt = "txt"
             ' The built-in prompt is off because the existence check below asks instead.
             .OverwritePrompt = False
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
         If System.IO.File.Exists(SFD1.FileName) Then
             intAns = MsgBox("File exists.  Overwrite?", vbYesNo, "")
