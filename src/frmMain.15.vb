@@ -40,7 +40,7 @@ Partial Friend Class frmMain
             .Title = "Open .gpx File"
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", "")
             .DefaultExt = "gpx"
-            .ShowDialog()
+            If .ShowDialog() = DialogResult.Cancel Then Exit Sub
         End With
         Cursor.Current = Cursors.WaitCursor
         sDesFile = OFD1.FileName
@@ -522,6 +522,7 @@ ErrHand:
                         nLoaded = nLoaded + 1
                     End If
                     Call WriteRecord(DesFile, nSSN, bResp, sErrMsg)
+                    If sErrMsg <> "" Then GoTo ErrHand
                 End If
             End If
         Next
@@ -532,6 +533,7 @@ ErrHand:
             Call ReadRecord(DesFile, i, 0)
             Desc.Restart = "Y"
             Call WriteRecord(DesFile, 0, bResp, sErrMsg)
+            If sErrMsg <> "" Then GoTo ErrHand
         End If
         MsgBox(nLoaded.ToString & " PIDs updated in .des file!")
         Exit Sub
