@@ -27,7 +27,7 @@ Partial Friend Class frmMain
             .Title = "Open Garmin File"
             .InitialDirectory = GetSetting(My.Application.Info.Title, "Settings", "LastDdesDirectory")
             .DefaultExt = "txt"
-            .ShowDialog()
+            If .ShowDialog() = DialogResult.Cancel Then Exit Sub
         End With
         varDesc = OFD1.FileName
 
