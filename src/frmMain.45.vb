@@ -22,6 +22,7 @@ Partial Friend Class frmMain
 
         'get highest ssn used globally (used for default value in ssn input box)
         GetHighestSSN(Resp)
+        If Resp <> "" Then GoTo ErrTrap
 
         'enter starting ssn
         SSTxt = "Enter Starting SSN:" & vbLf & "(Highest SSN used - " & Str(HighSSN) & ")"
