@@ -341,12 +341,15 @@ ErrorHandler:
         Cursor.Current = Cursors.WaitCursor
 
         GetHighestSSN(strError)
+        If strError <> "" Then GoTo ErrorHandler
 
         strPrompt = "Enter Starting SSN:" & vbLf &
                         "(Highest SSN used - " & HighSSN.ToString & ")"
-        ' ThisSSN is a Short, so non-numeric input gives 0 and values above 32767 raise an
-        ' overflow into the error handler. The default offered is HighSSN + 1.
+        ' ThisSSN is a Short, so non-numeric input or Cancel gives 0, which ends the import, and
+        ' values above 32767 raise an overflow into the error handler. The default offered is
+        ' HighSSN + 1.
         ThisSSN = Val(InputBox(strPrompt, "Input From .dat", (HighSSN + 1).ToString))
+        If ThisSSN = 0 Then Exit Sub
 
         Cursor.Current = Cursors.WaitCursor
         ' One progress step per unique mark identifier.
