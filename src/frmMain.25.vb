@@ -27,7 +27,7 @@ Partial Friend Class frmMain
 
         If System.IO.File.Exists(gst) Then
             Result = MsgBox("File exists!  Overwrite?", CType(MsgBoxStyle.YesNo + _
-                MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), "Create .dat file")
+                MsgBoxStyle.Critical, MsgBoxStyle), "Create .dat file")
             If Result = vbNo Then Exit Sub
         End If
 
