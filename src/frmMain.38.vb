@@ -39,7 +39,6 @@ Partial Friend Class frmMain
         Dim PhotoDir As String = ""
         Dim GPSStr As String = ""
         Dim VmNum As String = ""
-        Dim StartTime As Single
         Dim LclPhtoPath() As String
 
         On Error GoTo DsplyErr
@@ -232,8 +231,8 @@ Partial Friend Class frmMain
         Else
             ' This busy loop blocks the UI thread for 12 seconds, and no messages are processed
             ' meanwhile.
-            StartTime = Microsoft.VisualBasic.Timer
-            Do While Microsoft.VisualBasic.Timer - StartTime < 12
+            Dim dtWaitEnd As Date = Now.AddSeconds(12)
+            Do Until Now >= dtWaitEnd
                 'Wait until a predefined number of seconds have elapsed.
             Loop
         End If
