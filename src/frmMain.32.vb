@@ -330,7 +330,7 @@ ErrHandler:
         ' First make sure they want to do this
         X = MsgBox("Warning!" & vbNewLine _
                     & "This will renumber all descriptions in this file." & vbNewLine _
-                    & "Continue?", vbYesNo + vbQuestion + vbDefaultButton2 + vbCritical, "Renumber Descriptions")
+                    & "Continue?", vbYesNo + vbDefaultButton2 + vbCritical, "Renumber Descriptions")
 
         ' No is the default button, so pressing Enter cancels the renumbering.
         If X = vbNo Then Exit Sub
