@@ -238,7 +238,7 @@ Err_List:
 
         InvFailed = Strings.Left(DesFile, Len(DesFile) - 4) & "_Renum.txt"
         ' The second button, No, is the default, so pressing Enter does not start the renumbering.
-        ans = MsgBox("Warning!" & vbCrLf & "This will renumber all descriptions in this file." & vbCrLf & "Continue?", vbCritical + vbYesNo + vbDefaultButton2 + vbQuestion, "Renumber Descriptions")
+        ans = MsgBox("Warning!" & vbCrLf & "This will renumber all descriptions in this file." & vbCrLf & "Continue?", vbCritical + vbYesNo + vbDefaultButton2, "Renumber Descriptions")
         If ans = vbNo Then Exit Sub
 
         GetHighestSSN(RetLin)
