@@ -166,7 +166,7 @@ ErrHand:
         'v1.2.1 get number of nearby towns from control file or set default, if missing
         NumTowns = Val(GetSetting(My.Application.Info.Title, "Settings", "NumTowns", "3"))
 
-        Response = MsgBox("Warning!" & vbCrLf & "This will insert approximate location text in all 'R-M' Descriptions!" & vbCrLf & "Towns.txt file must be up-to-date!" & vbCrLf & "Continue?", MsgBoxStyle.Question Or MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, "Insert Approximate Locations")
+        Response = MsgBox("Warning!" & vbCrLf & "This will insert approximate location text in all 'R-M' Descriptions!" & vbCrLf & "Towns.txt file must be up-to-date!" & vbCrLf & "Continue?", MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, "Insert Approximate Locations")
         If Response = vbNo Then Exit Sub
 
         ' File by number
