@@ -197,7 +197,7 @@ ErrHand:
             .DefaultExt = "bfl"
             If .ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
         End With
-        SaveSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", OFD1.InitialDirectory)
+        SaveSetting(My.Application.Info.Title, "Settings", "LastBFileDirectory", Path.GetDirectoryName(OFD1.FileName))
         SaveSetting(My.Application.Info.Title, "Settings", "LastBFileName", OFD1.FileName)
         ' AllAgency holds the chosen path here, and errors come back in AllAgency1.
         AllAgency = OFD1.FileName
