@@ -176,9 +176,9 @@ Partial Module modIntData
                 Do
                     x4 += 10
                     frmMain.sbStatusBar.Items(0).Text = "Unable to connect.  Retrying in " & x4.ToString & " secs."
-                    Dim x5 As Double
-                    x5 = DateAndTime.Timer + x4
-                    Do While DateAndTime.Timer < x5
+                    Dim x5 As Date
+                    x5 = Now.AddSeconds(x4)
+                    Do While Now < x5
                     Loop
                     GetIntData(strURL, strIDBData, gblTimeOut, 0, ErrMsg)
                     If ErrMsg = "" Then
@@ -319,9 +319,9 @@ Partial Module modIntData
 				Do
 					x4 = x4 + 10
                     frmMain.sbStatusBar.Items(0).Text = "Unable to connect.  Retrying in " & x4.ToString & " secs."
-					Dim x5 As Double
-					x5 = DateAndTime.Timer + x4
-					Do While DateAndTime.Timer < x5
+					Dim x5 As Date
+					x5 = Now.AddSeconds(x4)
+					Do While Now < x5
 					Loop
 					GetIntData(strURL, strIDBData, gblTimeOut, 0, ErrMsg)
 					If ErrMsg = "" Then
@@ -337,7 +337,7 @@ Partial Module modIntData
 
 			If ErrMsg <> "" Then Exit Sub
 			
-			If x2 + x3 >= UBound(arrLat) Then Exit For
+			If x2 + x3 >= UBound(arrLat) AndAlso (x2 < 100 OrElse Trim(arrLat(x2 + x3)) = "") Then Exit For
 			
 			If blnChangePB = True Then
                 If x3 < frmMain.PB.Maximum Then
@@ -587,7 +587,7 @@ Partial Module modIntData
 				Exit For
 			End If
 			
-			If x2 + x3 >= UBound(arrPids) Then Exit For
+			If x2 < 100 AndAlso x2 + x3 >= UBound(arrPids) Then Exit For
 			
 			If x2 + x3 < frmMain.PB.Maximum Then
 				frmMain.PB.Value = x2 + x3
@@ -596,8 +596,8 @@ Partial Module modIntData
 			x3 = x3 + 100
 			
 			' Pauses two seconds between batches.
-			Dim dblEnd As Double = DateAndTime.Timer + 2
-			Do While DateAndTime.Timer < dblEnd
+			Dim dblEnd As Date = Now.AddSeconds(2)
+			Do While Now < dblEnd
 			Loop
 			
 		Next
