@@ -796,9 +796,9 @@ ERR_TRAP:
         Else
             If blnLandscape Then
                 intLblHt = 20
-                ' The canvas grows by 20 only while it stays within the limit. At 1004 rows or
+                ' The canvas grows by 20 only while it stays within the limit. At 1005 rows or
                 ' more, the label covers the bottom 20 rows of the photo.
-                If intPicHt < 1004 Then
+                If intPicHt <= 1004 Then
                     intPicHt = intPicHt + 20
                 End If
             Else        'Portrait
@@ -1188,7 +1188,7 @@ ERR_TRAP:
         Dim intCount2 As Integer, arrPhotoDate() As String, intPhotoRel As Integer, strPDate As String = ""
         Dim strExistList As String = "", objDRG As DataGridViewRow, dtDate1 As Date
         Dim arrFileList(0) As String, intCount1 As Integer, strWorkDir As String = ""
-        Dim intPhotoCnt As Integer = 0, sngTimeOut As Double, intTotalPhotos As Integer = 0
+        Dim intPhotoCnt As Integer = 0, sngTimeOut As Date, intTotalPhotos As Integer = 0
         Dim strMissPhotos As String = "", strMissPhotosDir As String = "", intLastPage As Integer
         Dim intCount3 As Integer, strSelect As String = "", strBadPID As String = "", strOldDir As String = ""
         Dim DelCount As Integer = 0, MsgResp As MsgBoxResult, strResp As String = "", arrSName() As String
@@ -1398,10 +1398,9 @@ ERR_TRAP:
                         arrPhotoPID(0) = Left(objDRG.Cells(5).Value, 6)
                         If isValidPID(arrPhotoPID(0)) Then
                             DelPhotoOnServer(arrPhotoPID(0), objDRG.Cells(5).Value, strResp, ErrMsg)
-                            ' Timer is seconds since midnight. This loop holds the UI thread for
-                            ' one second between server calls.
-                            sngTimeOut = DateAndTime.Timer
-                            Do Until DateAndTime.Timer - sngTimeOut >= 1
+                            ' This loop holds the UI thread for one second between server calls.
+                            sngTimeOut = Now
+                            Do Until Now >= sngTimeOut.AddSeconds(1)
                             Loop
                             ' The response must equal the literal "Sucess" exactly. Any other text
                             ' counts as a failure, and the delete is retried once after a 3 second
@@ -1409,8 +1408,8 @@ ERR_TRAP:
                             If strResp = "Sucess" Then
                                 IDCount += 1
                             Else
-                                sngTimeOut = DateAndTime.Timer
-                                Do Until DateAndTime.Timer - sngTimeOut >= 3
+                                sngTimeOut = Now
+                                Do Until Now >= sngTimeOut.AddSeconds(3)
                                 Loop
                                 DelPhotoOnServer(arrPhotoPID(0), objDRG.Cells(5).Value, strResp, ErrMsg)
                                 If strResp = "Sucess" Then
