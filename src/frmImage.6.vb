@@ -41,7 +41,9 @@ Partial Friend Class frmImage
             Case 1, 6
                 'Draws line and Measure
                 If m_Drawing Then
-                    DrawForm((Picture2.CreateGraphics))
+                    Dim g As Graphics = Picture2.CreateGraphics
+                    DrawForm(g)
+                    g.Dispose()
 
                     If m_Drawmode = 1 Then
                         ' mk1 is Short, so the distance rounds to whole pixels; a drag 30 across
@@ -377,7 +379,9 @@ ErrHan:
         On Error Resume Next
         ' The Graphics argument only supplies resolution; the control-sized bitmap is then cleared
         ' to the form colour and the previous buffer drawn onto it unscaled.
-        Dim bm As New Bitmap(Picture2.Size.Width, Picture2.Size.Height, Picture2.CreateGraphics())
+        Dim g As Graphics = Picture2.CreateGraphics()
+        Dim bm As New Bitmap(Picture2.Size.Width, Picture2.Size.Height, g)
+        g.Dispose()
         Me.m_BufferGraphics = Graphics.FromImage(bm)
         m_BufferGraphics.Clear(Me.BackColor)
         If Not m_BufferBitmap Is Nothing Then
@@ -689,16 +693,18 @@ ErrHan:
         Dim TP As Boolean
         TP = Me.TopMost
         On Error Resume Next
-        ' Strict comparison: a picture exactly 1024 wide or 768 high is refused. The centred red
-        ' outline is drawn straight on the control.
-        If m_PicWd <= 1024 Or m_PicHt <= 768 Then
+        ' A picture exactly 1024 wide and 768 high is accepted. The centred red outline is drawn
+        ' straight on the control.
+        If m_PicWd < 1024 Or m_PicHt < 768 Then
             MsgBox("Image to small to crop to 1024x768!")
             Exit Sub
         End If
         Me.TopMost = False
         m_BufferBitmap = m_Bitmap
         m_Rect = New Rectangle((m_PicWd - 1024) \ 2, (m_PicHt - 768) \ 2, 1024, 768)
-        Me.Picture2.CreateGraphics().DrawRectangle(Pens.Red, m_Rect)
+        Dim g As Graphics = Me.Picture2.CreateGraphics()
+        g.DrawRectangle(Pens.Red, m_Rect)
+        g.Dispose()
         ' Mode 5 makes the next drag and release crop at the rectangle's size, the drag shifting
         ' its position.
         m_Drawmode = 5
@@ -709,14 +715,16 @@ ErrHan:
         Dim TP As Boolean
         TP = Me.TopMost
         On Error Resume Next
-        If m_PicWd <= 640 Or m_PicHt <= 480 Then
+        If m_PicWd < 640 Or m_PicHt < 480 Then
             MsgBox("Image to small to crop to 640x480!")
             Exit Sub
         End If
         Me.TopMost = False
         m_BufferBitmap = m_Bitmap
         m_Rect = New Rectangle((m_PicWd - 640) \ 2, (m_PicHt - 480) \ 2, 640, 480)
-        Me.Picture2.CreateGraphics().DrawRectangle(Pens.Red, m_Rect)
+        Dim g As Graphics = Me.Picture2.CreateGraphics()
+        g.DrawRectangle(Pens.Red, m_Rect)
+        g.Dispose()
         m_Drawmode = 5
         Me.TopMost = TP
     End Sub
@@ -726,14 +734,16 @@ ErrHan:
         TP = Me.TopMost
         'Crops picture to standard 600x400
         On Error Resume Next
-        If m_PicWd <= 600 Or m_PicHt <= 400 Then
+        If m_PicWd < 600 Or m_PicHt < 400 Then
             MsgBox("Image to small to crop to 600x400!")
             Exit Sub
         End If
         Me.TopMost = False
         m_BufferBitmap = m_Bitmap
         m_Rect = New Rectangle((m_PicWd - 600) \ 2, (m_PicHt - 400) \ 2, 600, 400)
-        Me.Picture2.CreateGraphics().DrawRectangle(Pens.Red, m_Rect)
+        Dim g As Graphics = Me.Picture2.CreateGraphics()
+        g.DrawRectangle(Pens.Red, m_Rect)
+        g.Dispose()
         m_Drawmode = 5
         Me.TopMost = TP
     End Sub
@@ -743,15 +753,17 @@ ErrHan:
         TP = Me.TopMost
         'Crops picture to standard 768x1024
         On Error Resume Next
-        ' Portrait presets swap the limits; each side must exceed its target.
-        If m_PicWd <= 768 Or m_PicHt <= 1024 Then
+        ' Portrait presets swap the limits; each side must be at least its target.
+        If m_PicWd < 768 Or m_PicHt < 1024 Then
             MsgBox("Image to small to crop to 768x1024!")
             Exit Sub
         End If
         Me.TopMost = False
         m_BufferBitmap = m_Bitmap
         m_Rect = New Rectangle((m_PicWd - 768) \ 2, (m_PicHt - 1024) \ 2, 768, 1024)
-        Me.Picture2.CreateGraphics().DrawRectangle(Pens.Red, m_Rect)
+        Dim g As Graphics = Me.Picture2.CreateGraphics()
+        g.DrawRectangle(Pens.Red, m_Rect)
+        g.Dispose()
         m_Drawmode = 5
         Me.TopMost = TP
     End Sub
@@ -761,14 +773,16 @@ ErrHan:
         TP = Me.TopMost
         'Crops picture to standard 480x640
         On Error Resume Next
-        If m_PicWd <= 480 Or m_PicHt <= 640 Then
+        If m_PicWd < 480 Or m_PicHt < 640 Then
             MsgBox("Image to small to crop to 480x640!")
             Exit Sub
         End If
         Me.TopMost = False
         m_BufferBitmap = m_Bitmap
         m_Rect = New Rectangle((m_PicWd - 480) \ 2, (m_PicHt - 640) \ 2, 480, 640)
-        Me.Picture2.CreateGraphics().DrawRectangle(Pens.Red, m_Rect)
+        Dim g As Graphics = Me.Picture2.CreateGraphics()
+        g.DrawRectangle(Pens.Red, m_Rect)
+        g.Dispose()
         m_Drawmode = 5
         Me.TopMost = TP
     End Sub
@@ -778,14 +792,16 @@ ErrHan:
         TP = Me.TopMost
         'Crops picture to standard 400x600
         On Error Resume Next
-        If m_PicWd <= 400 Or m_PicHt <= 600 Then
+        If m_PicWd < 400 Or m_PicHt < 600 Then
             MsgBox("Image to small to crop to 400x600!")
             Exit Sub
         End If
         Me.TopMost = False
         m_BufferBitmap = m_Bitmap
         m_Rect = New Rectangle((m_PicWd - 400) \ 2, (m_PicHt - 600) \ 2, 400, 600)
-        Me.Picture2.CreateGraphics().DrawRectangle(Pens.Red, m_Rect)
+        Dim g As Graphics = Me.Picture2.CreateGraphics()
+        g.DrawRectangle(Pens.Red, m_Rect)
+        g.Dispose()
         m_Drawmode = 5
         Me.TopMost = TP
     End Sub
