@@ -112,6 +112,25 @@ Public Class DescTextTests
     End Sub
 
     <Fact>
+    Public Sub InsertKeepsTheTextAfterTheCaretWhenTheTextBeginsWithBlanks()
+        Dim t As New frmDescText
+        t.blnUseMark = True
+        t.txtViewFile.Text = "  A.  B."
+        t.txtViewFile.SelectionStart = 4
+        t.InsertTextString("C.")
+        Assert.Equal("  A.C.  B.", t.txtViewFile.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CopyAndCutWithNothingSelectedKeepTheText()
+        Dim t As New frmDescText
+        t.txtViewFile.Text = "THE MARK."
+        t.mnuCopy_Click(Nothing, EventArgs.Empty)
+        t.mnuCut_Click(Nothing, EventArgs.Empty)
+        Assert.Equal("THE MARK.", t.txtViewFile.Text)
+    End Sub
+
+    <Fact>
     Public Sub OwnershipAndCustomTemplatesAreInserted()
         Dim t As New frmDescText
         t.txtViewFile.Text = "OWNERSHIP--CITY PARK."
@@ -282,5 +301,15 @@ Public Class DescTextTests
         Assert.Equal("TO REACH FROM THE INTERSECTION OF ROUTE 2 AND MAIN ST, GO NORTH ON MAIN ST FOR 1.85 KM (1.15 MI) TO AN INTERSECTION.  " &
                      "TURN RIGHT AND GO EAST ON OAK RD FOR 1.44 KM (0.90 MI) TO THE MARK ON THE LEFT." & vbCrLf & vbCrLf, t.txtViewFile.Text)
         Assert.Equal(pos & vbCrLf & vbCrLf, File.ReadAllText(gblAppDataFolder & "Locations.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub TurnByTurnTakesTheMarkLatitudeTypedWithDashes()
+        Dim t As New frmDescText
+        t.blnUseMark = True
+        Fm.frmPosition.txtLatitude.Text = "39-01-10.00" : Fm.frmPosition.txtLongitude.Text = "0763900.00"
+        t.txtViewFile.Text = "39-00-00.0 076-40-00.0 I ROUTE 2 AND MAIN ST" & vbLf & "39-01-00.0 076-40-00.0 I OAK RD" & vbLf & "39-01-00.0 076-39-00.0 M"
+        t.mnuTurnByTurn_Click(Nothing, EventArgs.Empty)
+        Assert.EndsWith("GO EAST ON OAK RD FOR 1.44 KM (0.90 MI) TO THE MARK ON THE LEFT." & vbCrLf & vbCrLf, t.txtViewFile.Text)
     End Sub
 End Class

@@ -150,6 +150,18 @@ Public Class DescriptionEditorTests
     End Sub
 
     <Fact>
+    Public Sub DeletingEveryMarkEmptiesTheOtherWindowsStationLists()
+        Dim d As frmDescription = OpenEditorOnMark1()
+        Dim status As String = ""
+        Assert.Equal(2, WinDesc.My.MyProject.Forms.frmGeoInv.cboSSN.Items.Count)
+        DeleteRecord(DesFile, 1, status)
+        DeleteRecord(DesFile, 2, status)
+        Compress(DesFile, status)
+        d.LoadSSNBox()
+        Assert.Equal(0, WinDesc.My.MyProject.Forms.frmGeoInv.cboSSN.Items.Count)
+    End Sub
+
+    <Fact>
     Public Sub TextButtonAndFunctionKeysOpenTheOtherWindows()
         Dim d As frmDescription = OpenEditorOnMark1()
         Txt.Hide()

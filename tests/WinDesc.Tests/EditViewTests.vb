@@ -235,6 +235,33 @@ Public Class EditViewTests
         v.Close()
     End Sub
 
+    <Fact>
+    Public Sub ReplaceByALongerWordGoesOnToTheNextMatch()
+        Dim f As String = Path.Combine(Dir, "longer.txt")
+        File.WriteAllText(f, "A B A")
+        ViewFile(f, True, 2, "Longer", "N", False, False, False, "txt")
+        Dim v As frmEdit = Viewer("Longer")
+        v.txtFind.Text = "a"
+        v.txtReplace.Text = "AA"
+        v.cmdFindNext_Click(Nothing, EventArgs.Empty)
+        Run(v, "cmdReplace_Click", Nothing, EventArgs.Empty)
+        Run(v, "cmdReplace_Click", Nothing, EventArgs.Empty)
+        v.mnuSaveFile_Click(Nothing, EventArgs.Empty)
+        Assert.Equal("AA B AA", File.ReadAllText(f))
+        v.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RecomputeAddsAX1AndBX1OnlyForTheLinesThatHaveThem()
+        Dim s1 As String = Space(104)
+        Mid(s1, 1, 1) = "S" : Mid(s1, 5, 8) = "10.00000" : Mid(s1, 27, 8) = "2.000000"
+        Mid(s1, 78, 7) = "5.00000" : Mid(s1, 86, 7) = "1.00000"
+        Dim lines() As String = {"B", s1, Strings.Left(s1, 77), "E"}
+        Dim v As New frmEdit
+        v.Recompute("levels.bok", lines)
+        Assert.Contains("N BF = 8.00000  FB = 12.00000", lines(3))
+    End Sub
+
     <Theory>
     <InlineData("mnuViewAccuracies_Click", "Accuracies", "357", "0003  AA0003  1.2     1.4")>
     <InlineData("mnuOrthoDynGrav_Click", "Orthometric, Dynamic, Geoid Heights and Gravity", "357", "17.123")>

@@ -277,10 +277,10 @@ Public Class ExportMergePrintTests
         Assert.Equal("000050*10*0001R N391234W0764512123.4M         MDHOWARD                  AB1234", l(4))
         Assert.StartsWith("000080*26*07/", l(7))
         Assert.Equal("000110*30*RECOVERED AS DESCRIBED.", l(10))
-        Assert.Equal({"000170*30*SET IN ROCK.", "000170*AA*"}, l.Skip(16).ToArray)
+        Assert.Equal({"000170*30*SET IN ROCK.", "000180*AA*"}, l.Skip(16).ToArray)
         Dim p() As String = File.ReadAllLines(Path.Combine(Dir, "hpos.txt"))
         Assert.Equal("000080*80*0001SMITH                         39123456   N076451234   W         4B", p(7))
-        Assert.Equal("*AA*", p(8))
+        Assert.Equal("000090*AA*", p(8))
     End Sub
 
     <Fact>

@@ -54,6 +54,15 @@ Public Class GeodesyAndMapsTests
     End Sub
 
     <Fact>
+    Public Sub InverseFromTheEquatorUpAMeridianHeadsNorth()
+        Dim faz, baz, s As Double, msg As String = ""
+        GeoInv2(0, DMSToRad("0770000"), DMSToRad("010000"), DMSToRad("0770000"), faz, baz, s, msg)
+        Assert.Equal(0.0, Math.Sin(faz), 9)
+        Assert.Equal(1.0, Math.Cos(faz), 9)
+        Assert.Equal(-1.0, Math.Cos(baz), 9)
+    End Sub
+
+    <Fact>
     Public Sub GppcShowsStatePlaneLambertAndTransverseMercatorAndUtm()
         MakePosDes("gppc.des", Alpha, "3|DELTA|391930.12345|0753112.34567")
         Dim g As New frmGPPC
@@ -103,6 +112,20 @@ Public Class GeodesyAndMapsTests
     End Sub
 
     <Fact>
+    Public Sub PlotTitleShowsTheNorthingOfTheViewCenter()
+        MakePosDes("ptitle.des", Alpha, Bravo)
+        Dim msg As String = ""
+        CreateUTMFile(msg)
+        Dim p As New frmPlot
+        p.Show()
+        p.Refresh()
+        ' "North = 4,275,675  East = ...": halfway between 4233502 and 4317847.
+        Dim north As Double = CDbl(Split(Mid(p.Text, 9), " ")(0))
+        p.Close()
+        Assert.InRange(north, 4275673.0, 4275676.0)
+    End Sub
+
+    <Fact>
     Public Sub AerialViewWritesAPlacemarkPerMarkAndOpensIt()
         Dim f As String = MakePosDes("aerial.des", Alpha, Bravo)
         Dim m As New frmMain
@@ -117,6 +140,21 @@ Public Class GeodesyAndMapsTests
         Assert.Equal(2, pts.Count)
         Assert.Equal("BRAVO", pts(1).SelectSingleNode("k:name", ns).InnerText)
         Assert.Equal("-76.5,39.0,0", pts(1).SelectSingleNode("k:Point/k:coordinates", ns).InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub AerialViewDrawsTheTraverseLineBetweenMarksFrom1000On()
+        ' The first record number of a line was read one column late, so 1000 became 0.
+        Dim f As String = MakePosDes("tra.des", "1000|ALPHA|381344.20065|0771154.16835", "1001|BRAVO|390000.00000|0763000.00000")
+        TraFileName = Path.Combine(Dir, "tra.tra")
+        File.WriteAllLines(TraFileName, {"A10001001"})
+        Try
+            Dim m As New frmMain
+            m.mnuViewGE_Click(Nothing, EventArgs.Empty)
+        Finally
+            TraFileName = ""
+        End Try
+        Assert.Contains("<name>ALPHA - BRAVO</name>", File.ReadAllText(Path.ChangeExtension(f, ".kml")))
     End Sub
 
     <Fact>

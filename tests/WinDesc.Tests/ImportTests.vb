@@ -292,6 +292,20 @@ Public Class ImportTests
         Assert.Equal({"TOWER BASE", "HV0047", "R", "M"}, {Trim(Desc.Designation), Desc.Pid, Desc.DRCode, Desc.RecCode})
     End Sub
     <Fact>
+    Public Sub J10_OpusStampingOfTwoCharactersIsRead()
+        Des("0001|AB0001|FIRST")
+        Dim x As String = Text("opus2.xml", "<MARK_METADATA TYPE=""NEW"">", "  <designation>opus two</designation>",
+            "  <stamping>A1</stamping>", "</MARK_METADATA>")
+        Dim err As String = ""
+        GetHighestSSN(err)
+        Dim args() As Object = {New String() {x}, err}
+        Run(New frmMain, "ImportOpusFiles", args)
+        Assert.Equal("", args(1))
+        Dim st As Short
+        ReadRecord(DesFile, st, 2)
+        Assert.Equal({"OPUS TWO", "A1"}, {Trim(Desc.Designation), Trim(Desc.Stamping)})
+    End Sub
+    <Fact>
     Public Sub J12_PickedMarkOfAnotherDesIsCopiedUnderItsSsn()
         Dim other As String = MakeDes(Path.Combine(Dir, "other.des"), "0003|AB0003|OTHER THREE", "0007|AB0007|OTHER SEVEN")
         Des("0003|XY0003|OLD THREE", "0005|XY0005|FIVE")

@@ -141,6 +141,18 @@ Public Class PhotoTests
     End Sub
 
     <Fact>
+    Public Sub APhotoStillDownloadsAfterAFailedFtpDownload()
+        ' A failed FTP download (DevTools > Centroid) must leave the shared web client usable.
+        Dim err As String = ""
+        FtpDnldFile("anonymous", "ftpuser@mail.example", "ftp://127.0.0.1:1/none.txt", "", "none.txt", False, err)
+        Assert.Equal("Unable to connect!", err)
+        err = ""
+        GetIntPhotoFile("HV0047", Dir & "\", Dir & "\", "HV0047-TOWER_BASE-1N-20100612.jpg", err)
+        Assert.Equal("", err)
+        Assert.True(File.Exists(Path.Combine(Dir, "HV0047-TOWER_BASE-1N-20100612.jpg")))
+    End Sub
+
+    <Fact>
     Public Sub AutoLabelWritesTheNameFieldsUnderThePhoto()
         ' J44: Tools > AutoLabel Photos labels each photo with the fields ParsePhotoName reads.
         Dim f As String = Jpeg("HV0047-TOWER_BASE-1N-20100612.jpg", 320, 240)
@@ -314,5 +326,16 @@ Public Class PhotoTests
             Assert.True(If(p(2) = 1, c.R > 200 And c.B < 60, c.B > 200 And c.R < 60), p(0) & "," & p(1) & ": " & c.ToString)
         Next
         Fm.frmImage.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PhotoDownloadedOverALongerFileOfTheSameNameIsWrittenWhole()
+        ' J45: the saved photo holds the downloaded bytes only, nothing of the older, longer file.
+        Dim name As String = "HW0101-BEACH_1957-1N-19990815.jpg", err As String = "", fresh As String = NewDir()
+        GetIntPhotoFile("HW0101", "", fresh & "\", name, err)
+        File.WriteAllBytes(Path.Combine(Dir, name), New Byte(199999) {})
+        GetIntPhotoFile("HW0101", "", Dir & "\", name, err)
+        Assert.Equal("", err)
+        Assert.Equal(File.ReadAllBytes(Path.Combine(fresh, name)), File.ReadAllBytes(Path.Combine(Dir, name)))
     End Sub
 End Class

@@ -57,6 +57,25 @@ Public Class SpellCheckAndSettingsTests
         f.Close()
     End Sub
     <Fact>
+    Public Sub AUserDictionaryOfMoreThan32767WordsIsSortedWhole()
+        Dim f As String = Dir & "/UserDictionary.txt", err As String = ""
+        File.WriteAllLines(f, Enumerable.Range(1, 40000).Reverse().Select(Function(n) "W" & n.ToString("00000")))
+        SortFile(f, err)
+        Assert.Equal("", err)
+        Assert.Equal(Enumerable.Range(1, 40000).Select(Function(n) "W" & n.ToString("00000")), File.ReadAllLines(f))
+    End Sub
+
+    <Fact>
+    Public Sub SpellCheckCtrlCAndCtrlXOnAnEmptyBoxDoNotThrow()
+        Dim f As frmSpellIt = SpellForm("THE MARK.")
+        f.ActiveControl = f.txtSpell
+        Run(f, "frmSpellIt_KeyDown", f, New KeyEventArgs(Keys.Control Or Keys.C))
+        Run(f, "frmSpellIt_KeyDown", f, New KeyEventArgs(Keys.Control Or Keys.X))
+        Assert.Equal("", f.txtSpell.Text)
+        f.blnMultiDesc = False
+        f.Close()
+    End Sub
+    <Fact>
     Public Sub SpellCheckSkipsUserWordsAndIgnoredWordsAndSavesAddedOnes()
         Dim f As frmSpellIt = SpellForm("SET IN A MONEL ROD NEAR THE TRANSFORMR AND THE WELLHED.")
         f.cmdStart.PerformClick()
@@ -131,6 +150,18 @@ Public Class SpellCheckAndSettingsTests
         Run(a, "btnRegistry_Click", Nothing, EventArgs.Empty)
         Dim tv As frmTreeView = WinDesc.My.MyProject.Forms.frmTreeView
         Assert.Contains("Settings", tv.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text), StringComparer.OrdinalIgnoreCase)
+        tv.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RegistryInfoClickedAgainFillsItsOwnRoot()
+        SaveSetting(T, "Settings", "Timeout", "45")
+        Dim a As New frmAbout
+        Run(a, "btnRegistry_Click", Nothing, EventArgs.Empty)
+        Run(a, "btnRegistry_Click", Nothing, EventArgs.Empty)
+        Dim tv As frmTreeView = WinDesc.My.MyProject.Forms.frmTreeView
+        Assert.Contains("Settings", tv.TreeView1.Nodes(1).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text), StringComparer.OrdinalIgnoreCase)
+        Assert.Equal(tv.TreeView1.Nodes(0).Nodes.Count, tv.TreeView1.Nodes(1).Nodes.Count)
         tv.Close()
     End Sub
 

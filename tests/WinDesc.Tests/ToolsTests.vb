@@ -191,6 +191,58 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub RinexHeaderOfASecondFileUsesItsOwnHeaderLines()
+        ' The file in the subfolder is updated second; it has no MARKER NUMBER and no TIME OF LAST
+        ' OBS, which the first file had on other lines.
+        Dim err As String = "", isNew As Boolean, st As Short
+        Dim f As String = MakeDes(Path.Combine(Dir, "rnx2.des"), "3|JA0134|KENT ARP")
+        ReadRecord(f, st, 3)
+        Desc.Latitude = "390931.00000" : Desc.Hemi1 = "N" : Desc.Longitude = "0753129.00000" : Desc.Hemi2 = "W" : Desc.CORSID = "KNT1"
+        WriteRecord(f, 3, isNew, err)
+        Dim recAnt As String = Path.Combine(Dir, "ReceiverAntenna2.dat")
+        File.WriteAllLines(recAnt, {"ABC NGS    4702" & Space(32) & "NETR9"})
+        Dim rnx As String = Path.Combine(Dir, "rinex2"), a As String = Path.Combine(rnx, "a0010.20o"), b As String = Path.Combine(rnx, "sub", "b0010.20o")
+        Directory.CreateDirectory(Path.Combine(rnx, "sub"))
+        Dim hdr As New List(Of String) From {"     2.11           OBSERVATION DATA    G (GPS)             RINEX VERSION / TYPE",
+            "JDOE                OTHER                                   OBSERVER / AGENCY",
+            "TEMP                                                        MARKER NAME",
+            "4702                TRIMBLE NETR5       4.85                REC # / TYPE / VERS",
+            "  1237870.7217 -4795025.1941  4005997.1611                  APPROX POSITION XYZ",
+            "  2020     1     1     0     0    0.0000000     GPS         TIME OF FIRST OBS",
+            "                                                            END OF HEADER",
+            " 20  1  1  0 59 30.0000000  0  1G01"}
+        File.WriteAllLines(b, hdr)
+        hdr.Insert(3, "9999                                                        MARKER NUMBER")
+        hdr.Insert(7, "  2020     1     1     0    59   30.0000000     GPS         TIME OF LAST OBS")
+        File.WriteAllLines(a, hdr)
+        UpdateRinexFolder(recAnt, rnx, err)
+        Assert.Equal("", err)
+        Dim lines() As String = File.ReadAllLines(b)
+        Assert.Equal("4702" & Space(16) & "NETR9", Left(lines(4), 25))
+        Assert.StartsWith("  2020    01    01    00    59   30.0000000     GPS         TIME OF LAST OBS", lines(7))
+    End Sub
+
+    <Fact>
+    Public Sub RinexHeaderLeavesAnEmptyFileEmpty()
+        ' The empty file in the subfolder is updated after a full one and must not get its lines.
+        Dim err As String = ""
+        MakeDes(Path.Combine(Dir, "rnx3.des"), "3|JA0134|KENT ARP")
+        Dim recAnt As String = Path.Combine(Dir, "ReceiverAntenna3.dat")
+        File.WriteAllLines(recAnt, {"ABC NGS    4702" & Space(32) & "NETR9"})
+        Dim rnx As String = Path.Combine(Dir, "rinex3"), b As String = Path.Combine(rnx, "sub", "b0010.20o")
+        Directory.CreateDirectory(Path.Combine(rnx, "sub"))
+        File.WriteAllLines(Path.Combine(rnx, "a0010.20o"), {"     2.11           OBSERVATION DATA    G (GPS)             RINEX VERSION / TYPE",
+            "JDOE                OTHER                                   OBSERVER / AGENCY",
+            "TEMP                                                        MARKER NAME",
+            "4702                TRIMBLE NETR5       4.85                REC # / TYPE / VERS",
+            "  2020     1     1     0     0    0.0000000     GPS         TIME OF FIRST OBS",
+            "                                                            END OF HEADER"})
+        File.WriteAllText(b, "")
+        UpdateRinexFolder(recAnt, rnx, err)
+        Assert.Equal(0L, New FileInfo(b).Length)
+    End Sub
+
+    <Fact>
     Public Sub GFileStationsFollowTheBFileNumbersOfTheirSerials()
         ' Renumber GFile Using BFile after its two dialogs: serials 0101/0202 are numbers 10/20 in
         ' the BFile, so the C record 0001-0002 carrying them becomes 0010-0020.
@@ -246,6 +298,16 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub SerfilTakesANameNumberedAboveEverySerial()
+        ' An *80* numbered past every *25* used to index past the name list and end in an error.
+        Dim err As String = ""
+        Dim m As New frmMain
+        m.CreateSerfil({"000010*25*0010      0101", "000020*80*0010ALPHA", "000030*80*0020BRAVO"}, Dir & "/", err)
+        Assert.Equal("", err)
+        Assert.Equal({"0101   0010" & Space(12) & "ALPHA"}, File.ReadAllLines(Path.Combine(Dir, "serfil")))
+    End Sub
+
+    <Fact>
     Public Sub Dup27RecordsAreRemovedAndTheBFileRenumbered()
         ' Remove > Duplicate *27* Records before its initials prompt.
         Dim err As String = ""
@@ -294,6 +356,22 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub BBKInfoReadsTheTimesAfterTheOccupationWithoutAnEightyRecord()
+        ' Without *80* records the start and stop times used to be read from the *25* itself.
+        Dim r25 As String = Space(40), rSt As String = Space(60), rSp As String = Space(60)
+        Mid(r25, 1) = "000020*25*0010 1234AKNT1   R01  A01"
+        Mid(rSt, 1) = "000030*27*" : Mid(rSt, 21) = "09001.500" : Mid(rSt, 56) = "1.523"
+        Mid(rSp, 1) = "000040*28*" : Mid(rSp, 21) = "1000"
+        Dim b As String = Path.Combine(Dir, "no80.bfl")
+        File.WriteAllLines(b, {"000010*AA*HZTLOBS", r25, rSt, rSp})
+        Dim rpt As String = "", err As String = ""
+        Dim m As New frmMain
+        m.ListBBKInfo(b, rpt, err)
+        Assert.Equal("", err)
+        Assert.Equal(Join({Space(30), "0010", "KNT1", "1234A", "0900", "1000", Space(28), Space(20), "1.523", "1.500", Space(10), Space(48)}, "  ") & vbCrLf, rpt)
+    End Sub
+
+    <Fact>
     Public Sub GarminFileUpdatesMarksByPidAndAddsNewOnes()
         ' Get Positions From a Garmin File after its dialog: AB1234 is found by PID and updated,
         ' ECHO is new and appended after the highest SSN.
@@ -333,6 +411,23 @@ Public Class ToolsTests
         Assert.Equal({"N383000.1", "W0771500.1", "O", "W"}, {d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude), d.HSource, d.HTech})
         d = Mark(3)
         Assert.Equal({"ECHO", "AB1239", "N384500.1", "W0773000.0"}, {Trim(RemNull(d.Designation)), d.Pid, d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude)})
+    End Sub
+
+    <Fact>
+    Public Sub KmlOfMoreThan32767LinesIsReadToTheEnd()
+        ' A Short line counter used to overflow past line 32767, so no point was imported.
+        MakeDes(Path.Combine(Dir, "big.des"), "1|AB1234|ALPHA")
+        Dim lines As New List(Of String) From {"<kml><Document>"}
+        For i As Integer = 1 To 8200
+            lines.AddRange({"<Placemark>", "<name>AREA " & i & "</name>", "<description>no position</description>", "</Placemark>"})
+        Next
+        lines.AddRange({"<Placemark>", "<name>ALPHA</name>", "<coordinates>-77.2500278,38.5000278,0</coordinates>", "</Placemark>", "</Document></kml>"})
+        Dim k As String = Path.Combine(Dir, "big.kml")
+        File.WriteAllLines(k, lines)
+        Dim added, updated As Short, err As String = ""
+        Assert.False(New frmMain().GetKmlHHPositions(k, added, updated, err))
+        Assert.Equal({0S, 1S}, {added, updated})
+        Assert.Equal("N383000.1", Mark(1).Hemi1 & Trim(Mark(1).Latitude))
     End Sub
 
     <Fact>

@@ -212,4 +212,17 @@ Public Class WebImportTests
         GetIntData(BaseUrl & "/cgi-bin/ds_mark.prl?PidBox=HV0047", ret, 30, 0, msg)
         Assert.Equal("Unable to connect to the remote server!", msg)
     End Sub
+
+    <Fact>
+    Public Sub DatasheetsOf101PidsIncludeTheLastPid()
+        ' The 101st PID starts a second batch of the datasheet request.
+        Dim pids(100) As String, data As String = "", ver As String = "", msg As String = ""
+        For i As Integer = 0 To 99
+            pids(i) = "HV0047"
+        Next
+        pids(100) = "HW0101"
+        GetIntDsdata1(pids, data, ver, 30, msg)
+        Assert.Equal("", msg)
+        Assert.Contains(" HW0101  DESIGNATION -  BEACH 1957", data)
+    End Sub
 End Class

@@ -160,6 +160,16 @@ Public Class WebLookUpTests
     End Sub
 
     <Fact>
+    Public Sub ZeroFrpPidsAreWrittenThirtyToAFile()
+        ' Get > FPR writes the PIDs of empty FPRs 30 to a file: 31 PIDs give 30 and 1.
+        Dim pids() As String = Enumerable.Range(1, 31).Select(Function(n) "HV" & n.ToString("0000")).ToArray, err As String = ""
+        ATF(Dir & "/ZeroFRPPids.txt", pids, "DOS", err, 30)
+        Assert.Equal("", err)
+        Assert.Equal(pids.Take(30), File.ReadAllLines(Dir & "/ZeroFRPPids1.txt"))
+        Assert.Equal({"HV0031"}, File.ReadAllLines(Dir & "/ZeroFRPPids2.txt"))
+    End Sub
+
+    <Fact>
     Public Sub HistoricalTextIsWrittenAndADescriptionMatchingARecoveryDeleted()
         Marks("ht.des", "1|HV0047|TOWER BASE|382215.12345")
         Dim st As Short, isNew As Boolean, err As String = ""

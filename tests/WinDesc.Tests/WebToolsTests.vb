@@ -131,6 +131,16 @@ Public Class WebToolsTests
         Assert.True(Split(nb(0), vbCrLf).Length > 4)
     End Sub
 
+    <Fact>
+    Public Sub NeighborsForAllFetchTheHundredAndFirstPosition()
+        ' A second batch of one position: row 100 after a full batch of rows 0 to 99.
+        Dim la(100) As String, lo(100) As String, nb(0) As String, msg As String = ""
+        la(0) = "382215.12345" : lo(0) = "0753612.54321" : la(100) = "382301.33" : lo(100) = "0753501.2"
+        GetNeighborsForAllJSON(la, lo, nb, msg, True)
+        Assert.Equal("", msg)
+        Assert.StartsWith("|HV0041|", nb(100))
+    End Sub
+
     ''' <summary>Neighbor for all Marks: the CNT column of a mark without state and county stays
     ''' blank, not the county code of the mark listed before it; that mark has its own.</summary>
     <Fact>
@@ -252,6 +262,17 @@ Public Class WebToolsTests
     End Sub
 
     <Fact>
+    Public Sub EastLongitudeLooksUpTheZoneOfItsWestEquivalent()
+        Dim f As New frmPosition
+        WinDesc.My.MyProject.Forms.frmDescription.cboState.Text = "MD"
+        f.txtHemi1.Text = "N" : f.txtLatitude.Text = "382215.47345"
+        f.txtHemi2.Text = "E" : f.txtLongitude.Text = "2842347.85679"
+        Run(f, "txtLongitude_Leave", f.txtLongitude, EventArgs.Empty)
+        Assert.Equal("W", f.txtHemi2.Text)
+        Assert.Equal("MD", Strings.Left(f.cboZone_1.Text, 2))
+    End Sub
+
+    <Fact>
     Public Sub DiscrepForAllReportsWhereTheDesDiffersFromTheIdb()
         Recoveries("dis.des", "1|HV0047|TOWER BASE|20240101", "2|HV0041|MILL PONDS|20240101")
         Dim m As New frmMain
@@ -259,5 +280,52 @@ Public Class WebToolsTests
         Dim rep As String = File.ReadAllText(Path.Combine(Dir, "dis.dis"))
         Assert.Matches("DESIGNATION +MILL PONDS +MILL POND ", rep)
         Assert.DoesNotMatch("DESIGNATION +TOWER BASE", rep)
+    End Sub
+
+    <Fact>
+    Public Sub StatesAndCountiesOfTwentyPositionsFillBothBatches()
+        Dim ll(20) As String, stco(20) As String, msg As String = ""
+        For i As Integer = 1 To 20
+            ll(i) = "38-22-15.1_075-36-12.5"
+        Next
+        GetIntStCo(ll, stco, gblTimeOut, msg)
+        Assert.Equal("", msg)
+        Assert.Equal("MD", Strings.Left(stco(20), 2))
+    End Sub
+
+    <Fact>
+    Public Sub HeightsOf101PidsIncludeTheLastPid()
+        ' The 101st PID starts a second batch of the height request.
+        Dim pids(100) As String, vd() As String = Nothing, msg As String = ""
+        For i As Integer = 0 To 99
+            pids(i) = "HV0047"
+        Next
+        pids(100) = "HV0048"
+        GetVDataForAll(pids, vd, gblTimeOut, msg, False)
+        Assert.Equal("", msg)
+        Assert.Equal("12.101", Split(vd(100), "|")(2))
+    End Sub
+
+    <Fact>
+    Public Sub MarkDataOfAListWithABlankEntryIsFetched()
+        ' J16 blanks the files not named by a PID, so the batch sends fewer PIDs than it holds.
+        Dim idb() As String = Nothing, msg As String = ""
+        GetIDBDataForAllJson({"HV0047", "", "HV0048"}, idb, gblTimeOut, msg, False)
+        Assert.Equal("", msg)
+        Assert.Contains("|TOWER BASE RM 1|", idb(1))
+    End Sub
+
+    <Fact>
+    Public Sub DiscrepForAllLeavesOutThePositionOfANad27Record()
+        Recoveries("dis27.des", "1|HV0047|TOWER BASE|20240101")
+        Dim st As Short, isNew As Boolean, err As String = ""
+        ReadRecord(DesFile, st, 1)
+        Desc.HDat = "27" : Desc.Hemi1 = "N" : Desc.Latitude = "382214.79345" : Desc.Hemi2 = "W" : Desc.Longitude = "0753613.61321"
+        WriteRecord(DesFile, 1, isNew, err)
+        Dim m As New frmMain
+        Run(m, "mnuDiscrepForAll_Click", m.mnuDiscrepForAll, EventArgs.Empty)
+        Dim rep As String = File.ReadAllText(Path.Combine(Dir, "dis27.dis"))
+        Assert.Contains("Discrepancies for 0001", rep)
+        Assert.DoesNotMatch("NAD 83 L(AT|ON)", rep)
     End Sub
 End Class
