@@ -4,7 +4,7 @@ Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports System.IO
 
-''' <summary>The photo services of the NGS image server (hosts.md 2.D): cgi-bin/get_image.prl
+''' <summary>The photo services of the NGS image server: cgi-bin/get_image.prl
 ''' (PROCESSING=list: the HTML list of a PID's photos; PROCESSING=get_image: one photo as JPEG)
 ''' and ImageTools/DeleteImage and ImageTools/RenameImage (maintenance, replying "Sucess" to a delete,
 ''' the spelling ListPhotosHDIDB counts, and "Success" to a rename).

@@ -4,8 +4,8 @@ Imports WinDesc
 Imports Xunit
 
 ''' <summary>
-''' Edit > Descriptive Data (J30): frmDescription with frmPosition and the Text window, and its
-''' Delete (W01), Carry (W02), Text (W11) and function-key (W10) commands.
+''' Edit > Descriptive Data: frmDescription with frmPosition and the Text window, and its
+''' Delete, Carry, Text and function-key commands.
 ''' </summary>
 Public Class DescriptionEditorTests
     Implements IClassFixture(Of NgsServerFixture)
@@ -248,7 +248,7 @@ Public Class DescriptionEditorTests
 
     <Fact>
     Public Sub PhotoButtonOpensTheMarksPhotoInThePhotoWindow()
-        ' W07: button "3" finds PID-DESIG-3N-yyyyMMdd.jpg in the photo folder and shows it in frmImage
+        ' Button "3" finds PID-DESIG-3N-yyyyMMdd.jpg in the photo folder and shows it in frmImage
         ' with the direction of its name (close-ups, button "1", are found only as PID-DESIG-1-date).
         Dim d As frmDescription = OpenEditorOnMark1()
         Using b As New Drawing.Bitmap(48, 32)
@@ -267,7 +267,7 @@ Public Class DescriptionEditorTests
 
     <Fact>
     Public Sub EditorMarkIsWrittenAsADatasheet()
-        ' W09's D-Sht ends in a modal viewer; the Aerial button (W05) writes the same datasheet of
+        ' The D-Sht button ends in a modal viewer; the Aerial button writes the same datasheet of
         ' the saved editor mark (SaveData, ReadRecord, ExportDsdata) to Dsdata.htm beside the .des.
         Dim d As frmDescription = OpenEditorOnMark1()
         gblAppDataFolder = Dir & ""
@@ -287,7 +287,7 @@ Public Class DescriptionEditorTests
 
     <Fact>
     Public Sub RecoveryTypedAfterDsdataWebIsSaved()
-        ' W04: after a new mark (D), a new SSN's mark HV0048 comes from Dsdata (web) as a recovery
+        ' After a new mark (D), a new SSN's mark HV0048 comes from Dsdata (web) as a recovery
         ' (R, M); the recovery typed then is saved as typed.
         Dim d As frmDescription = OpenEditorOnMark1()
         d.cboDRCode.Text = "D"
@@ -310,7 +310,7 @@ Public Class DescriptionEditorTests
 
     <Fact>
     Public Sub DiscrepancyKeyListsWhereTheMarkDiffersFromItsIdbRecord()
-        ' W10: F6 (its right-click item) reads the mark's IDB record from the stand-in's discreps
+        ' F6 (its right-click item) reads the mark's IDB record from the stand-in's discreps
         ' table and shows the fields that differ in a viewer.
         Dim d As frmDescription = OpenEditorOnMark1()
         d.txtPid.Text = "HV0041"

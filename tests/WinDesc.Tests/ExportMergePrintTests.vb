@@ -215,7 +215,7 @@ Public Class ExportMergePrintTests
     ''' <summary>GPS Exchange (.gpx): a waypoint for the mark with a position; the mark without one
     ''' is left out.</summary>
     <Fact>
-    Public Sub J23_GpxLeavesOutTheMarkWithoutPosition()
+    Public Sub GpxLeavesOutTheMarkWithoutPosition()
         Dim f As String = TwoMarks("g.des")
         Dim m As New frmMain
         m.ExportGPXFile()
@@ -226,7 +226,7 @@ Public Class ExportMergePrintTests
 
     ''' <summary>Ascii File of Text with its header: the project title and comment stand at the top.</summary>
     <Fact>
-    Public Sub J19_AsciiFileStartsWithTheProjectComment()
+    Public Sub AsciiFileStartsWithTheProjectComment()
         Dim des As String = TwoMarks("c.des"), lst As String = "", st As Short, isNew As Boolean
         ReadRecord(des, st, 0)
         Desc.DescriptiveText = Space(139) & Fmt3("TEST PROJECT", 71) & "FIRST COMMENT"
@@ -243,7 +243,7 @@ Public Class ExportMergePrintTests
     ''' <summary>Ascii File of Text: each mark under its SSN and designation, its text under the
     ''' heading of its kind, wrapped at 78 columns and broken where the text has line breaks.</summary>
     <Fact>
-    Public Sub J19_AsciiFileHoldsEachMarkWithItsTextUnderItsHeading()
+    Public Sub AsciiFileHoldsEachMarkWithItsTextUnderItsHeading()
         Dim des As String = TwoMarks("t.des"), lst As String = "", st As Short, isNew As Boolean
         ReadRecord(des, st, 1)
         Desc.DescriptiveText = String.Join(" ", Enumerable.Repeat("WORD", 20))
@@ -260,7 +260,7 @@ Public Class ExportMergePrintTests
     ''' <summary>GEODDESC (.ha): the project records from the header as the project data window
     ''' leaves it, each mark's *10*..*30* records, and a *80* position record for a W (DGPS) mark.</summary>
     <Fact>
-    Public Sub J22_GeoddescFileHoldsTheProjectAndMarkRecords()
+    Public Sub GeoddescFileHoldsTheProjectAndMarkRecords()
         Dim des As String = TwoMarks("h.des"), err As String = "", st As Short, isNew As Boolean
         ReadRecord(des, st, 0)
         Desc.DescriptiveText = Space(34) & "83 2010.00 GR80AAMNGS   " & Fmt3("NATIONAL GEODETIC SURVEY", 80) & "A" & Fmt3("TEST PROJECT", 71) & "FIRST COMMENT"
@@ -284,7 +284,7 @@ Public Class ExportMergePrintTests
     End Sub
 
     <Fact>
-    Public Sub J24_HandHeldFileHoldsOnlyTheMarkWithPidAndGpsPosition()
+    Public Sub HandHeldFileHoldsOnlyTheMarkWithPidAndGpsPosition()
         TwoMarks("hh.des")
         Dim m As New frmMain
         m.ExportHandHeld()

@@ -230,7 +230,7 @@ Public Class CorsCentroidTests
     End Sub
 End Class
 
-''' <summary>The Aerial View of the neighbors and the editor's OPUS datasheet ("O", W06) on the
+''' <summary>The Aerial View of the neighbors and the editor's OPUS datasheet ("O") on the
 ''' stand-in's marks.</summary>
 Public Class NeighborsMapAndOpusTests
     Implements IClassFixture(Of NgsServerFixture)

@@ -41,7 +41,7 @@ Public Class ImportTests
     End Function
 
     <Fact>
-    Public Sub J13_DscMarksOverwriteMatchingSsnAndAreAdded()
+    Public Sub DscMarksOverwriteMatchingSsnAndAreAdded()
         Dim f As String = Des("7|AB1234|OLD NAME")
         Dim err As String = "", st As Short
         ImportDFile(Dsc("in.dsc", "0007|AB1234|NEW NAME|385212.34567|0770123.45678|MARK IS 2 M NORTH.", "0008|      |SECOND|385300.00000|0770200.00000|NEW MARK."), f, False, err)
@@ -59,7 +59,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J02_OpenedDscBecomesANewDesThatReads()
+    Public Sub OpenedDscBecomesANewDesThatReads()
         Dim f As String = Path.Combine(Dir, "in.des")
         Dim err As String = ""
         ImportDFile(Dsc("in.dsc", "0003|AB1234|ONE|385212.34567|0770123.45678|TEXT."), (f), True, err)
@@ -73,7 +73,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J02_OpenedDscIsWrittenWithBlanksNotNulls()
+    Public Sub OpenedDscIsWrittenWithBlanksNotNulls()
         Dim f As String = Path.Combine(Dir, "blank.des"), err As String = ""
         ImportDFile(Dsc("in.dsc", "0003|AB1234|ONE|385212.34567|0770123.45678|TEXT."), f, True, err)
         Assert.Equal("", err)
@@ -81,7 +81,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J02_CorruptedDesIsReportedAndRepaired()
+    Public Sub CorruptedDesIsReportedAndRepaired()
         Dim f As String = Des("1|AA0001|ONE", "2|AA0002|TWO")
         Dim err As String = "", n As Integer, names As String = ""
         Using s As New FileStream(f, FileMode.Append) : s.Write(New Byte() {65, 66, 67}, 0, 3) : End Using
@@ -96,7 +96,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J13_FileThatIsNoDFileLeavesTheDesAsItWas()
+    Public Sub FileThatIsNoDFileLeavesTheDesAsItWas()
         Dim f As String = Des("1|AA0001|ONE")
         Dim before() As Byte = File.ReadAllBytes(f), err As String = ""
         ImportDFile(Text("notes.dsc", "JUST SOME NOTES"), f, False, err)
@@ -107,7 +107,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J11_UnifiedHaFileBecomesDes()
+    Public Sub UnifiedHaFileBecomesDes()
         BbkFile = Text("job.ha",
             "000010*32*GEODDESC NOS   NATIONAL OCEAN SERVICE                          20240101",
             "000020*00*N2011.00GRS8",
@@ -143,7 +143,7 @@ Public Class ImportTests
     End Function
 
     <Fact>
-    Public Sub J09_BFileBySsnUpdatesDesignationPositionAndHeight()
+    Public Sub BFileBySsnUpdatesDesignationPositionAndHeight()
         Dim f As String = Des("1|AA0001|ONE", "2|AA0002|TWO")
         Dim nD, nP, nO As Integer, err As String = ""
         ImportBFile(BFile("0001", "ONE RESET", "12345"), "SSN", nD, nP, nO, err)
@@ -157,7 +157,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J09_BFileByDesignationFindsTheMarkWhateverItsSsn()
+    Public Sub BFileByDesignationFindsTheMarkWhateverItsSsn()
         Dim f As String = Des("1|AA0001|ONE", "2|AA0002|TWO")
         Dim nD, nP, nO As Integer, err As String = ""
         ImportBFile(BFile("0050", "TWO", "2000"), "Designation", nD, nP, nO, err)
@@ -170,7 +170,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J09_BFileByDesignationAddsAnUnknownMarkUnderTheNextFreeSsn()
+    Public Sub BFileByDesignationAddsAnUnknownMarkUnderTheNextFreeSsn()
         Dim f As String = Des("1|AA0001|ONE", "2|AA0002|TWO")
         Dim b As String = Text("b2.bfl", "000010*32*HZTLOBS NOS",
             ("000020*80*0099" & "TWO".PadRight(30)).PadRight(44) & "38521234567N077012345678W       MD",
@@ -202,7 +202,7 @@ Public Class ImportTests
     End Function
 
     <Fact>
-    Public Sub J08_DsdataMarksAreListedIndexedAndLoaded()
+    Public Sub DsdataMarksAreListedIndexedAndLoaded()
         Dim lines As New List(Of String) From {"1        National Geodetic Survey,   Retrieval Date = JANUARY 5, 2024"}
         lines.AddRange(Sheet("AB1234", "FIRST"))
         lines.AddRange(Sheet("CD5678", "SECOND"))
@@ -232,7 +232,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J09_J11_FilesWithoutBluebookRecordsLeaveTheDesAsItWas()
+    Public Sub J11_FilesWithoutBluebookRecordsLeaveTheDesAsItWas()
         Dim f As String = Des("1|AA0001|ONE")
         Dim before() As Byte = File.ReadAllBytes(f), err As String = "", n As Integer
         BbkFile = Text("notes.ha", "JUST SOME NOTES")
@@ -244,14 +244,14 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J08_FileWithoutDatasheetsListsNothing()
+    Public Sub FileWithoutDatasheetsListsNothing()
         Dim listing() As String = {"x"}
         GetMarkListing(Text("notes.dat", "JUST SOME NOTES"), listing)
         Assert.Null(listing)
     End Sub
 
     <Fact>
-    Public Sub J14_SdfFileWithOneMark()
+    Public Sub SdfFileWithOneMark()
         Dim f As String = Des("1|AA0001|ONE")
         Dim sdf As String = Text("one.json", "{""marks"": [{""PID"": ""AB1234"", ""DESIGNATION"": ""SDF MARK"", ""NAD_83_LAT"": ""N385212.34567"", ""NAD_83_LON"": ""W0770123.45678"", ""STATE"": ""MD""}]}")
         Dim err As String = ""
@@ -266,7 +266,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub J14_FileThatIsNoJsonLeavesTheDesAsItWas()
+    Public Sub FileThatIsNoJsonLeavesTheDesAsItWas()
         Dim f As String = Des("1|AA0001|ONE")
         Dim before() As Byte = File.ReadAllBytes(f), err As String = ""
         ImportSDFFile(Text("notes.json", "JUST SOME NOTES"), f, False, err)
@@ -274,7 +274,7 @@ Public Class ImportTests
         Assert.Equal(before, File.ReadAllBytes(f))
     End Sub
     <Fact>
-    Public Sub J10_OpusNewAndRecoveryBlocksBecomeRecordsAfterTheHighestSsn()
+    Public Sub OpusNewAndRecoveryBlocksBecomeRecordsAfterTheHighestSsn()
         Des("0001|AB0001|FIRST")
         Dim x As String = Text("opus.xml", "<MARK_METADATA TYPE=""NEW"">", "  <designation>opus one</designation>",
             "  <MONUMENT_TYPE CODE=""D"">", "  <SETTING CODE=""7"">", "  <description>THE MARK IS 2 M N OF A POLE.</description>",
@@ -292,7 +292,7 @@ Public Class ImportTests
         Assert.Equal({"TOWER BASE", "HV0047", "R", "M"}, {Trim(Desc.Designation), Desc.Pid, Desc.DRCode, Desc.RecCode})
     End Sub
     <Fact>
-    Public Sub J10_OpusStampingOfTwoCharactersIsRead()
+    Public Sub OpusStampingOfTwoCharactersIsRead()
         Des("0001|AB0001|FIRST")
         Dim x As String = Text("opus2.xml", "<MARK_METADATA TYPE=""NEW"">", "  <designation>opus two</designation>",
             "  <stamping>A1</stamping>", "</MARK_METADATA>")
@@ -306,7 +306,7 @@ Public Class ImportTests
         Assert.Equal({"OPUS TWO", "A1"}, {Trim(Desc.Designation), Trim(Desc.Stamping)})
     End Sub
     <Fact>
-    Public Sub J12_PickedMarkOfAnotherDesIsCopiedUnderItsSsn()
+    Public Sub PickedMarkOfAnotherDesIsCopiedUnderItsSsn()
         Dim other As String = MakeDes(Path.Combine(Dir, "other.des"), "0003|AB0003|OTHER THREE", "0007|AB0007|OTHER SEVEN")
         Des("0003|XY0003|OLD THREE", "0005|XY0005|FIVE")
         Dim m As New frmMain

@@ -158,7 +158,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ChosenTextFontIsSetAndKeptForTheNextStart()
-        ' J49 Tools > Options > Change Text Font, after OK in the font dialog.
+        ' Tools > Options > Change Text Font, after OK in the font dialog.
         Dim f As New frmMain
         Dim title As String = WinDesc.My.MyProject.Application.Info.Title
         f.SetTextFont(New Drawing.Font("DejaVu Serif", 11))

@@ -60,7 +60,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub RenameReadsTheDateFromExifAndTheMarkFromTheName()
-        ' J43: RenPhotoWODes builds DESIG-<num><dir>-<date>.jpg from these fields.
+        ' RenPhotoWODes builds DESIG-<num><dir>-<date>.jpg from these fields.
         Dim f As String = Jpeg("ALPHA-3NE.jpg", exifDate:="2021:05:06 10:20:30")
         Dim a As String = "", pid As String = "", desig As String = "", num As String = "", pdir As String = "", dt As String = ""
         Dim exif As Boolean, err As String = ""
@@ -71,7 +71,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub RenameUsingDesRenamesThePhotoOfATwoWordDesignation()
-        ' J43: Tools > Rename Photos Using .des File once the photo folder is known.
+        ' Tools > Rename Photos Using .des File once the photo folder is known.
         MakeDes(Path.Combine(Dir, "r.des"), "1|HV0047|TOWER BASE")
         Jpeg("TOWER_BASE-1-20251201.jpg")
         gblPhotoDir = Dir & "\"
@@ -84,7 +84,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub AutoCropAndAutoResizeGive1024x768()
-        ' J44: Tools > AutoCrop with 1024x768 passes zero margins; AutoResize scales down.
+        ' Tools > AutoCrop with 1024x768 passes zero margins; AutoResize scales down.
         Dim c As String = Jpeg("crop.jpg", 1200, 900), r As String = Jpeg("resize.jpg", 2048, 1536), done As Boolean
         CropPhoto(c, 0, 0, 0, 0, done)
         Assert.True(done)
@@ -99,7 +99,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub PhotoButtonShowsTheMarksPhotoInThePhotoWindow()
-        ' W07: the photo button's ViewPhoto finds the mark's photo in the .des folder and loads it
+        ' The photo button's ViewPhoto finds the mark's photo in the .des folder and loads it
         ' through Temp.jpg in the app-data folder (a "\" path, which GDI+ used to refuse).
         MakeDes(Path.Combine(Dir, "p.des"), "1|AB1234|ALPHA")
         Jpeg("AB1234-ALPHA-1-20200101.jpg")
@@ -113,7 +113,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub ServerPhotosAreListedAndShownInThePhotoWindow()
-        ' J45/W08: the photo list (JSON) names the stand-in's photos, and ViewIDBPhotos downloads
+        ' The photo list (JSON) names the stand-in's photos, and ViewIDBPhotos downloads
         ' them and shows the last one.
         Dim lst() As String = {""}, err As String = ""
         GetIntPhotoListForAll({"HW0101"}, lst, 60, err, False, False)
@@ -128,7 +128,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub PhotosFromTheIDBDownloadsEachListedPhotoByItsPid()
-        ' J45: DevTools > Get > Photos From the IDB downloads each "PID||date||file name" line of
+        ' DevTools > Get > Photos From the IDB downloads each "PID||date||file name" line of
         ' the photo list by its PID (field 0) and file name (field 4).
         Dim lst() As String = {""}, err As String = ""
         GetIntPhotoListForAll({"HV0047", "HW0101"}, lst, 60, err, True, False)
@@ -154,7 +154,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub AutoLabelWritesTheNameFieldsUnderThePhoto()
-        ' J44: Tools > AutoLabel Photos labels each photo with the fields ParsePhotoName reads.
+        ' Tools > AutoLabel Photos labels each photo with the fields ParsePhotoName reads.
         Dim f As String = Jpeg("HV0047-TOWER_BASE-1N-20100612.jpg", 320, 240)
         Dim a As String = "", b As String = "", c As String = "", d As String = ""
         ParsePhotoName(f, a, b, c, d)
@@ -168,7 +168,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub CheckPhotosForLoadingPassesOnlyALabeledPhoto()
-        ' J44: NGS Tools > Check Photos for Loading checks each photo GetFileList finds in the folder.
+        ' NGS Tools > Check Photos for Loading checks each photo GetFileList finds in the folder.
         InsertLabel(Jpeg("HV0047-TOWER_BASE-1-20100612.jpg", 320, 240), "TOWER BASE, HV0047, 1, 20100612")
         Jpeg("HV0047-TOWER_BASE-2-20100612.jpg", 320, 240)
         Dim lst(0) As String, n As Integer, err As String = "", r1 As String = "", r2 As String = ""
@@ -180,7 +180,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub PhotoAttributesReadTheExifPositionAndDate()
-        ' J44: View > Photo > Attributes takes latitude, longitude and date taken from these lines.
+        ' View > Photo > Attributes takes latitude, longitude and date taken from these lines.
         Dim s As String = "", err As String = ""
         GetExif(Jpeg("x.jpg", exifDate:="2021:05:06 10:20:30"), s, err)
         Dim l() As String = Split(s, vbCrLf)
@@ -190,7 +190,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub PhotoAttributesAreTheSameFromABigEndianExifBlock()
-        ' J44: View > Photo > Attributes of the same photo with its EXIF written "MM" and "II".
+        ' View > Photo > Attributes of the same photo with its EXIF written "MM" and "II".
         Dim mm As String = "", ii As String = "", err As String = ""
         GetExif(Jpeg("mm.jpg", exifDate:="2021:05:06 10:20:30", mm:=True), mm, err)
         GetExif(Jpeg("ii.jpg", exifDate:="2021:05:06 10:20:30"), ii, err)
@@ -200,7 +200,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub ListOnHardDriveNamesEachMarksPhotos()
-        ' J45: View > Photo > List on Hard Drive lists the photo folder's .jpg files by mark.
+        ' View > Photo > List on Hard Drive lists the photo folder's .jpg files by mark.
         MakeDes(Path.Combine(Dir, "l.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
         Jpeg("AB1234-ALPHA-1N-20200101.jpg")
         Jpeg("stray.jpg")
@@ -218,7 +218,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub DeletePhotosAlreadyLoadedDeletesOnlyTheServersPhotos()
-        ' J45: WebTools > Delete Photos Already Loaded deletes the local photos the server lists.
+        ' WebTools > Delete Photos Already Loaded deletes the local photos the server lists.
         Jpeg("HW0101-BEACH_1957-1N-19990815.jpg")
         Jpeg("HW0101-BEACH_1957-3E-19990815.jpg")
         Dim err As String = ""
@@ -230,7 +230,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub SelectAllChecksOnlyPhotosOnTheServer()
-        ' J45: in the grid of WebTools > List Photos on Server and Hard Drive, rows as
+        ' In the grid of WebTools > List Photos on Server and Hard Drive, rows as
         ' ListPhotosHDIDB adds them (local, server name), Select All ticks the server delete box.
         Dim icon As String = Path.GetFullPath(WinDesc.My.MyProject.Application.Info.DirectoryPath & "\1photo.png")
         Fm.frmDataGridView.DGV.Rows.Clear()
@@ -243,7 +243,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub DeleteOnServerIsRefusedToOtherUsers()
-        ' J45 and frmImage File > Delete From Server / Move Photo: only the named photo loaders
+        ' frmImage File > Delete From Server / Move Photo: only the named photo loaders
         ' may delete, and the stand-in's photo stays.
         Dim resp As String = "", err As String = "", lst() As String = {""}
         DelPhotoOnServer("HV0047", "HV0047-TOWER_BASE-2H-20100612.jpg", resp, err)
@@ -330,7 +330,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub PhotoDownloadedOverALongerFileOfTheSameNameIsWrittenWhole()
-        ' J45: the saved photo holds the downloaded bytes only, nothing of the older, longer file.
+        ' The saved photo holds the downloaded bytes only, nothing of the older, longer file.
         Dim name As String = "HW0101-BEACH_1957-1N-19990815.jpg", err As String = "", fresh As String = NewDir()
         GetIntPhotoFile("HW0101", "", fresh & "\", name, err)
         File.WriteAllBytes(Path.Combine(Dir, name), New Byte(199999) {})

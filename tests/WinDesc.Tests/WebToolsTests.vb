@@ -308,7 +308,7 @@ Public Class WebToolsTests
 
     <Fact>
     Public Sub MarkDataOfAListWithABlankEntryIsFetched()
-        ' J16 blanks the files not named by a PID, so the batch sends fewer PIDs than it holds.
+        ' The Web Recoveries import blanks the files not named by a PID, so the batch sends fewer PIDs than it holds.
         Dim idb() As String = Nothing, msg As String = ""
         GetIDBDataForAllJson({"HV0047", "", "HV0048"}, idb, gblTimeOut, msg, False)
         Assert.Equal("", msg)
