@@ -10,22 +10,22 @@ Friend Class dlgDelimAndType
     Public strFile As String = ""
 	
 	Public Sub LoadArray()
-		Dim File_Renamed As String
-		Dim Path_Renamed As String
+		Dim ErrMsg As String
+		Dim strFileType As String
 		
-		File_Renamed = ""
-		Path_Renamed = "" 'Path for output file (text file)
+		ErrMsg = ""
+		strFileType = "" 'Line ending type FTA reports (DOS, MAC or UNIX)
 		
 		On Error GoTo ErrHandler
 		
-		' FTA fills arrFile from strFile. When it leaves File_Renamed empty, the sub ends here.
-		Call FTA(strFile, arrFile, Path_Renamed, File_Renamed, False)
-		If File_Renamed = "" Then Exit Sub
+		' FTA fills arrFile from strFile. When it leaves ErrMsg empty, the sub ends here.
+		Call FTA(strFile, arrFile, strFileType, ErrMsg, False)
+		If ErrMsg = "" Then Exit Sub
 		
 		Exit Sub
 ErrHandler: 
 		FileClose()
-		MsgBox(Err.Description & vbCrLf & File_Renamed, MsgBoxStyle.OkOnly)
+		MsgBox(Err.Description & vbCrLf & ErrMsg, MsgBoxStyle.OkOnly)
 	End Sub
 	
 	Private Sub cboDataType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDataType_00.SelectedIndexChanged, cboDataType_01.SelectedIndexChanged, cboDataType_02.SelectedIndexChanged, cboDataType_03.SelectedIndexChanged, cboDataType_04.SelectedIndexChanged, cboDataType_05.SelectedIndexChanged, cboDataType_06.SelectedIndexChanged, cboDataType_07.SelectedIndexChanged, cboDataType_08.SelectedIndexChanged, cboDataType_09.SelectedIndexChanged, cboDataType_10.SelectedIndexChanged, cboDataType_11.SelectedIndexChanged, cboDataType_12.SelectedIndexChanged, cboDataType_13.SelectedIndexChanged, cboDataType_14.SelectedIndexChanged, cboDataType_15.SelectedIndexChanged, cboDataType_16.SelectedIndexChanged, cboDataType_17.SelectedIndexChanged, cboDataType_18.SelectedIndexChanged, cboDataType_19.SelectedIndexChanged, cboDataType_20.SelectedIndexChanged, cboDataType_21.SelectedIndexChanged, cboDataType_22.SelectedIndexChanged, cboDataType_23.SelectedIndexChanged, cboDataType_24.SelectedIndexChanged

@@ -51,7 +51,7 @@ Partial Friend Class frmDescription
         'designation checks
         Dim DesigName As String   'working variable
 
-        On Error GoTo Err_Renamed
+        On Error GoTo ErrHandler
         ' Set before any check so that every early Exit Sub and the error handler report failure.
         E = 1
         Good = False
@@ -992,7 +992,7 @@ Partial Friend Class frmDescription
         E = 0
         Exit Sub
 
-Err_Renamed:
+ErrHandler:
         ' The message includes the problems found before the error; E stays 1.
         MsgBox(Err.Description & vbCrLf & BadData, MsgBoxStyle.Critical)
         SaveErrorInfo(Err.Description, BadData, Me.Name, "CheckHeading")

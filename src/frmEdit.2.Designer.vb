@@ -12,7 +12,7 @@ Partial Class frmEdit
         Me.cdl1Font = New System.Windows.Forms.FontDialog()
         Me.fraSearchNReplace = New System.Windows.Forms.GroupBox()
         Me.btnGotoLine = New System.Windows.Forms.Button()
-        Me.CancelButton_Renamed = New System.Windows.Forms.Button()
+        Me.cmdFindCancel = New System.Windows.Forms.Button()
         Me.txtFind = New System.Windows.Forms.TextBox()
         Me.txtReplace = New System.Windows.Forms.TextBox()
         Me.cmdFindNext = New System.Windows.Forms.Button()
@@ -109,7 +109,7 @@ Partial Class frmEdit
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.fraSearchNReplace.BackColor = System.Drawing.SystemColors.Control
         Me.fraSearchNReplace.Controls.Add(Me.btnGotoLine)
-        Me.fraSearchNReplace.Controls.Add(Me.CancelButton_Renamed)
+        Me.fraSearchNReplace.Controls.Add(Me.cmdFindCancel)
         Me.fraSearchNReplace.Controls.Add(Me.txtFind)
         Me.fraSearchNReplace.Controls.Add(Me.txtReplace)
         Me.fraSearchNReplace.Controls.Add(Me.cmdFindNext)
@@ -139,19 +139,19 @@ Partial Class frmEdit
         Me.btnGotoLine.Text = "Goto"
         Me.btnGotoLine.UseVisualStyleBackColor = False
         '
-        'CancelButton_Renamed
+        'cmdFindCancel
         '
-        Me.CancelButton_Renamed.BackColor = System.Drawing.SystemColors.Control
-        Me.CancelButton_Renamed.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CancelButton_Renamed.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.CancelButton_Renamed.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CancelButton_Renamed.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CancelButton_Renamed.Location = New System.Drawing.Point(216, 72)
-        Me.CancelButton_Renamed.Name = "CancelButton_Renamed"
-        Me.CancelButton_Renamed.Size = New System.Drawing.Size(81, 25)
-        Me.CancelButton_Renamed.TabIndex = 4
-        Me.CancelButton_Renamed.Text = "Cancel"
-        Me.CancelButton_Renamed.UseVisualStyleBackColor = False
+        Me.cmdFindCancel.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdFindCancel.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdFindCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.cmdFindCancel.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdFindCancel.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdFindCancel.Location = New System.Drawing.Point(216, 72)
+        Me.cmdFindCancel.Name = "cmdFindCancel"
+        Me.cmdFindCancel.Size = New System.Drawing.Size(81, 25)
+        Me.cmdFindCancel.TabIndex = 4
+        Me.cmdFindCancel.Text = "Cancel"
+        Me.cmdFindCancel.UseVisualStyleBackColor = False
         '
         'txtFind
         '
@@ -764,7 +764,7 @@ Partial Class frmEdit
         'frmEdit
         '
         Me.BackColor = System.Drawing.SystemColors.Control
-        Me.CancelButton = Me.CancelButton_Renamed
+        Me.CancelButton = Me.cmdFindCancel
         Me.ClientSize = New System.Drawing.Size(693, 383)
         Me.Controls.Add(Me.pnlOkCancel)
         Me.Controls.Add(Me.sb)

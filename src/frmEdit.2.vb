@@ -51,7 +51,7 @@ Partial Friend Class frmEdit
     End Function
 
 
-    Private Sub CancelButton_Renamed_Click(ByVal sender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButton_Renamed.Click
+    Private Sub cmdFindCancel_Click(ByVal sender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdFindCancel.Click
         fraSearchNReplace.Visible = False
         ' Once the search frame is hidden, the text box fills the client area above the status
         ' strip.

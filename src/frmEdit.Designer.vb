@@ -1,7 +1,7 @@
 Partial Friend Class frmEdit
     Inherits System.Windows.Forms.Form
 #Region "Windows Form Designer generated code "
-    Public WithEvents CancelButton_Renamed As System.Windows.Forms.Button
+    Public WithEvents cmdFindCancel As System.Windows.Forms.Button
     Public WithEvents txtFind As System.Windows.Forms.TextBox
     Public WithEvents txtReplace As System.Windows.Forms.TextBox
     Public WithEvents cmdFindNext As System.Windows.Forms.Button

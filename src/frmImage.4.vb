@@ -261,7 +261,7 @@ ErrorHandler:
 
     Public Sub mnuStdLabel_Click(ByVal Sender As Object, ByVal e As EventArgs) Handles mnuStdLabel.Click
         Dim Bitmap As Bitmap
-        Dim Err_Renamed As String = ""
+        Dim strErr As String = ""
         Dim Graphic1 As Graphics
         Dim intLblHt As Short        'Label Height
         Dim strPID As String
@@ -279,12 +279,12 @@ ErrorHandler:
         If blnPortrait Then
             ' Labels are only added to photos within 768x1024 portrait or 1024x768 landscape.
             If m_PicWd > 768 Or m_PicHt > 1024 Then
-                Err_Renamed = "Unable to label." & vbCrLf & "Check photo dimensions"
+                strErr = "Unable to label." & vbCrLf & "Check photo dimensions"
                 GoTo ErrorHandler
             End If
         Else
             If m_PicWd > 1024 Or m_PicHt > 768 Then
-                Err_Renamed = "Unable to label." & vbCrLf & "Check photo dimensions"
+                strErr = "Unable to label." & vbCrLf & "Check photo dimensions"
                 GoTo ErrorHandler
             End If
         End If
@@ -413,8 +413,8 @@ ErrorHandler:
         Exit Sub
 ErrorHandler:
         FileClose()
-        MsgBox(Err.Description & vbCrLf & Err_Renamed)
-        SaveErrorInfo(Err.Description, Err_Renamed, Me.Name, Sender.name)
+        MsgBox(Err.Description & vbCrLf & strErr)
+        SaveErrorInfo(Err.Description, strErr, Me.Name, Sender.name)
         If Graphic1 IsNot Nothing Then Graphic1.Dispose()
         If sfFormat IsNot Nothing Then sfFormat.Dispose()
         Font1.Dispose()

@@ -26,7 +26,7 @@ Partial Friend Class frmMain
         Dim LonMin As Double, LonMax As Double, LatHem As String = ""
         Dim LonHem As String = "", ii As Short
         Dim CoDes() As String, tmpstr As String = "", St As String = ""
-        On Error GoTo Err_Renamed
+        On Error GoTo ErrHandler
         Dim RecLen As Integer = Len(Desc)
         ' The quotient is rounded to an Integer, so a file of 3,300 bytes with 300-byte records
         ' gives 11.
@@ -81,7 +81,7 @@ Partial Friend Class frmMain
                                   Trim(Desc.StabOver), Trim(Desc.Condition), "", NewDir, "", tmpstr)
                     ' A failure here leaves the kml file without its closing tags; the handler
                     ' closes every open file.
-                    If tmpstr <> "" Then GoTo Err_Renamed
+                    If tmpstr <> "" Then GoTo ErrHandler
                 End If
             End If
         Next ii
@@ -91,7 +91,7 @@ Partial Friend Class frmMain
         PB.Visible = False
         My.Application.DoEvents()
         StartGoogleEarth(GEFile, tmpstr)
-        If tmpstr <> "" Then GoTo Err_Renamed
+        If tmpstr <> "" Then GoTo ErrHandler
         Dim dtWaitEnd As Date = Now.AddSeconds(12)
         ' This loop gives no time to the message loop, so the form does not repaint or respond for
         ' 12 seconds after the viewer is started.
@@ -101,7 +101,7 @@ Partial Friend Class frmMain
         Refresh()
         Exit Sub
 
-Err_Renamed:
+ErrHandler:
         PB.Visible = False
         FileClose()
         MsgBox(Err.Description & vbCrLf & tmpstr, MsgBoxStyle.Exclamation)
@@ -115,7 +115,7 @@ Err_Renamed:
         Dim LonMin As Double, LonMax As Double, tmpstr As String = "", Des(9999) As String
         Dim LatDeg(9999), LonDEg(9999) As Double, LatHem As String = "", LonHem As String = "", SSN As String = "", NewDir As String = ""
         Dim DesNum As Short, ctr As Short
-        On Error GoTo Err_Renamed
+        On Error GoTo ErrHandler
         Dim RecLen As Integer = Len(Desc)
         MaxRec = FileLen(DesFile) / RecLen
         ReDim CoDes(5)
@@ -150,7 +150,7 @@ Err_Renamed:
                                   Desc.Hemi1, Desc.Latitude, Desc.Hemi2, Desc.Longitude, Trim(Desc.OHt), Desc.HOrder, Desc.VOrder,
                                   Trim(Desc.VSource), "Both", SSN, CoDes, Trim(Desc.SurfMkr), Trim(Desc.SurfSet), Trim(Desc.Stamping),
                                   Trim(Desc.StabOver), Trim(Desc.Condition), "", NewDir, "", tmpstr)
-                    If tmpstr <> "" Then GoTo Err_Renamed
+                    If tmpstr <> "" Then GoTo ErrHandler
                 End If
             End If
         Next ctr
@@ -161,7 +161,7 @@ Err_Renamed:
         ToolStripStatusLabel1.Text = "Starting Google Earth"
         My.Application.DoEvents()
         StartGoogleEarth(GEFile, tmpstr)
-        If tmpstr <> "" Then GoTo Err_Renamed
+        If tmpstr <> "" Then GoTo ErrHandler
         Dim dtWaitEnd As Date = Now.AddSeconds(12)
         Do Until Now >= dtWaitEnd
         Loop
@@ -169,7 +169,7 @@ Err_Renamed:
         Refresh()
         Exit Sub
 
-Err_Renamed:
+ErrHandler:
         PB.Visible = False
         ToolStripStatusLabel1.Text = ""
         FileClose()
@@ -189,7 +189,7 @@ Err_Renamed:
         Dim LatStr As String = "", LonStr As String = ""
         Dim GidPid As String = ""
         Dim MyDocsPath As String = "", St As String = "", Co As String = ""
-        On Error GoTo Err_Renamed
+        On Error GoTo ErrHandler
         dlgStCo.ShowDialog(Me)
         If dlgStCo.Tag = "" Then Exit Sub
         St = dlgStCo.cboState.Text
@@ -217,10 +217,10 @@ Err_Renamed:
 
             ' Any error text from these two steps stops the method before the data file is opened.
             FTA(GEFile, Pid, GidPid, ErrLoc, False)
-            If ErrLoc <> "" Then GoTo Err_Renamed
+            If ErrLoc <> "" Then GoTo ErrHandler
 
             GetPolygon(Pid, Lon, Lat, Dia2MaxY, Dia2MaxX, ErrLoc)
-            If ErrLoc <> "" Then GoTo Err_Renamed
+            If ErrLoc <> "" Then GoTo ErrHandler
 
             FileNum = FreeFile()
             FileOpen(FileNum, DesFile, OpenMode.Random, , , RecLen)
@@ -254,14 +254,14 @@ Err_Renamed:
             ' Err.Description.
             If NumFound = 0 Then
                 ErrLoc = "No points found in polygon!"
-                GoTo Err_Renamed
+                GoTo ErrHandler
             Else
                 MsgBox(NumFound.ToString + " Points changed.")
             End If
         End If
         Exit Sub
 
-Err_Renamed:
+ErrHandler:
         FileClose()
         PB.Visible = False
         ToolStripStatusLabel1.Text = ""

@@ -12,7 +12,7 @@ Partial Friend Class frmMain
         Dim NumChanged As Integer
         Dim BFileName As String = ""
         Dim ErrFile As String = ""
-        Dim line_Renamed As String = ""
+        Dim strFileType As String = ""
 
         On Error GoTo ErrHandler
 
@@ -26,11 +26,11 @@ Partial Friend Class frmMain
         End With
 
         BFileName = OFD1.FileName
-        NumChanged = UpdateBFileOrthoHts(BFileName, fb, line_Renamed, ErrFile)
+        NumChanged = UpdateBFileOrthoHts(BFileName, fb, strFileType, ErrFile)
         If ErrFile <> "" Then GoTo ErrHandler
 
         'write the file array to disk
-        ATF(BFileName, fb, line_Renamed, ErrFile, 0)
+        ATF(BFileName, fb, strFileType, ErrFile, 0)
         If ErrFile <> "" Then GoTo ErrHandler
 
         MsgBox(NumChanged.ToString & " Ortho Hts Updated.")
@@ -47,14 +47,14 @@ ErrHandler:
     ''' <summary>The work of Update BFile with Pub Ortho Hts after its file dialog: reads BFileName into fb
     ''' and puts the published ortho heights into its *86* lines; returns how many. FTA's message comes
     ''' back in ErrFile.</summary>
-    Friend Function UpdateBFileOrthoHts(ByVal BFileName As String, ByRef fb() As String, ByRef line_Renamed As String, ByRef ErrFile As String) As Integer
+    Friend Function UpdateBFileOrthoHts(ByVal BFileName As String, ByRef fb() As String, ByRef strFileType As String, ByRef ErrFile As String) As Integer
         Dim NumChanged As Integer
         Dim RecErr As Integer
         Dim OrthoHt As Double
         Dim i, RecNumber As Integer
         Dim newVal As String = ""
 
-        FTA(BFileName, fb, line_Renamed, ErrFile, False)
+        FTA(BFileName, fb, strFileType, ErrFile, False)
 
         ' FTA reports failure through ErrFile instead of raising, so the handler shows ErrFile
         ' with an empty error description.

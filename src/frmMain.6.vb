@@ -16,7 +16,7 @@ Partial Friend Class frmMain
 
         'DIMENSION VARIABLES
         Dim Ssn As Short
-        Dim Line_Renamed As Integer
+        Dim NumRecs As Integer
         Dim RecNum As Integer
         Dim ValNum As Integer
         Dim i As Short
@@ -36,7 +36,7 @@ Partial Friend Class frmMain
         ValNum = Len(Desc)
         ' Each record is Len(Desc) bytes, so the file length divided by that gives the record
         ' count. For example, 51,200 bytes with 512-byte records gives 100 records.
-        Line_Renamed = FileLen(DesFile) / ValNum
+        NumRecs = FileLen(DesFile) / ValNum
 
         'OPEN THE FILE
         Ssn = FreeFile()
@@ -44,7 +44,7 @@ Partial Friend Class frmMain
 
         'BUILD THE SSN ARRAY TO PUT ON THE LOAD MACRO -- the array LoadThisDesc tells if each
         'SSN should be loaded
-        For RecNum = 2 To Line_Renamed
+        For RecNum = 2 To NumRecs
             FileGet(Ssn, Desc, RecNum)
             SSNum = Val(Desc.SSNum)
             ' Any flag other than "N", including a blank, counts as "to be loaded".
@@ -97,7 +97,7 @@ Partial Friend Class frmMain
         '--- as necessary
         FileOpen(Ssn, DesFile, OpenMode.Random, , , ValNum)
         ' Every record from 2 on is rewritten, not only the ones whose selection changed.
-        For RecNum = 2 To Line_Renamed
+        For RecNum = 2 To NumRecs
             ClearDescVariable() 'init variable
             FileGet(Ssn, Desc, RecNum)
             SSNum = Val(Desc.SSNum)
@@ -173,7 +173,7 @@ PROC_ERR:    'error handler
         Dim j As Short
         Dim CurrDt As Date
         Dim LastLdDt As Date
-        Dim Line_Renamed As Short
+        Dim FileNum As Short
         Dim strErrMsg As String = "", strRDDArray() As String
         Dim ii As Short, strSrc As String = "", strLat As String = "", strLon As String = ""
         Dim nSSN As Short
@@ -196,7 +196,7 @@ PROC_ERR:    'error handler
         ' The record count sets the progress bar maximum. The bar then advances once per entry in
         ' cboSSN.
         i = FileLen(DesFile) / Len(Desc)
-        Line_Renamed = FreeFile()
+        FileNum = FreeFile()
         frmDescription.LoadSSNBox()
 
         '=== PUT UP A STATUS BAR
@@ -222,7 +222,7 @@ PROC_ERR:    'error handler
             GoTo PROC_ERR
         End If
 
-        FileOpen(Line_Renamed, DesFile, OpenMode.Random, , , Len(Desc))
+        FileOpen(FileNum, DesFile, OpenMode.Random, , , Len(Desc))
         strSrc = "Recovery Dates for All Marks in File " & DesFile & ":" & vbCrLf & New String("="c, 80) & vbCrLf
         For j = 0 To (frmDescription.cboSSN.Items.Count - 1)
             DupeLoadDate = False
@@ -231,7 +231,7 @@ PROC_ERR:    'error handler
             nSSN = Strings.Left(frmDescription.cboSSN.Items(j), 4)
 
             ClearDescVariable() 'init variable
-            FileGet(Line_Renamed, Desc, RecordNumber(nSSN))
+            FileGet(FileNum, Desc, RecordNumber(nSSN))
 
             'Get all the data for the current SSN -- only if the LoadThisDesc = "Y"
             If isValidPID(Desc.Pid) And Desc.LoadThisDesc <> "N" Then
@@ -330,12 +330,12 @@ PROC_ERR:    'error handler
                 strSrc = strSrc & New String("-"c, 80) & vbCrLf
                 ' The record is written back to the same position it was read from, carrying any
                 ' flag changes made above.
-                FilePut(Line_Renamed, Desc, RecordNumber(nSSN))
+                FilePut(FileNum, Desc, RecordNumber(nSSN))
             End If
 
             PB.Value = j + 1
         Next
-        FileClose(Line_Renamed)
+        FileClose(FileNum)
         PB.Visible = False
         STF(DtCkFile, strSrc, strErrMsg)
         If strErrMsg <> "" Then

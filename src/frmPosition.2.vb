@@ -18,7 +18,7 @@ Partial Friend Class frmPosition
         Dim DMStxt As String = ""
         Dim LatRad, LongRad As Double
         Dim Hemis, Format, Temp, Layout As String
-        Dim Lat, Long_Renamed As Double
+        Dim Lat, Lon As Double
         Dim ZoneParamTxt, Zone As String
 
         ' Missing coordinates exit quietly; only a missing zone is reported.
@@ -35,7 +35,7 @@ Partial Friend Class frmPosition
 
         Longtxt = txtLongitude.Text
         Longtxt = Replace(Longtxt, ",", "")
-        Long_Renamed = Val(Longtxt)
+        Lon = Val(Longtxt)
 
         Zone = UCase(cboZone_1.Text)
 
@@ -45,11 +45,11 @@ Partial Friend Class frmPosition
         ' branch runs, so LatRad and LongRad stay zero.
         Select Case Mid(ZoneParamTxt, 225, 2)
             Case "LC"
-                PCGPLC(ZoneParamTxt, LatRad, LongRad, Lat, Long_Renamed, PCL, PCG)
+                PCGPLC(ZoneParamTxt, LatRad, LongRad, Lat, Lon, PCL, PCG)
             Case "TM", "UT"
-                PCGPTM(ZoneParamTxt, LatRad, LongRad, Lat, Long_Renamed, PCL, PCG)
+                PCGPTM(ZoneParamTxt, LatRad, LongRad, Lat, Lon, PCL, PCG)
             Case "OM"
-                PCGPOM(ZoneParamTxt, LatRad, LongRad, Lat, Long_Renamed, PCL, PCG)
+                PCGPOM(ZoneParamTxt, LatRad, LongRad, Lat, Lon, PCL, PCG)
         End Select
 
         ' The result replaces the typed plane coordinates in the same boxes.

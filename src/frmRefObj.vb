@@ -182,7 +182,7 @@ ErrHandler:
 	
 	Private Sub frmRefObj_KeyDown(ByVal Sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         On Error Resume Next
-        Dim ActiveControl_Renamed As Control = Me.ActiveControl
+        Dim ctlActive As Control = Me.ActiveControl
         Dim IsCtrlPressed As Boolean
 
         'Determine the state of the CTRL key
@@ -205,31 +205,31 @@ ErrHandler:
                 End If
             Case Keys.C 'Standard Edit Options Ctrl-C, Ctrl-V, Ctrl-X
                 If IsCtrlPressed Then
-                    If TypeOf ActiveControl_Renamed Is TextBox _
-                      Or TypeOf ActiveControl_Renamed Is ComboBox _
-                      Or TypeOf ActiveControl_Renamed Is ListBox Then
+                    If TypeOf ctlActive Is TextBox _
+                      Or TypeOf ctlActive Is ComboBox _
+                      Or TypeOf ctlActive Is ListBox Then
                         ' Copies the whole text of the control, not just the selection. Paste and
                         ' cut likewise act on the whole text.
-                        My.Computer.Clipboard.SetText(ActiveControl_Renamed.Text)
+                        My.Computer.Clipboard.SetText(ctlActive.Text)
                         e.SuppressKeyPress = True 'Suppressing the KeyPress
                     End If
                 End If
             Case Keys.V
                 If IsCtrlPressed Then
-                    If TypeOf ActiveControl_Renamed Is TextBox _
-                      Or TypeOf ActiveControl_Renamed Is ComboBox _
-                      Or TypeOf ActiveControl_Renamed Is ListBox Then
-                        ActiveControl_Renamed.Text = My.Computer.Clipboard.GetText()
+                    If TypeOf ctlActive Is TextBox _
+                      Or TypeOf ctlActive Is ComboBox _
+                      Or TypeOf ctlActive Is ListBox Then
+                        ctlActive.Text = My.Computer.Clipboard.GetText()
                         e.SuppressKeyPress = True 'Suppressing the KeyPress
                     End If
                 End If
             Case Keys.X
                 If IsCtrlPressed Then
-                    If TypeOf ActiveControl_Renamed Is TextBox _
-                      Or TypeOf ActiveControl_Renamed Is ComboBox _
-                      Or TypeOf ActiveControl_Renamed Is ListBox Then
-                        My.Computer.Clipboard.SetText(ActiveControl_Renamed.Text)
-                        ActiveControl_Renamed.Text = ""
+                    If TypeOf ctlActive Is TextBox _
+                      Or TypeOf ctlActive Is ComboBox _
+                      Or TypeOf ctlActive Is ListBox Then
+                        My.Computer.Clipboard.SetText(ctlActive.Text)
+                        ctlActive.Text = ""
                         e.SuppressKeyPress = True 'Suppressing the KeyPress
                     End If
                 End If
