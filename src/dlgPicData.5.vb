@@ -13,13 +13,13 @@ Partial Friend Class dlgPicData
         Dim strHH As String = ""
         Dim strL As String = ""
 
-        Dim strCtl As Control
+        Dim ctlActive As Control
 
         ' Any failing step, such as a clipboard call or an index past the end of arrFields, is
         ' skipped and the next line runs.
         On Error Resume Next
         Dim blnCtl As Boolean
-        strCtl = Me.ActiveControl
+        ctlActive = Me.ActiveControl
 
         ' Only Ctrl alone counts, so Ctrl+Shift+C is not treated as a copy.
         If e.Modifiers = Keys.Control Then
@@ -43,8 +43,8 @@ Partial Friend Class dlgPicData
 
             Case Keys.C
                 If blnCtl Then
-                    If TypeOf strCtl Is TextBox Or TypeOf strCtl Is ComboBox Or TypeOf strCtl Is ListBox Then
-                        My.Computer.Clipboard.SetText(strCtl.Text)
+                    If TypeOf ctlActive Is TextBox Or TypeOf ctlActive Is ComboBox Or TypeOf ctlActive Is ListBox Then
+                        My.Computer.Clipboard.SetText(ctlActive.Text)
                         e.SuppressKeyPress = True
                     End If
                 End If
@@ -92,19 +92,19 @@ Partial Friend Class dlgPicData
 
             Case Keys.V
                 If blnCtl Then
-                    If TypeOf strCtl Is TextBox Or TypeOf strCtl Is ComboBox Or TypeOf strCtl Is ListBox Then
+                    If TypeOf ctlActive Is TextBox Or TypeOf ctlActive Is ComboBox Or TypeOf ctlActive Is ListBox Then
                         ' The paste replaces the whole text, not just the selection. Suppressing
                         ' the key press stops the control from pasting a second time.
-                        strCtl.Text = My.Computer.Clipboard.GetText()
+                        ctlActive.Text = My.Computer.Clipboard.GetText()
                         e.SuppressKeyPress = True
                     End If
                 End If
 
             Case Keys.X
                 If blnCtl Then
-                    If TypeOf strCtl Is TextBox Or TypeOf strCtl Is ComboBox Or TypeOf strCtl Is ListBox Then
-                        My.Computer.Clipboard.SetText(strCtl.Text)
-                        strCtl.Text = ""
+                    If TypeOf ctlActive Is TextBox Or TypeOf ctlActive Is ComboBox Or TypeOf ctlActive Is ListBox Then
+                        My.Computer.Clipboard.SetText(ctlActive.Text)
+                        ctlActive.Text = ""
                         e.SuppressKeyPress = True
                     End If
                 End If

@@ -98,7 +98,7 @@ ErrTrap:
         Dim j As Short
         Dim pid As String = ""
         Dim AlphaCode As String = ""
-        Dim intVB6 As Boolean
+        Dim blnZ As Boolean
         Dim pid1 As String = ""
         Dim pid2 As String = ""
         Dim hdat As String = ""
@@ -274,7 +274,7 @@ ErrTrap:
             End If
 
             If vdat Then
-                Call GetIntHistTextForOne(pid, hdat, gblTimeOut, intVB6, AlphaCode, gblMessage)
+                Call GetIntHistTextForOne(pid, hdat, gblTimeOut, blnZ, AlphaCode, gblMessage)
                 If gblMessage <> "" Then Return False
             End If
 

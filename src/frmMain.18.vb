@@ -14,7 +14,7 @@ Partial Friend Class frmMain
     Public Sub mnuImpIntPidsAll_Click(sender As Object, e As EventArgs) Handles mnuImpIntPidsAll.Click
 
         Dim VDtArr() As String, IDBData() As String, PIDList() As String, VDtEntry() As String
-        Dim Photos() As String, intHistData() As String, IndexEntry() As String
+        Dim Photos() As String, strHistData() As String, IndexEntry() As String
         Dim fBat As Boolean, retCode As Boolean, vd As String, i As Integer, j As Integer, k As Integer
         Dim NewBatch As Boolean, VDataAvail As Boolean, option_Renamed As String
         Dim SSN As Short, HDataAvail As Boolean, IDBDataAvail As Boolean, PhotosAvail As Boolean
@@ -22,7 +22,7 @@ Partial Friend Class frmMain
         Dim HText As String = "", PText As String = "", VText As String = ""
         Dim PIDStr As String = "", PhotoStr As String = "", GIDStr As String = "", dirStr() As String
         Dim s As String = "", StartDir As String = ""
-        ReDim intHistData(0)
+        ReDim strHistData(0)
         ReDim IDBData(0)
         ReDim VDtArr(0)
         ReDim VDtEntry(0)
@@ -115,7 +115,7 @@ Partial Friend Class frmMain
 
 
         If HDataAvail = True Then
-            GetIntHistTextForAll(PIDList, intHistData, gblTimeOut, vd, True)
+            GetIntHistTextForAll(PIDList, strHistData, gblTimeOut, vd, True)
             If vd <> "" Then GoTo errHandler
         End If
 
@@ -288,11 +288,11 @@ Partial Friend Class frmMain
 
                 If HDataAvail = True Then
 
-                    For k = LBound(intHistData) To UBound(intHistData)
+                    For k = LBound(strHistData) To UBound(strHistData)
                         ' Entries are matched on the first 6 characters against the PID of this
                         ' record.
-                        If PIDList(i) = Strings.Left(intHistData(k), 6) Then
-                            dirStr = Split(intHistData(k), "|")
+                        If PIDList(i) = Strings.Left(strHistData(k), 6) Then
+                            dirStr = Split(strHistData(k), "|")
                             HText = HText + "---------- Report Date: " + dirStr(1) + "  Cond: " + dirStr(2)
                             HText = HText + "  Agency: " + dirStr(3) + "  COP: " + dirStr(4) + " ----------" + vbCrLf
                             If dirStr(5) <> "" Then

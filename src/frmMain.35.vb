@@ -55,22 +55,22 @@ ErrHand:
         Dim strTuple1 As String = ""
         Dim strOut As String = ""
         Dim strFull() As String
-        Dim dblSplit As Short 'number to split the text
+        Dim intSplit As Short 'number to split the text
 
         FTA(lastL, strFull, strOut, strErr, False) 'read the text file
         If strErr <> "" Then Exit Sub
 
         For int1 = LBound(strFull) To UBound(strFull) 'test each line
 
-            dblSplit = InStr(1, strFull(int1), Chr(34))
+            intSplit = InStr(1, strFull(int1), Chr(34))
             strTuple1 = ""
             ' A quote in the first two columns, or no quote at all, leaves the line as it was.
-            If dblSplit > 2 Then
-                ' dblSplit - 2 also drops the character just before the first quote, the field
+            If intSplit > 2 Then
+                ' intSplit - 2 also drops the character just before the first quote, the field
                 ' separator, which the chunk loop puts back. For example, A,"xyz becomes A and
                 ' then A,"xyz".
-                strPart1 = Strings.Left(strFull(int1), dblSplit - 2) 'left
-                strPart2 = Mid(strFull(int1), dblSplit + 1)
+                strPart1 = Strings.Left(strFull(int1), intSplit - 2) 'left
+                strPart2 = Mid(strFull(int1), intSplit + 1)
                 ' Quotes inside the text are removed so that each chunk is wrapped in exactly one
                 ' pair.
                 strPart2 = Replace(strPart2, Chr(34), "")
@@ -112,7 +112,7 @@ ErrHand:
         Dim int1 As Integer
         Dim strFileName As String = ""
         Dim strPrompt As String = ""
-        Dim dblSSN As Short
+        Dim intSSN As Short
         Dim strAppServer As String = ""
         Dim strPID As String = ""
         Dim strBlank As String = ""
@@ -127,8 +127,8 @@ ErrHand:
 
         strPrompt = "Enter Starting SSN" & vbLf & "(Highest SSN used - " & Str(HighSSN) & ")"
         ' Val of an empty reply, as on Cancel, gives 0, which ends the import.
-        dblSSN = Val(InputBox(strPrompt, "Input From .dat", Str(HighSSN + 1)))
-        If dblSSN = 0 Then Exit Sub
+        intSSN = Val(InputBox(strPrompt, "Input From .dat", Str(HighSSN + 1)))
+        If intSSN = 0 Then Exit Sub
 
         Cursor.Current = Cursors.WaitCursor
         strAppServer = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
@@ -217,13 +217,13 @@ ErrHand:
             Desc.RcvrDate = Space(8)
             Desc.Condition = " "
             ' The SSN is zero-padded to four digits, so 57 gives 0057.
-            Desc.SSNum = dblSSN.ToString("0000")
-            Call WriteRecord(DesFile, dblSSN, blnRetVal, strTemp)
+            Desc.SSNum = intSSN.ToString("0000")
+            Call WriteRecord(DesFile, intSSN, blnRetVal, strTemp)
             ' The SSN and the count advance only after a successful write, so a failed record does
             ' not use up a number.
             If strTemp = "" Then
                 lngCount += 1
-                dblSSN += 1
+                intSSN += 1
             End If
 
         Next int1
@@ -264,7 +264,7 @@ ErrHand:
         Dim strTestURLs(0 To 35) As String
         Dim strTestDesc(0 To 35) As String
         Dim strTemp As String = ""
-        Dim dblFile As Short
+        Dim intFile As Short
         Dim strFName As String = ""
         Dim int1 As Int16
         Dim strDataOut As String = ""
@@ -347,20 +347,20 @@ ErrHand:
         PB.Visible = True
         ToolStripStatusLabel1.Text = "Testing URLs..."
 
-        dblFile = FreeFile()
+        intFile = FreeFile()
         ' Output mode replaces the previous report on each run.
-        FileOpen(dblFile, strFName, OpenMode.Output)
-        PrintLine(dblFile, Space(30) & "URL Test " & Today.ToString("MM/dd/yyyy") & "  " & "Time " & TimeOfDay.ToString("HH:mm:ss"))
-        PrintLine(dblFile, New String("-", 80))
+        FileOpen(intFile, strFName, OpenMode.Output)
+        PrintLine(intFile, Space(30) & "URL Test " & Today.ToString("MM/dd/yyyy") & "  " & "Time " & TimeOfDay.ToString("HH:mm:ss"))
+        PrintLine(intFile, New String("-", 80))
 
         For int1 = 3 To UBound(strTestURLs)
             If strTestURLs(int1) <> "" Then
-                PrintLine(dblFile, "Testing URL: " & strTestURLs(int1))
+                PrintLine(intFile, "Testing URL: " & strTestURLs(int1))
 
                 ToolStripStatusLabel1.Text = strTestURLs(int1)
                 PB.Value = int1
-                PrintLine(dblFile, strTestDesc(int1))
-                Print(dblFile, "Status: ")
+                PrintLine(intFile, strTestDesc(int1))
+                Print(intFile, "Status: ")
                 ' The PID list by state and county gets a fixed 60-second timeout, and all other
                 ' URLs use the global one.
                 If int1 = 17 Then
@@ -374,15 +374,15 @@ ErrHand:
                     If Replace(RemoveHtmlCodes(UCase(strDataOut)), vbLf, "") = "" Then strTemp = "No data returned."
                 End If
                 If strTemp = "" Then
-                    PrintLine(dblFile, "Okay")
+                    PrintLine(intFile, "Okay")
                 Else
-                    PrintLine(dblFile, "Problem - " & strTemp)
+                    PrintLine(intFile, "Problem - " & strTemp)
                 End If
-                PrintLine(dblFile, New String("-", 110))
+                PrintLine(intFile, New String("-", 110))
             End If
         Next
 
-        FileClose(dblFile)
+        FileClose(intFile)
         PB.Visible = False
         ToolStripStatusLabel1.Text = ""
 
@@ -399,12 +399,12 @@ ErrHand:
     End Sub
 
     Public Sub mnuToolsMergedes_Click(ByVal sender As Object, e As EventArgs) Handles mnuToolsMergedes.Click
-        Dim dblResponse As Short
+        Dim intResponse As Short
         Dim blnSSN As Boolean
         Dim strT As String = ""
         Dim strF As String = ""
         Dim strD As String = ""
-        Dim dblFileOut As Short
+        Dim intFileOut As Short
         Dim dbl As Short
         Dim ErrList As String = ""
         Dim str1 As String = ""
@@ -414,17 +414,17 @@ ErrHand:
         ' OkCancel (1) Or AbortRetryIgnore (2) gives 3, the Yes/No/Cancel button set, and
         ' DefaultButton2 makes No the default. Below, Yes is tested as 6 and No as 7, and Cancel
         ' (2) leaves.
-        dblResponse = MsgBox("Disregard SSN numbers?", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore, "Merge .des Files")
-        If dblResponse = 6 Then
+        intResponse = MsgBox("Disregard SSN numbers?", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore, "Merge .des Files")
+        If intResponse = 6 Then
             blnSSN = True
             ' The renumbered output goes beside the current file with its last four characters
             ' replaced, so jobs.des becomes jobs_Renum.txt.
             str1 = Strings.Left(DesFile, Len(DesFile) - 4) & "_Renum.txt"
-        ElseIf dblResponse = 7 Then
+        ElseIf intResponse = 7 Then
             blnSSN = False
-            dblResponse = MsgBox("Warning - If an ssn is duplicated, the original will be kept and the second renumbered." & vbCrLf & _
+            intResponse = MsgBox("Warning - If an ssn is duplicated, the original will be kept and the second renumbered." & vbCrLf & _
                                  "Continue?", MsgBoxStyle.YesNo, "Merge Files")
-            If dblResponse = 7 Then Exit Sub
+            If intResponse = 7 Then Exit Sub
         Else
             Exit Sub
         End If
@@ -450,11 +450,11 @@ ErrHand:
         ToolStripStatusLabel1.Text = "Merging .des files"
         Cursor = Cursors.WaitCursor
 
-        dblFileOut = FreeFile()
+        intFileOut = FreeFile()
 
         ' The file is opened as random access with the record length of Desc, and MergeFile is
         ' given this handle.
-        FileOpen(dblFileOut, DesFile, OpenMode.Random, , , Len(Desc))
+        FileOpen(intFileOut, DesFile, OpenMode.Random, , , Len(Desc))
 
         PB.Maximum = UBound(OFD1.FileNames) + 1
 
@@ -475,13 +475,13 @@ ErrHand:
             End If
             ' The current file is skipped so that it is not merged into itself.
             If strF <> DesFile Then
-                MergeFile(dblFileOut, strF, blnSSN, ErrList)
+                MergeFile(intFileOut, strF, blnSSN, ErrList)
                 If ErrList <> "" Then GoTo ErrHand
             End If
 NextFile:
         Next
         ' The output is closed before renumbering and reindexing, which take the file by name.
-        FileClose(dblFileOut)
+        FileClose(intFileOut)
         If blnSSN Then
             RenumberdesSSNs(str1, ErrList)
             If ErrList <> "" Then GoTo ErrHand

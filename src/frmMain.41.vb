@@ -20,8 +20,8 @@ Partial Friend Class frmMain
 
     Private Sub mnuCreateDesFromHgz_Click(sender As System.Object, e As System.EventArgs) Handles mnuCreateDesFromHgz.Click
 
-        Dim sngFileID As String = ""
-        Dim sngFName As String = ""
+        Dim strFileID As String = ""
+        Dim strFName As String = ""
         ' If no directory was saved yet, the current directory is the default.
         Dim DefDesDir As String = GetSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", CurDir())
         Dim strFields As String = ""
@@ -35,23 +35,23 @@ Partial Friend Class frmMain
             .Multiselect = False
             If .ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
         End With
-        sngFileID = OFD1.FileName
+        strFileID = OFD1.FileName
         ' The saved directory always ends with a backslash.
-        DefDesDir = Path.GetDirectoryName(sngFileID) & "\"
+        DefDesDir = Path.GetDirectoryName(strFileID) & "\"
 
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesDirectory", DefDesDir)
         ' The .des file sits beside the source with the same base name, so an existing one
         ' requires confirmation before it is overwritten.
-        sngFName = modFU.GetPathFNameWOExt(sngFileID) & ".des"
+        strFName = modFU.GetPathFNameWOExt(strFileID) & ".des"
 
-        If System.IO.File.Exists(sngFName) = True Then
+        If System.IO.File.Exists(strFName) = True Then
             Dim myResponse As MsgBoxResult = CType(MsgBox(".des File exists.  Overwrite?", MsgBoxStyle.YesNo, ""), MsgBoxResult)
             If myResponse = MsgBoxResult.No Then
                 Exit Sub
             End If
         End If
 
-        CreateDesFromHgz(sngFileID, sngFName, modIntData.gblTimeOut, strFields)
+        CreateDesFromHgz(strFileID, strFName, modIntData.gblTimeOut, strFields)
         RemNullInDesFile()
 
         ' A non-empty strFields is not returned early; it falls through into ErrorHandler, so the
@@ -183,7 +183,7 @@ ErrorHandler:
 
     Private Sub mnuToolsAutolabel_Click(sender As System.Object, e As System.EventArgs) Handles mnuToolsAutolabel.Click
 
-        Dim sngFields As String = ""
+        Dim strFields As String = ""
         Dim intFileNum As Integer
         Dim strPhotoDir As String = ""
         Dim strFiles() As String
@@ -257,14 +257,14 @@ ErrorHandler:
         PB.Visible = False
         FileClose()
         Cursor.Current = Cursors.Default
-        MsgBox(Err.Description & vbNewLine & sngFields, vbExclamation)
-        SaveErrorInfo(Err.Description, sngFields, Me.Name, sender.name)
+        MsgBox(Err.Description & vbNewLine & strFields, vbExclamation)
+        SaveErrorInfo(Err.Description, strFields, Me.Name, sender.name)
 
     End Sub
 
     Private Sub mnuDevToolsAnalyze_Click(sender As System.Object, e As System.EventArgs) Handles mnuDevToolsAnalyze.Click
 
-        Dim sngFields As String = ""
+        Dim strInFile As String = ""
         Dim strOutFile As String = ""
 
         On Error GoTo ErrorHandler
@@ -278,22 +278,22 @@ ErrorHandler:
         End With
 
         Cursor.Current = Cursors.WaitCursor
-        sngFields = OFD1.FileName
+        strInFile = OFD1.FileName
 
         ' The report is written beside the input file, named from its path with "-rpt.txt"
         ' appended, and opened in the viewer afterward.
-        strOutFile = modFU.GetPathFNameWOExt(sngFields) & "-rpt.txt"
+        strOutFile = modFU.GetPathFNameWOExt(strInFile) & "-rpt.txt"
 
-        If FileLen(sngFields) > 1000 Then
+        If FileLen(strInFile) > 1000 Then
             PB.Visible = True
             PB.Value = 1
             ' The maximum counts whole thousands of bytes, for example 25,400 bytes gives 25.
             ' Files of 1000 bytes or less never show the bar.
-            PB.Maximum = CInt(FileLen(sngFields) \ 1000)
+            PB.Maximum = CInt(FileLen(strInFile) \ 1000)
             ToolStripStatusLabel1.Text = "Checking file ..."
         End If
 
-        AnalyzeFile(sngFields, strOutFile)
+        AnalyzeFile(strInFile, strOutFile)
 
         PB.Visible = False
         ToolStripStatusLabel1.Text = ""

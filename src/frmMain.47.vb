@@ -10,9 +10,9 @@ Partial Friend Class frmMain
     Private Sub mnuNGSToolsChangeUdgMk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuNGSToolsChangeUdgMk.Click
         Dim RecsChg As Integer
         Dim ChgDesc As Boolean
-        Dim Vari As String = ""
+        Dim ErrMsg As String = ""
 
-        Dim DesMax As Short
+        Dim DesFileNum As Short
         Dim Num As Integer
         Dim F As Integer
         Dim size As Integer
@@ -20,23 +20,23 @@ Partial Friend Class frmMain
         On Error GoTo ErrHandler
 
         If DesFile = "" Then
-            Vari = "Open des file!"
+            ErrMsg = "Open des file!"
             GoTo ErrHandler
         End If
         size = Len(Desc)
         ' This is the record count. For example, a 3000-byte file with 100-byte records gives 30.
         Num = FileLen(DesFile) / size
-        DesMax = FreeFile()
+        DesFileNum = FreeFile()
         PB.Maximum = Num
         PB.Visible = True
         ToolStripStatusLabel1.Text = "Changing Udg Mks..."
-        FileOpen(DesMax, DesFile, OpenMode.Random, , , size)
+        FileOpen(DesFileNum, DesFile, OpenMode.Random, , , size)
         ' Record 1 is never read or rewritten. Random access with record length Len(Desc) puts
         ' record F at byte offset (F-1)*size.
         For F = 2 To Num
             ChgDesc = False
             Call ClearDescVariable()
-            FileGet(DesMax, Desc, F)
+            FileGet(DesFileNum, Desc, F)
             ' Only records coded DD or DO and not marked RESET in the designation are retyped. The
             ' report line is built before the overwrite, so "Orig" shows the old underground code
             ' and "New" the surface code.
@@ -63,11 +63,11 @@ Partial Friend Class frmMain
             ' Only changed records are written back. The stability fills above are saved but not
             ' listed in the report.
             If ChgDesc = True Then
-                FilePut(DesMax, Desc, F)
+                FilePut(DesFileNum, Desc, F)
                 RecsChg = RecsChg + 1
             End If
         Next F
-        FileClose(DesMax)
+        FileClose(DesFileNum)
         PB.Visible = False
         ToolStripStatusLabel1.Text = ""
 
@@ -76,20 +76,20 @@ Partial Friend Class frmMain
         Exit Sub
 
 ErrHandler:
-        ' Closing every open file releases DesMax whether or not the error came before FileOpen.
+        ' Closing every open file releases DesFileNum whether or not the error came before FileOpen.
         FileClose()
         PB.Visible = False
         ToolStripStatusLabel1.Text = ""
         ' On the "Open des file!" path no error was raised, so Err.Description is empty and only
-        ' Vari shows.
-        MsgBox(Err.Description & vbCrLf & Vari, MsgBoxStyle.Exclamation)
-        Call SaveErrorInfo(Err.Description, Vari, Me.Name, sender.name)
+        ' ErrMsg shows.
+        MsgBox(Err.Description & vbCrLf & ErrMsg, MsgBoxStyle.Exclamation)
+        Call SaveErrorInfo(Err.Description, ErrMsg, Me.Name, sender.name)
     End Sub
 
     Private Sub mnuNGSToolsChg30Codes_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuNGSToolsChg30Codes.Click
         Dim RecsChg As Integer
         Dim ChgDesc As Boolean
-        Dim Vari As String = ""
+        Dim ErrMsg As String = ""
         Dim Aname As String = ""
         Dim sdesig As String = ""
         Dim abrev As String = ""
@@ -97,7 +97,7 @@ ErrHandler:
         Dim SurfClass As String = ""
         Dim state As String = ""
         Dim Stamp As String = ""
-        Dim DesMax As Short
+        Dim DesFileNum As Short
         Dim Musym As Integer
         Dim Num As Integer
         Dim Y As Integer
@@ -111,22 +111,22 @@ ErrHandler:
         On Error GoTo ErrHandler
 
         If DesFile = "" Then
-            Vari = "Open des file!"
+            ErrMsg = "Open des file!"
             GoTo ErrHandler
         End If
         size = Len(Desc)
         Num = FileLen(DesFile) / size
-        DesMax = FreeFile()
+        DesFileNum = FreeFile()
         PB.Maximum = Num
         PB.Visible = True
         ToolStripStatusLabel1.Text = "Changing 30 codes..."
-        FileOpen(DesMax, DesFile, OpenMode.Random, , , size)
+        FileOpen(DesFileNum, DesFile, OpenMode.Random, , , size)
         For F = 2 To Num
             ChgDesc = False
             Y = 0
             Musym = 0
             Call ClearDescVariable()
-            FileGet(DesMax, Desc, F)
+            FileGet(DesFileNum, Desc, F)
             sdesig = Trim(RemNull(Desc.Designation))
             state = Trim(RemNull(Desc.County))
             Aname = Trim(RemNull(Desc.Alias_Renamed))
@@ -350,7 +350,7 @@ ErrHandler:
                     Case "36", "38"
                         Desc.StabOver = "B"
                 End Select
-                FilePut(DesMax, Desc, F)
+                FilePut(DesFileNum, Desc, F)
                 RecsChg = RecsChg + 1
                 ' The "New" column is written after the rewrite, so it shows the final setting
                 ' code.
@@ -358,7 +358,7 @@ ErrHandler:
             End If
 
         Next F
-        FileClose(DesMax)
+        FileClose(DesFileNum)
         PB.Visible = False
         ToolStripStatusLabel1.Text = ""
 
@@ -370,7 +370,7 @@ ErrHandler:
         FileClose()
         PB.Visible = False
         ToolStripStatusLabel1.Text = ""
-        MsgBox(Err.Description & vbCrLf & Vari, MsgBoxStyle.Exclamation)
-        Call SaveErrorInfo(Err.Description, Vari, Me.Name, sender.name)
+        MsgBox(Err.Description & vbCrLf & ErrMsg, MsgBoxStyle.Exclamation)
+        Call SaveErrorInfo(Err.Description, ErrMsg, Me.Name, sender.name)
     End Sub
 End Class

@@ -2014,10 +2014,10 @@ SubErr:
                 MyStr = subdirectoryEntries2
                 If MyStr <> "" Then
 
-                    Dim strFileSize As IO.FileInfo
+                    Dim fiFile As IO.FileInfo
 
-                    strFileSize = My.Computer.FileSystem.GetFileInfo(subdirectoryEntries2)
-                    MyFileLen = strFileSize.Length.ToString
+                    fiFile = My.Computer.FileSystem.GetFileInfo(subdirectoryEntries2)
+                    MyFileLen = fiFile.Length.ToString
                     ' Delete The files...
                     System.IO.File.Delete(subdirectoryEntries2)
                     strDelFoldersAndFiles = strDelFoldersAndFiles & vbCrLf & MyStr & "  " & MyFileLen & " bytes"

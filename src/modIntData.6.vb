@@ -25,11 +25,11 @@ Partial Module modIntData
         Dim x1, x2Rad, Az, Dist, az2 As Double
         Dim strOut As String = ""
 
-        Dim intThisLat As Double
-        Dim intThisLng As Double
+        Dim dblThisLat As Double
+        Dim dblThisLng As Double
 
-        intThisLat = modCalcs.DMSToRad(strLat)
-        intThisLng = modCalcs.DMSToRad(strLon)
+        dblThisLat = modCalcs.DMSToRad(strLat)
+        dblThisLng = modCalcs.DMSToRad(strLon)
 
         Dim strIDBData As String = ""
 
@@ -64,7 +64,7 @@ Partial Module modIntData
 
                 ' Both longitudes are negated, so the search point and the neighbor use the same
                 ' sign convention.
-                modGeoComps.GeoInv2(intThisLat, -intThisLng, x1, -x2Rad, Az, az2, Dist, ErrMsg)
+                modGeoComps.GeoInv2(dblThisLat, -dblThisLng, x1, -x2Rad, Az, az2, Dist, ErrMsg)
 
                 modCalcs.RadToDMS(Az, strOut, 3, 0, False, True)
 
