@@ -166,7 +166,7 @@ ErrHandler:
 							End If
 						End If
 						' Every FT entry is reported, even without a restart file or a valid PID.
-						PrintLine(ErrFile, "  " & VB.Left(strAnsArray(Y), 4) & "  " & strPid & "  " & CStr(strTemp))
+						PrintLine(ErrFile, "  " & VB.Left(strAnsArray(Y), 4) & "  " & strPid & "  " & strTemp)
 					End If
 				Next Y
 			End If

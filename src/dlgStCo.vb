@@ -86,9 +86,9 @@ cboCountry_Error:
     End Sub
 	
 	Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
-        SaveSetting(My.Application.Info.Title, "Settings", "Country", CStr(Me.cboCountry.Text))
-        SaveSetting(My.Application.Info.Title, "Settings", "State", CStr(Me.cboState.Text))
-        SaveSetting(My.Application.Info.Title, "Settings", "County", CStr(Me.cboCounty.Text))
+        SaveSetting(My.Application.Info.Title, "Settings", "Country", Me.cboCountry.Text)
+        SaveSetting(My.Application.Info.Title, "Settings", "State", Me.cboState.Text)
+        SaveSetting(My.Application.Info.Title, "Settings", "County", Me.cboCounty.Text)
 		' The caller tells OK from Cancel by this Tag; Hide ends a modal dialog and keeps the form
 		' readable.
 		Me.Tag = "Okay"

@@ -324,17 +324,13 @@ ErrHandler:
 	''' depends on whether gblUnits is "METERS".
 	''' </summary>
 	Public Function AddDistMIKM(ByVal TotDist As Double, ByVal strText As String) As String
-		Dim strOut As String
 		' TotDist is in metres. For example, 1609.3 m gives "1.00 MI (1.61 KM)". The format keeps
 		' every integer digit and two decimals.
-		strOut = strText & ((TotDist * 0.0006214).ToString("##0.00") & " MI (" & (TotDist / 1000).ToString("##0.00") & " KM)")
-		Return strOut
+		Return strText & ((TotDist * 0.0006214).ToString("##0.00") & " MI (" & (TotDist / 1000).ToString("##0.00") & " KM)")
 	End Function
 	
 	Public Function AddDistKMMI(ByVal TotDist As Double, ByVal strText As String) As String
-		Dim strOut As String
-		strOut = strText & ((TotDist / 1000).ToString("##0.00") & " KM (" & (TotDist * 0.0006214).ToString("##0.00") & " MI)")
-		Return strOut
+		Return strText & ((TotDist / 1000).ToString("##0.00") & " KM (" & (TotDist * 0.0006214).ToString("##0.00") & " MI)")
 	End Function
 	
 	Public Sub mnuUnableToLoc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUnableToLoc.Click

@@ -274,7 +274,7 @@ ErrHandler:
         ' The combo text is cut to four characters, so anything after the mark number is dropped.
         ' Non-numeric text gives 0, and the sub then exits without loading anything.
         sender.text = Microsoft.VisualBasic.Left(sender.text, 4)
-        SSN = CStr(CDbl(Val(Microsoft.VisualBasic.Left(sender.Text, 4))))
+        SSN = CStr(Val(Microsoft.VisualBasic.Left(sender.Text, 4)))
         If SSN > 0 Then
             ReadRecord(DesFile, Result, SSN)
             ' A result of 1 means the mark was not found. Otherwise ReadRecord has filled Desc,

@@ -117,7 +117,7 @@ ErrorHandler:
         SaveSnapshot()
         m_Drawing = True
         Me.Text = "Place VM# Label"
-        m_Drawmode = CShort(DrawMode.Label)
+        m_Drawmode = DrawMode.Label
         blnSaved = False
         Exit Sub
 
@@ -226,7 +226,7 @@ ErrorHandler:
         SaveSnapshot()
         m_Drawing = True
         Me.Text = "Place Custom Label"
-        m_Drawmode = CShort(DrawMode.Label)
+        m_Drawmode = DrawMode.Label
         blnSaved = False
         Exit Sub
 

@@ -137,7 +137,7 @@ ErrHandler:
 
                         If Not strInfo(0) = "WinDesc.exe" Then
                             FLen = FileLen("Temp")
-                            If Not FLen = CDbl(Val(strInfo(2))) Then
+                            If Not FLen = Val(strInfo(2)) Then
                                 MsgBox("File size check failed for " & strInfo(0) & "." & vbNewLine & "The file was not updated." &
                                        vbNewLine & "Please send email to: support@surveytools.example", MsgBoxStyle.Exclamation, "Update files")
                             Else
@@ -147,7 +147,7 @@ ErrHandler:
                             End If
                         Else
                             FLen = FileLen("WinDescX.exe")
-                            If Not FLen = CDbl(Val(strInfo(2))) Then
+                            If Not FLen = Val(strInfo(2)) Then
                                 MsgBox("File size check failed for " & strInfo(0) & "." & vbNewLine & "The file was not updated." &
                                        vbNewLine & "Please send email to: support@surveytools.example", MsgBoxStyle.Exclamation, "Update files")
                                 If System.IO.File.Exists("WinDescX.exe") Then Kill("WinDescX.exe")

@@ -540,7 +540,7 @@ L0:
 
         'Ask for the new date, with today's date as default
         dtDate = InputBox("Enter new file date:", "Change File Date", dtDate.ToString)
-        File.SetLastWriteTime(OFD1.FileName, CDate(dtDate))
+        File.SetLastWriteTime(OFD1.FileName, dtDate)
 
         Exit Sub
 L0:

@@ -307,7 +307,7 @@ Friend Class frmPlot
                 ' The new resolution fits the selection across the client width. Example: 200
                 ' pixels at 10 units per pixel is 2000 units; on a 1000-pixel client that gives 2
                 ' units per pixel.
-                m_Res = CType(w / URect.Width, Double)
+                m_Res = w / URect.Width
                 m_URect = New System.Drawing.RectangleF(CType(ULon, Single), CType(ULat, Single), CType(w, Single), CType(H, Single))
 
                 ' The bands halve from 327680 map units down to 80. A width exactly on a boundary,

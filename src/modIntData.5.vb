@@ -59,7 +59,7 @@ Partial Module modIntData
 		
 		
 		'Look to the see if a level closure has been noted for the same site or a parent has been noted on other child elevation marks's disks.
-		GetNeighborJSON(CStr(strMyState), CStr(strMyCounty), arrParentDesc, intTimeOut, ErrMsg, False, False, False, False)
+		GetNeighborJSON(strMyState, strMyCounty, arrParentDesc, intTimeOut, ErrMsg, False, False, False, False)
 		If ErrMsg <> "" Then
 			Exit Sub
 		End If
@@ -212,7 +212,7 @@ Partial Module modIntData
 		
 		'its unlikely that this point would be more than 300 meters from the original point
 		'Get the mark lat and long
-		GetNeighborJSON(CStr(strLat), CStr(strLon), arrDesc, intTimeOut, ErrMsg, True, False, False, False)
+		GetNeighborJSON(strLat, strLon, arrDesc, intTimeOut, ErrMsg, True, False, False, False)
 		
 		If ErrMsg <> "" Then
 			Exit Sub
