@@ -119,12 +119,11 @@ Partial Class frmDescription
             'Check for correct spelling
             If InStr(1, vbCrLf & UDict & vbCrLf, vbCrLf & LCase(Spellings(i)) & vbCrLf) = 0 Then
                 Answer = MsgBox("Word: " & Spellings(i) & " not found in user dictionary and may" & vbCrLf & "not be spelled correctly.  Add it?", MsgBoxStyle.YesNo)
-                ' 6 is the Yes result of MsgBox, so a word is added only after two Yes
-                ' answers.
-                If Answer = 6 Then
+                ' A word is added only after two Yes answers.
+                If Answer = vbYes Then
                     Answer = MsgBox("Are you sure?", MsgBoxStyle.YesNo)
                 End If
-                If Answer = 6 Then
+                If Answer = vbYes Then
                     UDict = UDict & vbCrLf & LCase(Spellings(i))
                     ' The whole dictionary is rewritten after each accepted word, so words
                     ' already added survive if a later write fails.
@@ -465,7 +464,7 @@ Partial Class frmDescription
 
 L1:
         cmdNextSSN.Enabled = True
-        MsgBox(Err.Description & vbCrLf & Mess, 48)
+        MsgBox(Err.Description & vbCrLf & Mess, MsgBoxStyle.Exclamation)
         SaveErrorInfo(Err.Description, Mess, Me.Name, CStr(sender.name))
     End Sub
 

@@ -178,7 +178,7 @@ Partial Friend Class frmImage
                     Me.m_PicHt.ToString
                 End If
             Case 3
-            Case 4
+            Case DrawMode.Label
                 Cursor.Current = Cursors.Default
             Case 7
                 m_PixClr = m_Bitmap.GetPixel(m_X1, m_Y1)
@@ -502,7 +502,7 @@ Partial Friend Class frmImage
                 G.FillPolygon(MyBrush, arrows)
 
 
-            Case 4
+            Case DrawMode.Label
                 If m_Label = "" Then Exit Select
                 DrawForm(G)
                 MyFormat = New StringFormat

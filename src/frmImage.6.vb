@@ -153,7 +153,7 @@ Partial Friend Class frmImage
                 pic.DrawPolygon(Penclr, pnt)
                 pic.FillPolygon(brshclr, pnt)
                 Picture2.Image = m_Bitmap
-            Case 4
+            Case DrawMode.Label
                 ' With no label text the handler leaves early, so mode 4 stays active for the next
                 ' release.
                 If m_Label = "" Then Exit Sub

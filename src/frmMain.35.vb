@@ -412,19 +412,18 @@ ErrHand:
         On Error GoTo ErrHand
 
         ' OkCancel (1) Or AbortRetryIgnore (2) gives 3, the Yes/No/Cancel button set, and
-        ' DefaultButton2 makes No the default. Below, Yes is tested as 6 and No as 7, and Cancel
-        ' (2) leaves.
+        ' DefaultButton2 makes No the default. Cancel leaves.
         intResponse = MsgBox("Disregard SSN numbers?", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore, "Merge .des Files")
-        If intResponse = 6 Then
+        If intResponse = vbYes Then
             blnSSN = True
             ' The renumbered output goes beside the current file with its last four characters
             ' replaced, so jobs.des becomes jobs_Renum.txt.
             str1 = Strings.Left(DesFile, Len(DesFile) - 4) & "_Renum.txt"
-        ElseIf intResponse = 7 Then
+        ElseIf intResponse = vbNo Then
             blnSSN = False
             intResponse = MsgBox("Warning - If an ssn is duplicated, the original will be kept and the second renumbered." & vbCrLf & _
                                  "Continue?", MsgBoxStyle.YesNo, "Merge Files")
-            If intResponse = 7 Then Exit Sub
+            If intResponse = vbNo Then Exit Sub
         Else
             Exit Sub
         End If

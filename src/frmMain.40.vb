@@ -318,14 +318,13 @@ ErrorHandler:
         Cursor.Current = Cursors.WaitCursor
         Refresh()
         My.Application.DoEvents()
-        ' 7 is the value of MsgBoxResult.No, so an empty directory skips the question and goes
-        ' straight to the dialog.
+        ' An empty directory skips the question and goes straight to the dialog.
         If Trim(gblPhotoDir) = "" Then
-            intAns = 7      '==MsgBoxResult.No   'force file dialog
+            intAns = MsgBoxResult.No      'force file dialog
         Else
             intAns = MsgBox(gblPhotoDir & vbCrLf & "Is this the correct photo directory?", vbYesNo, "Rename Photos")
         End If
-        If intAns = 7 Then      'get from user
+        If intAns = MsgBoxResult.No Then      'get from user
             With OFD1
                 .Filter = "Photo Files |*.jpg;*.gif"
                 .Title = "Photo Files"

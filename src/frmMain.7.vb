@@ -23,11 +23,10 @@ Partial Friend Class frmMain
             'Ask the user if they want to continue or set a different photo directory
             tYN = MsgBox(gblPhotoDir & vbCrLf & "Is this the correct directory?", vbYesNoCancel, "Delete Photos Already Loaded")
 
-            ' 2 is the Cancel answer; Cancel stops here without deleting anything.
-            If tYN = 2 Then Exit Sub
-            ' 7 is the No answer. Only No picks a new directory; Yes goes on with
-            ' the current one.
-            If tYN = 7 Then
+            ' Cancel stops here without deleting anything.
+            If tYN = vbCancel Then Exit Sub
+            ' Only No picks a new directory; Yes goes on with the current one.
+            If tYN = vbNo Then
                 'Go set the Photo Directory
                 Call frmDataSet.GetPhotoDirectory(tElement)
                 If tElement <> "" Then GoTo SubError

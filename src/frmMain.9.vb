@@ -89,8 +89,7 @@ Partial Friend Class frmMain
             End If
             If Msg <> "" Then
                 Resp2 = MsgBox(Msg & vbNewLine & "Continue?", MsgBoxStyle.YesNo, My.Application.Info.Title)
-                ' 7 is the No button.
-                If Resp2 = 7 Then
+                If Resp2 = vbNo Then
                     Exit Sub
                 End If
             End If
@@ -115,8 +114,7 @@ Partial Friend Class frmMain
 
         If InStr(DesFile, "-ma.des") = 0 Then
             Resp2 = MsgBox("Would you like to check the D-File?", MsgBoxStyle.YesNo, "Create D-File")
-            ' 6 is the Yes button.
-            If Resp2 = 6 Then
+            If Resp2 = vbYes Then
                 DateStr = frmDataSet.txtDtStart.Text    ' Test if txtDtStart contains a valid date
                 Dim vDate As Boolean    ' True if text in txtDtStart is a valid date
                 vDate = isValidDate(DateStr)
@@ -150,7 +148,7 @@ Partial Friend Class frmMain
                     If FN <> "" Then
                         ReDim SaveList(0)
                         Resp2 = MsgBox(FN & vbNewLine & "Continue?", MsgBoxStyle.YesNo, "Check D-File")
-                        If Resp2 = 7 Then GoTo ErrHand
+                        If Resp2 = vbNo Then GoTo ErrHand
                     End If
                 End If
                 Dim FNum2 As Short
@@ -179,7 +177,7 @@ Partial Friend Class frmMain
             If NumErrs = 0 And blnInHse Then
                 Resp2 = MsgBox("Would you like to check recovery dates in the NGS IDB?", _
                                MsgBoxStyle.YesNo, "Create D-File")
-                If Resp2 = 6 Then mnuChkLoadDates_Click(mnuChkLoadDates, New System.EventArgs())
+                If Resp2 = vbYes Then mnuChkLoadDates_Click(mnuChkLoadDates, New System.EventArgs())
             End If
             System.IO.File.SetLastWriteTime(DesFile, FDate)
         Else
@@ -338,7 +336,7 @@ ErrHand:
         ' Defaults to False when the setting has never been saved.
         UseInxQuad = GetSetting(My.Application.Info.Title, "Settings", _
               "InxQuad", False)
-        If Resp = 6 Then
+        If Resp = vbYes Then
             Call ExportCSV(FN, UseInxQuad, True)
         Else
             Call ExportCSV(FN, UseInxQuad, False)
@@ -402,7 +400,7 @@ ErrHand:
         End With
         If File.Exists(SFD1.FileName) Then
             Resp = MsgBox("File exists.  Overwrite?", MsgBoxStyle.YesNo, "NEW D-FILE")
-            If Resp = 7 Then Exit Sub
+            If Resp = vbNo Then Exit Sub
             My.Computer.FileSystem.DeleteFile(SFD1.FileName, _
                 FileIO.UIOption.OnlyErrorDialogs, _
                 FileIO.RecycleOption.SendToRecycleBin)
