@@ -219,7 +219,7 @@ ErrHandler:
 
         resp = MsgBox("This will delete all selected descriptions from the .des file!" & vbCrLf & "Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.DefaultButton2, "Delete Descriptions")
         ' 7 is the No answer.
-        If resp = 7 Then Exit Sub
+        If resp = vbNo Then Exit Sub
 
         NumDeletes = 0
         If frmListings.lstChoices.Items.Count = 0 Then

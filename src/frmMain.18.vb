@@ -16,7 +16,7 @@ Partial Friend Class frmMain
         Dim VDtArr() As String, IDBData() As String, PIDList() As String, VDtEntry() As String
         Dim Photos() As String, strHistData() As String, IndexEntry() As String
         Dim fBat As Boolean, retCode As Boolean, vd As String, i As Integer, j As Integer, k As Integer
-        Dim NewBatch As Boolean, VDataAvail As Boolean, option_Renamed As String
+        Dim NewBatch As Boolean, VDataAvail As Boolean
         Dim SSN As Short, HDataAvail As Boolean, IDBDataAvail As Boolean, PhotosAvail As Boolean
         Dim GetHist As Boolean
         Dim HText As String = "", PText As String = "", VText As String = ""
@@ -366,7 +366,7 @@ errHandler:
         Dim vRetString As String, IDBData() As String, PIDList() As String, strPIDs As String
         Dim DSht() As String, IndexEntry() As Integer, nValues As Short, StartTime As Integer
         Dim Photos() As String, fBat As Boolean, retCode As String, PIDStr As String, i As Short
-        Dim SSN As Short, option_Renamed As String, PText As String, VText As String
+        Dim SSN As Short, PText As String, VText As String
         Dim PIDNum As Short, NewBatch As Boolean, PhotoStr As String, HText As String
         Dim GetPIDIndexReturn As Short, vd As String, GetHist As Boolean, VDataAvail As Boolean
         Dim HDataAvail As Boolean

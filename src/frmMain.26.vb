@@ -40,8 +40,7 @@ Partial Class frmMain
             If File.Exists(DesFile) Then
                 ResultNum = MsgBox("Warning - " + DesFile + " exists!" & vbCrLf & "Continue?",
                          MsgBoxStyle.YesNo, "Open .ha file")
-                ' MsgBox returns 7 for No and 6 for Yes.
-                If ResultNum = 7 Then
+                If ResultNum = vbNo Then
                     Exit Sub
                 End If
                 'it exists and the user understands - delete the des file, clear the recordnumber array and continue
@@ -69,7 +68,7 @@ Partial Class frmMain
             If File.Exists(DesFile) Then
                 ResultNum = MsgBox("Warning - " + Path.GetFileName(DesFile) + " exists!" & vbCrLf & "Continue?",
                          MsgBoxStyle.YesNo, "Open .lst file")
-                If ResultNum = 7 Then Exit Sub
+                If ResultNum = vbNo Then Exit Sub
                 'it exists and the user understands - delete the des file, clear the recordnumber array and continue
                 My.Computer.FileSystem.DeleteFile(DesFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs,
                                                   Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
@@ -95,7 +94,7 @@ Partial Class frmMain
                     "If you continue, the original .des file will be overwritten!" & vbCrLf &
                     "Are you absolutely sure you want to do this?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo +
                     MsgBoxStyle.DefaultButton2, "Open .dsc file")
-                If ResultNum = 7 Then
+                If ResultNum = vbNo Then
                     Exit Sub
                 Else
                     My.Computer.FileSystem.DeleteFile(DesFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs,
@@ -122,7 +121,7 @@ Partial Class frmMain
                 If File.Exists(DesFile) Then
                     ResultNum = MsgBox("Warning - " & DesFile & " exists!" & vbCrLf & "Continue?",
                              MsgBoxStyle.YesNo, "Open .dsc file")
-                    If ResultNum = 7 Then Exit Sub
+                    If ResultNum = vbNo Then Exit Sub
                     My.Computer.FileSystem.DeleteFile(DesFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs,
                                                   Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
                 End If
@@ -139,7 +138,7 @@ Partial Class frmMain
                 If File.Exists(DesFile) Then
                     ResultNum = MsgBox("Warning - " & DesFile & " exists!" & vbCrLf & "Continue?",
                              MsgBoxStyle.YesNo, "Open .dsc file")
-                    If ResultNum = 7 Then Exit Sub
+                    If ResultNum = vbNo Then Exit Sub
                     My.Computer.FileSystem.DeleteFile(DesFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs,
                                                   Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
                 End If
@@ -156,7 +155,7 @@ Partial Class frmMain
                 If File.Exists(DesFile) Then
                     ResultNum = MsgBox("Warning - " & DesFile & " exists!" & vbCrLf & "Continue?",
                              MsgBoxStyle.YesNo, "Open .dsc file")
-                    If ResultNum = 7 Then Exit Sub
+                    If ResultNum = vbNo Then Exit Sub
                     My.Computer.FileSystem.DeleteFile(DesFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs,
                                                   Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
                 End If
@@ -174,7 +173,7 @@ Partial Class frmMain
                 If File.Exists(DesFile) Then
                     ResultNum = MsgBox("Warning - " & DesFile & " exists!" & vbCrLf & "Continue?",
                              MsgBoxStyle.YesNo, "Open .dsc file")
-                    If ResultNum = 7 Then Exit Sub
+                    If ResultNum = vbNo Then Exit Sub
                     My.Computer.FileSystem.DeleteFile(DesFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs,
                                                       Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
                 End If
@@ -243,7 +242,7 @@ Partial Class frmMain
             If InStr(1, ErrMsg, "corrupted") > 0 Then
                 'this is a critical error.  give the user the option to attempt to repair it
                 ResultNum = MsgBox(ErrMsg & vbCrLf & "Attempt repair?", MsgBoxStyle.YesNo, My.Application.Info.Title)
-                If ResultNum = 6 Then
+                If ResultNum = vbYes Then
                     'yes attempt repair
                     RepairFile(RecsSalvaged, lstStr, ErrMsg)
                     ' RepairFile returns the salvaged names separated by spaces. They are sorted
