@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 ' Stand-in for Microsoft.Office.Interop.Word (Microsoft Word through COM), which cannot exist on
-' this Linux/Mono target. It offers only the members frmSpellIt.vb and frmMain.34.vb use and
+' this Linux/Mono target. It offers only the members frmSpellIt.vb and frmMain.SaveAsSearchAndSpellCheck.vb use and
 ' hands the spelling work to WeCantSpell.Hunspell (NuGet) with the Hunspell en_US dictionary
 ' (SupportFilePath\en_US.dic/.aff, else Debian's /usr/share/hunspell/en_US.dic/.aff from the
 ' hunspell-en-us package). Without a dictionary, New Application raises error 429 like a
