@@ -22,7 +22,6 @@ Friend Class dlgDelimAndType
 		Call FTA(strFile, arrFile, strFileType, ErrMsg, False)
 		If ErrMsg = "" Then Exit Sub
 		
-		Exit Sub
 ErrHandler: 
 		FileClose()
 		MsgBox(Err.Description & vbCrLf & ErrMsg, MsgBoxStyle.OkOnly)
