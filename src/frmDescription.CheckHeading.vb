@@ -985,7 +985,7 @@ Partial Friend Class frmDescription
 
         If BadData <> "" Then
             Reply = MsgBox(BadData & vbCrLf & "Continue?", MsgBoxStyle.YesNoCancel, "Save Data")
-            ' 6 is the Yes result of MsgBox; No and Cancel both leave E at 1.
+            ' No and Cancel both leave E at 1.
             If Reply <> vbYes Then Exit Sub
         End If
 

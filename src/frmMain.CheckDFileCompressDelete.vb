@@ -218,7 +218,6 @@ ErrHandler:
         If frmListings.lstChoices.SelectedItems.Count = 0 Then Exit Sub
 
         resp = MsgBox("This will delete all selected descriptions from the .des file!" & vbCrLf & "Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.DefaultButton2, "Delete Descriptions")
-        ' 7 is the No answer.
         If resp = vbNo Then Exit Sub
 
         NumDeletes = 0

@@ -473,7 +473,6 @@ bye:
 
         answer = MsgBox("File merge complete!" & vbCrLf & "Would you like to check the D-File?", MsgBoxStyle.YesNo, "Create D-File")
 
-        ' 6 is the Yes result of a Yes/No message box.
         If answer = vbYes Then
 
             ' The error report is written next to the merged file with an .err extension.
