@@ -464,7 +464,7 @@ ErrHandler:
 		If InStr(DesFile, "-ma.des") > 0 Then
 			FileOutputName = Replace(DesFile, "-ma.des", "-dis-ma.des")
 		Else
-			FileOutputName = Replace(DesFile, ".des", "-dis-ma.des")
+			FileOutputName = Replace(DesFile, ".des", "-dis-ma.des", , , CompareMethod.Text)
 		End If
 
 		' Random-access writes do not truncate, so an older, longer output file would keep stale

@@ -336,4 +336,12 @@ Public Class NgsAndDevToolsTests
         Assert.Contains(Space(35) & "03/15/2026", rpt)
         Assert.Contains("FINAL REPORT", Viewer("GPS Project Report").txtEdit.Text)
     End Sub
+
+    <Fact>
+    Public Sub DiscrepancyExportKeepsAnUpperCaseDesFile()
+        Dim f As String = MakeDes(Path.Combine(Dir, "JOB.DES"))
+        Dim m As New frmMain
+        Run(m, "mnuExpMksWDiscrep_Click", m.mnuExpMksWDiscrep, EventArgs.Empty)
+        Assert.True(File.Exists(f))
+    End Sub
 End Class
