@@ -7,7 +7,7 @@ Partial Friend Class frmMain
         Dim AllAgency, NewDes, County, Mark, Designation As String
         ' Every ".des" in the path is replaced, so "C:\jobs\area.des" gives
         ' "C:\jobs\area-chgdes.rpt".
-        Dim NewFile As String = Replace(DesFile, ".des", "-chgdes.rpt")
+        Dim NewFile As String = Replace(DesFile, ".des", "-chgdes.rpt", , , CompareMethod.Text)
         Dim ChgLog As String = "SSN   Yr Set  Agency  Original Designation                               New Designation" & vbCrLf
         Dim Agency, MonStamping, YrSet As String
         Dim FNum As Short
