@@ -74,7 +74,7 @@ ErrHand:
             ' Clearing first keeps fields from the previous record out of this one.
             ClearDescVariable()
             FileGet(FNum, Desc, I)
-            County = Trim(RemNull(Desc.County)) : Designation = Trim(RemNull(Desc.Designation)) : Agency = Trim(RemNull(Desc.MonAgcySymbol))
+            County = Trim(RemNull(Desc.County)) : Mark = Trim(RemNull(Desc.LogoAgcyCode)) : Designation = Trim(RemNull(Desc.Designation)) : Agency = Trim(RemNull(Desc.MonAgcySymbol))
             YrSet = Strings.Left(Desc.MonDate, 4) : MonStamping = Trim(RemNull(Desc.Stamping))
             NewDes = ShortDesi(Designation, YrSet, County, Agency, MonStamping, Mark, False, False)
             If Designation <> NewDes Then

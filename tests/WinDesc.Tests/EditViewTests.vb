@@ -380,6 +380,20 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub EachDesignationLosesItsOwnLogoAgency()
+        Dim f As String = Site()
+        Dim st As Short, err As String = ""
+        For Each s As Short In {3S, 7S}
+            ReadRecord(f, st, s)
+            Desc.LogoAgcyCode = If(s = 3, "NOAA", "USGS") : Desc.Designation = If(s = 3, "K 123 NOAA", "L 7")
+            WriteRecord(f, s, False, err)
+        Next
+        Dim m As New frmMain
+        m.ChangeDesignations(FreeFile(), CInt(FileLen(f) / Len(Desc)), Len(Desc), "USGS", Path.Combine(Dir, "site-chgdes.rpt"), err)
+        Assert.Equal("K 123", Designation(3))
+    End Sub
+
+    <Fact>
     Public Sub RemoveVMNumbersBlanksEveryVMNumber()
         Dim f As String = Site()
         Dim st As Short, err As String = ""
