@@ -172,6 +172,8 @@ ErrorHandler:
                             & Fmt3(Desc.SurfSetPhrase, 32) & "  " _
                             & Stab & "  " _
                             & "A" & vbCrLf
+                            Desc.StabOver = "A"
+                            FilePut(i, Desc, j)
                         End If
                     End If
                 Case "40", "41", "66"

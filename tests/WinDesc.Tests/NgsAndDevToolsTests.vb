@@ -222,6 +222,15 @@ Public Class NgsAndDevToolsTests
     End Sub
 
     <Fact>
+    Public Sub DeepRodOfSetting49GetsStabilityA()
+        MakeDes(Path.Combine(Dir, "stab49.des"), "1|AB1001|DEEP ROD")
+        Edit(1, "SurfSet=49", "RPDepth=5.0", "SleeveDepth=4.0", "StabOver=B")
+        Dim m As New frmMain, txt As String = ""
+        m.ChangeStabCodes(txt, CInt(FileLen(DesFile) / Len(Desc)))
+        Assert.Equal("A", Mark(1).StabOver)
+    End Sub
+
+    <Fact>
     Public Sub MarkTypeCategoryFollowsTheMarkTypeAndAPedestalBecomesAPost()
         MakeDes(Path.Combine(Dir, "cat.des"), "1|AB1001|DISK", "2|AB1002|PEDESTAL", "3|AB1003|ROD")
         Edit(1, "SurfMkr=DD", "SurfCat=L")
