@@ -287,10 +287,13 @@ Partial Friend Class frmMain
                     ElseIf strMyDesig <> "" Then
                         ' CHECK CURRENT DESIGNATION.
                         ReadRecDesig(strMyDesig, strErrStatus)
-                        ' A miss is reported only through strErrStatus, which the new-mark step
-                        ' checks.
+                        ' A miss is reported through strErrStatus; shtVMSSN is set here too, so a
+                        ' status left by an earlier row does not decide this one.
                         If strErrStatus <> "Point Not Found" Then
                             shtSSN = Val(Desc.SSNum)
+                            shtVMSSN = 0
+                        Else
+                            shtVMSSN = 1
                         End If
                     Else
                         '   CHECK SOURCE FILE SSN
