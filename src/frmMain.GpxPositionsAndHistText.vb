@@ -104,9 +104,8 @@ Partial Friend Class frmMain
                     If sErrMsg = "" Then
                         nCommand = 0
                     End If
-                    ' A record matched by designation takes the waypoint's PID, which may be
-                    ' blank.
-                    Desc.Pid = sPiD
+                    ' A record matched by designation takes the waypoint's PID, if it has one.
+                    If sPiD <> "" Then Desc.Pid = sPiD
                 End If
 
                 If nCommand = 0 Then
