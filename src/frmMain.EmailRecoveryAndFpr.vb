@@ -153,8 +153,8 @@ ErrHnd:
     End Sub
 
     ''' <summary>
-    ''' Fills empty mark fields, coordinates and RFP from the survey data and writes changed records
-    ''' back in place. It then saves the PIDs whose RFP field is "0".
+    ''' Fills empty mark fields, coordinates and RFP from the survey data and writes the matched
+    ''' records back in place. It then saves the PIDs whose RFP field is "0".
     ''' </summary>
     Private Sub mnuGetFPR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGetFPR.Click
 
@@ -247,8 +247,7 @@ ErrHnd:
                 ' A line belonging to another PID is skipped, so the record is left unchanged.
                 If idbLine(4) = Desc.Pid Then
 
-                    ' Only empty fields are filled. These fills do not set chgFlag, so they are
-                    ' written back only when an RFP change or condition X also sets it.
+                    ' Only empty fields are filled.
                     If Trim(RemNull(Desc.Country)) = "" Then
                         Desc.Country = idbLine(6)
                     End If
@@ -324,9 +323,10 @@ ErrHnd:
                         chgFlag = True
                     End If
 
+                    ' Overwrites record i in place, so the fills above are kept too; only RFP
+                    ' changes are counted.
+                    FilePut(Pos, Desc, i)
                     If chgFlag Then
-                        ' Overwrites record i in place.
-                        FilePut(Pos, Desc, i)
                         updCntr += 1S
                     End If
 
