@@ -1903,12 +1903,12 @@ ERR_TRAP:
                 strWkStr = ""
                 For intY = 0 To UBound(strPhoto)
                     If strPhoto(intY) <> "" Then
+                        astrPhotoData = Split(arrPhoto(intY), "|")
                         'if photo name matches designation
-                        If Left(strPhoto(intY), 6) = Desc.Pid And strDesig = Trim(Desc.Designation) And strPhotoNum <> "" _
-                                And Right(strPhoto(intY), 12) = strPhotoDate & ".jpg" Then
+                        If Left(strPhoto(intY), 6) = Desc.Pid And astrPhotoData(2) = Trim(Desc.Designation) And astrPhotoData(3) <> "" _
+                                And Right(strPhoto(intY), 12) = astrPhotoData(5) & ".jpg" Then
                             strPhoto(intY) = ""    ' mark as checked
                         Else
-                            astrPhotoData = Split(arrPhoto(intY), "|")
                             ' A photo matches on either the PID or the designation, blanks read as "_" on both sides.
                             If Desc.Pid = astrPhotoData(1) Or strNewDesNode = Replace(astrPhotoData(2), " ", "_") Then
                                 strWkStr = UCase(Desc.Pid) & "-" & strNewDesNode & "-" & astrPhotoData(3) & astrPhotoData(4) & "-" & astrPhotoData(5) & ".jpg"

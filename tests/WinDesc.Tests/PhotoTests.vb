@@ -338,4 +338,19 @@ Public Class PhotoTests
         Assert.Equal("", err)
         Assert.Equal(File.ReadAllBytes(Path.Combine(fresh, name)), File.ReadAllBytes(Path.Combine(Dir, name)))
     End Sub
+
+    <Fact>
+    Public Sub RenameUsingDesJudgesEachPhotoByItsOwnName()
+        ' Of two photos of HV0047, the one already named for ALPHA (with an extra tag) stays and the
+        ' one named for another designation is renamed, whichever of them is read last.
+        MakeDes(Path.Combine(Dir, "t.des"), "1|HV0047|ALPHA")
+        Jpeg("HV0047-ALPHA-2-OLD-20200101.jpg")
+        Jpeg("HV0047-BETA-1-20200101.jpg")
+        gblPhotoDir = Dir & "\"
+        Dim err As String = ""
+        RenPhotoDesInFolder(err)
+        Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Last(Function(x) x.Name = "frmViewIt").Close()
+        Assert.Equal({"HV0047-ALPHA-1-20200101.jpg", "HV0047-ALPHA-2-OLD-20200101.jpg"},
+                     Directory.GetFiles(Dir, "*.jpg").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+    End Sub
 End Class
