@@ -234,14 +234,14 @@ ErrHandler:
             'print header, using PF header font, centered on page
             intPWidth = CInt(e.Graphics.MeasureString(strHeader1, PF).Width)    'width of string in pixels
             intPHeight = CInt(e.Graphics.MeasureString(strHeader1, PF).Height)  'height of string in pixels
-            intPLeft = CInt(intPaperWidth - ((intXDefLeft - intPWidth) / 2))    'if xdef is left margin, xdefleft is xpos of 1st pixel
+            intPLeft = CInt((intPaperWidth - intPWidth) / 2)                   'horiz center on page
             intPTop = CInt(intYMargin + ((intPrintHeight - intPHeight) / 2))    'vert center on page
             e.Graphics.DrawString(strHeader1, PF, System.Drawing.Brushes.Black, intPLeft, intPTop)
             intLineNum = 3
             If strHeader2 <> "" Then
                 intPWidth = CInt(e.Graphics.MeasureString(strHeader2, PF).Width)    'width of description
                 intPHeight = CInt(e.Graphics.MeasureString(strHeader2, PF).Height)  'height of description
-                intPLeft = CInt(intPaperWidth - ((intXDefLeft - intPWidth) / 2))    'if xdef is left margin, xdefleft is xpos of 1st pixel
+                intPLeft = CInt((intPaperWidth - intPWidth) / 2)                   'horiz center on page
                 intPTop = CInt(intYMargin + ((intPrintHeight - intPHeight) / 2))    'vert center on page
                 e.Graphics.DrawString(strHeader2, PF, System.Drawing.Brushes.Black, intPLeft, intPTop)
                 intLineNum = 5
