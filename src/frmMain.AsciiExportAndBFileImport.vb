@@ -374,6 +374,7 @@ Err_Handler:
         ' Here the counters come back in the order CurrentSSN, X, Y. That is designations,
         ' positions, then heights, matching the message below.
         ImportBFile(DatFile, "SSN", CurrentSSN, X, Y, InternalError)
+        If InternalError <> "" Then GoTo Err_Handler
         TempString = CurrentSSN.ToString & " Designations updated" & vbCrLf & X.ToString & " Positions updated" & vbCrLf & Y.ToString & " Ortho heights updated"
         frmDescription.LoadSSNBox()
         Cursor.Current = Cursors.Default
