@@ -115,6 +115,7 @@ Partial Friend Class frmMain
             Dim StartLine% = 17
 
             GetDsht(IDStr, Data, StartLine, hadPos, hadElev, hadSSN, hadText, Resp)
+            If Resp <> "" Then GoTo ErrTrap
 
             If hadSSN = True Then
                 Desc.RcvrDate = Space(8)
