@@ -81,7 +81,7 @@ Err_Renumber:
         FromEast = DMSToRad(Desc.Longitude)
 
         GeoInv2(ToNorth, -ToEast, FromNorth, -FromEast, Direction, Distance, Dist, NCorStr)
-        If Dist <= 0 Then NCorStr = "Problem found with starting and ending point positions!"
+        If Dist <= 0 Then NCorStr = "Problem found with starting and ending point positions!" : Return False
 
         PB.Maximum = TotNum
         num2 = 9000

@@ -116,6 +116,23 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub GeographicRenumberStopsWhenEndsShareAPosition()
+        Dim f As String = MakeDes(Path.Combine(Dir, "same.des"), "1|AA0001|ONE", "2|AA0002|TWO")
+        Dim st As Short, err As String = ""
+        For Each s As Short In {1S, 2S}
+            ReadRecord(f, st, s)
+            Desc.Latitude = "380000.00000"
+            Desc.Longitude = "0760000.00000"
+            WriteRecord(f, s, False, err)
+        Next
+        Dim ln As Long = Len(Desc), tot As Integer = CInt(FileLen(f) / ln)
+        Dim v(tot) As Double, k(tot) As Short
+        Assert.False(New frmMain().RenumberGeographically(1, 2, 10, ln, tot, v, k, Path.Combine(Dir, "same_Renum.txt"), err))
+        Assert.Equal("Problem found with starting and ending point positions!", err)
+        Assert.Equal("ONE", Designation(1))
+    End Sub
+
+    <Fact>
     Public Sub NotRecoveredMarksGoTo9000()
         Site()
         Dim err As String = ""
