@@ -250,6 +250,14 @@ ErrHandler:
         ' FileName was cleared before the dialog, so it is empty here only when the dialog was
         ' cancelled.
         If SFD1.FileName = "" Then Exit Sub
+
+        '    Verify name
+        If System.IO.File.Exists(SFD1.FileName) Then
+            FileResult = MsgBox("File exists.  Overwrite?", MsgBoxStyle.YesNo, "NEW DES FILE")
+            If FileResult = MsgBoxResult.No Then Exit Sub
+            ' The old file goes to the Recycle Bin rather than being deleted outright.
+            My.Computer.FileSystem.DeleteFile(SFD1.FileName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+        End If
         DesFile = SFD1.FileName
 
         gblProjTitle = ""
@@ -257,14 +265,6 @@ ErrHandler:
 
         '    Clear form components
         frmDataSet.Clearform()
-
-        '    Verify name
-        If System.IO.File.Exists(DesFile) Then
-            FileResult = MsgBox("File exists.  Overwrite?", MsgBoxStyle.YesNo, "NEW DES FILE")
-            If FileResult = MsgBoxResult.No Then Exit Sub
-            ' The old file goes to the Recycle Bin rather than being deleted outright.
-            My.Computer.FileSystem.DeleteFile(SFD1.FileName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
-        End If
         SaveSetting(My.Application.Info.Title, "Settings", "LastDesFullName", DesFile)
 
         '   Find the last directory used to save files and default the File/Open dialog to that directory the next time it is opened
