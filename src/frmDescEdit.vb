@@ -104,6 +104,10 @@ Friend Class frmDescEdit
                     Next j
                     If j > HighSSN Then
                         MsgBox("Search complete!", vbOKOnly, My.Application.Info.Title)
+                        ' The scan left Desc on the last record read; the shown one is read back
+                        ' so that cmdReplace writes the text into its own record.
+                        CurrentSSN = CurrentSSN - 1
+                        ReadRecord(DesFile, i, CurrentSSN)
                     End If
                 End If
             End If
