@@ -263,9 +263,9 @@ SaveAsError:
                 End If
             End With
         End If
-        ' The old file goes to the recycle bin before the new one is written. With empty text
-        ' nothing is written afterwards, so the old content then remains only in the recycle bin.
-        If File.Exists(EditFileName) Then My.Computer.FileSystem.DeleteFile(EditFileName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+        ' The old file goes to the recycle bin before the new one is written. Empty text is not
+        ' saved, so the old file is then left in place.
+        If File.Exists(EditFileName) And txtEdit.Text <> "" Then My.Computer.FileSystem.DeleteFile(EditFileName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
         If txtEdit.Text <> "" Then 'don't want to save an empty file...
             intFilenumber = FreeFile()
             FileOpen(intFilenumber, EditFileName, OpenMode.Output)
@@ -287,11 +287,10 @@ SaveAsError:
             Me.Text = "File Editor     Changes Saved!"
             ' OrgTextLen records the text length at the time of saving.
             OrgTextLen = Len(txtEdit.Text)
+            ChangesNotSaved = False
         Else
             MsgBox("No data to save!")
         End If
-        ' The unsaved flag is cleared on the empty-text path too.
-        ChangesNotSaved = False
         Exit Sub
 SaveErr:
         FileClose()
