@@ -137,7 +137,7 @@ Friend Class frmRefObj
         Next x
 
 		'get rid of last comma and space
-		strOut = Strings.Left(strOut, Len(strOut) - 2)
+		If Strings.Right(strOut, 2) = ", " Then strOut = Strings.Left(strOut, Len(strOut) - 2) Else strOut = RTrim(strOut)
 
 		'output rest of first ref obj paragraph
         If strDist(7) <> "" Then

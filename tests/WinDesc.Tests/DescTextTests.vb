@@ -177,6 +177,16 @@ Public Class DescTextTests
     End Sub
 
     <Fact>
+    Public Sub RefObjWithNoDistanceRowsKeepsItsOpeningWords()
+        Dim r As New frmRefObj
+        r.Show()
+        r.txtDist_7.Text = "6" : r.cboShape.Text = "ROUND"
+        r.cmdOkay.PerformClick()
+        Assert.StartsWith("IT IS AND SET IN THE TOP OF A 6-", CStr(r.Tag))
+        r.Close()
+    End Sub
+
+    <Fact>
     Public Sub SearchAndReplaceInOneTextHandsItBack()
         Dim e As New frmDescEdit
         Fm.frmDescText.txtViewFile.Text = ""
