@@ -255,8 +255,7 @@ Partial Friend Class frmPosition
 
     Sub KPLettersNDigits(sender As Object, e As KeyPressEventArgs) _
             Handles cboEDatum.KeyPress, cboHDatum.KeyPress _
-                    , cboZone_1.KeyPress, cboZone_2.KeyPress, cboZone_3.KeyPress, cboZone_4.KeyPress, cboZone_5.KeyPress _
-                    , txtHEpoch.KeyPress
+                    , cboZone_1.KeyPress, cboZone_2.KeyPress, cboZone_3.KeyPress, cboZone_4.KeyPress, cboZone_5.KeyPress
         Select Case Asc(e.KeyChar)
             Case 0, 8
             Case 13

@@ -247,6 +247,14 @@ Public Class DescriptionEditorTests
     End Sub
 
     <Fact>
+    Public Sub HorizontalEpochTakesItsDecimalPoint()
+        Dim p As New frmPosition
+        Dim e As New KeyPressEventArgs("."c)
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(p.txtHEpoch, {e})
+        Assert.False(e.Handled)
+    End Sub
+
+    <Fact>
     Public Sub PhotoButtonOpensTheMarksPhotoInThePhotoWindow()
         ' Button "3" finds PID-DESIG-3N-yyyyMMdd.jpg in the photo folder and shows it in frmImage
         ' with the direction of its name (close-ups, button "1", are found only as PID-DESIG-1-date).
