@@ -211,7 +211,7 @@ ErrHandler:
         PrntStr = hdr & strLine & New String("-", NumChar) & vbNewLine
         For rw = 1 To NumRows
             For cf = 1 To NumCols
-                PrntStr = PrntStr & Fmt3(ListView1.Items(rw - 1).SubItems(cf - 1).Text, ColWidth(cf)) & " "
+                PrntStr = PrntStr & Fmt3(If(cf - 1 < ListView1.Items(rw - 1).SubItems.Count, ListView1.Items(rw - 1).SubItems(cf - 1).Text, ""), ColWidth(cf)) & " "
             Next cf
             PrntStr = PrntStr & vbNewLine
         Next rw
