@@ -141,9 +141,9 @@ Friend Class frmRefObj
 
 		'output rest of first ref obj paragraph
         If strDist(7) <> "" Then
-            ' Adds " AND" only when no height clause follows, because that clause starts with its
-            ' own " AND ABOUT".
-            If Trim(cboHigher.Text) = "" Then
+            ' Adds " AND" only after a distance row and when no height clause follows, because that
+            ' clause starts with its own " AND ABOUT".
+            If Trim(cboHigher.Text) = "" And strOut <> "IT IS" Then
                 strOut = strOut & " AND"
             End If
             ' The post clause wins over the vertical-face clause whenever a post size is entered,
@@ -151,7 +151,7 @@ Friend Class frmRefObj
             strOut = strOut & " SET IN THE TOP OF A " & strDist(7) & "-" & lblUnits_7.Text & " " & cboShape.Text & " CONCRETE POST"
         Else
             If Trim(cboDirection_7.Text) <> "" Then
-                If Trim(cboHigher.Text) = "" Then
+                If Trim(cboHigher.Text) = "" And strOut <> "IT IS" Then
                     strOut = strOut & " AND"
                 End If
                 strOut = strOut & " SET VERTICALLY IN THE " & cboDirection_7.Text & " FACE OF THE " & cboStructure.Text

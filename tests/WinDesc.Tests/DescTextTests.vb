@@ -182,7 +182,7 @@ Public Class DescTextTests
         r.Show()
         r.txtDist_7.Text = "6" : r.cboShape.Text = "ROUND"
         r.cmdOkay.PerformClick()
-        Assert.StartsWith("IT IS AND SET IN THE TOP OF A 6-", CStr(r.Tag))
+        Assert.StartsWith("IT IS SET IN THE TOP OF A 6-", CStr(r.Tag))
         r.Close()
     End Sub
 
@@ -223,6 +223,11 @@ Public Class DescTextTests
         e.CurrentWord = ""
         e.txtFind.Text = "OAK" : e.txtReplace.Text = "ELM"
         e.Show()
+        ' Replace before any Find Next leaves the record in Desc alone.
+        Dim st As Short
+        ReadRecord(f, st, 2)
+        Run(e, "cmdReplace_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("NO TREE", TextOf(2))
         Run(e, "cmdFindNext_Click", Nothing, EventArgs.Empty)
         Assert.Equal("NEAR AN OAK", e.txtViewFile.Text)
         Run(e, "cmdReplace_Click", Nothing, EventArgs.Empty)
