@@ -139,6 +139,8 @@ prg58a:
         On Error GoTo prg59a
         If Me.Tag = "All Descriptions" Then
             'Handled by the Click method of cmdFindNext
+            ' Before a Find Next has shown a record, Desc is not the shown one.
+            If CurrentWord = "" Then Exit Sub
             txtViewFile.SelectedText = txtReplace.Text
             strNewText = txtViewFile.Text
             Desc.DescriptiveText = strNewText
