@@ -193,6 +193,7 @@ Partial Friend Class frmMain
                 ' SSN is stored as four digits, e.g. 42 becomes "0042".
                 Desc.SSNum = ssn.ToString("0000")
                 GetDsht(ndesgs(j), pid, PIDIndx(j), blnPos, blnElev, blnHead, blnText, msg)
+                If Not msg = "" Then GoTo 1
                 ' With headings imported, the fixed-width status fields get set codes and blanks
                 ' of their full width (8 and 1 characters).
                 If blnHead = True Then
@@ -389,6 +390,7 @@ Partial Friend Class frmMain
                 Desc.SSNum = ssn.ToString("0000")
 
                 GetDsht(ndesgs(i), PIDStr, PIDIndx(i), blnPos, blnElev, blnHead, blnText, msg)
+                If Not msg = "" Then GoTo 1
 
                 If blnHead = True Then
                     Desc.DRCode = "R"
