@@ -530,6 +530,7 @@ errHandler:
                 Desc.SSNum = SSN.ToString("0000")
 
                 GetDsht(PIDList(i), IDBData, IndexEntry(i), GetHist, VDataAvail, fBat, HDataAvail, vd)
+                If vd <> "" Then GoTo errHandler
 
                 'check if photos available
                 If InStr(PhotoStr, PIDList(i)) > 0 Then
