@@ -158,6 +158,7 @@ Partial Friend Class frmMain
                 Desc.SSNum = lngX.ToString("0000")
                 GetDsht(strIDs(intType), arrV5data, arrIntIxs(intType), _
                 vFMark, blnEleYN, blnHstd, blnStampYN, strFile)
+                If strFile <> "" Then GoTo ErrHand
                 ' The heading option overrides these fields after GetDsht has filled them.
                 If blnHstd = True Then
                     Desc.DRCode = "R"
