@@ -451,6 +451,7 @@ ErrHandler:
                     Call ClearDescVariable()
                     Desc.SSNum = co.ToString("0000")
                     Call GetDsht(vars(i), DsLines, ptr(i), PidsGot, NewSSN, RecJobType, CurInv, ErrString)
+                    If ErrString <> "" Then GoTo ErrHandler
                     ' With RecJobType set, the record is marked as recovered with a blank date and
                     ' condition.
                     If RecJobType = True Then Desc.DRCode = "R" : Desc.RecCode = "M" : Desc.RcvrDate = Space(8) : Desc.Condition = " "
