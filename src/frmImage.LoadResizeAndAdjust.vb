@@ -816,11 +816,12 @@ ErrorHandler:
 
             If X = MsgBoxResult.Yes Then
 
+                Picture2.Image.Save(PicFName, Drawing.Imaging.ImageFormat.Jpeg)
+
                 If Not Picture2.Image Is Nothing Then
                     Picture2.Image.Dispose()
                 End If
 
-                Picture2.Image.Save(PicFName, Drawing.Imaging.ImageFormat.Jpeg)
                 blnSaved = True
 
             End If
