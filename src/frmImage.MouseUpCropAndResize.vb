@@ -175,9 +175,9 @@ Partial Friend Class frmImage
                     ' dragged 20 right and 10 up crops from (308,206).
                     mk1 = m_X2 - m_X1 + m_XOffset + m_Rect.Left
                     mk2 = m_Y2 - m_Y1 + m_YOffset + m_Rect.Top
-                    ' Only the new top-left is range-checked; on failure the handler returns with
-                    ' mode 5 and the drag state unchanged, so the user can drag again.
-                    If mk1 < 0 Or mk1 > m_PicWd Or mk2 < 0 Or mk2 > m_PicHt Then Exit Sub
+                    ' The whole rectangle must lie inside the picture; otherwise the handler returns
+                    ' with mode 5 and the drag state unchanged, so the user can drag again.
+                    If mk1 < 0 Or mk1 + m_Rect.Width > m_PicWd Or mk2 < 0 Or mk2 + m_Rect.Height > m_PicHt Then Exit Sub
                     ' The crop size comes from the preset rectangle, not from the drag.
                     m_PicWd = m_Rect.Width
                     m_PicHt = m_Rect.Height
