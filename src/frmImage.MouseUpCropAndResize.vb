@@ -569,9 +569,11 @@ ErrHan:
                 Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin _
                 )
         End If
-        ' Under On Error Resume Next a failed delete or save still sets blnSaved and reloads the
-        ' picture.
+        ' Under On Error Resume Next a failed delete is passed over, but a failed save is shown
+        ' and leaves the picture and blnSaved as they were.
+        Err.Clear()
         Me.Picture2.Image.Save(PicFName, ImageFormat.Jpeg)
+        If Err.Number <> 0 Then MsgBox(Err.Description) : Exit Sub
         blnSaved = True
         LoadPic()
     End Sub
