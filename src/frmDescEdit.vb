@@ -189,6 +189,8 @@ prg59a:
                 End If
             Next j
             MsgBox(Str(k) & " replacements made.", MsgBoxStyle.OkOnly, My.Application.Info.Title)
+            ' Desc is now the last record scanned, so Replace waits and Find Next starts over.
+            CurrentWord = ""
         Else
             ' Only the box changes here. btnClose passes the text back to frmDescText.
             txtViewFile.Text = Replace((txtViewFile.Text), strFind, strReplace)
