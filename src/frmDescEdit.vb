@@ -63,7 +63,7 @@ Friend Class frmDescEdit
                             txtViewFile.SelectionStart = InStr(1, txtViewFile.Text, strKeyWord) - 1
                             txtViewFile.SelectionLength = Len(strKeyWord)
                             CurrentWord = strKeyWord
-                            lngStart = txtViewFile.SelectionStart
+                            lngStart = txtViewFile.SelectionStart + Len(strKeyWord)
                             Exit For
                         End If
                     End If
@@ -97,7 +97,7 @@ Friend Class frmDescEdit
                                 txtViewFile.Text = Trim(Desc.DescriptiveText)
                                 txtViewFile.SelectionStart = InStr(1, txtViewFile.Text, strKeyWord) - 1
                                 txtViewFile.SelectionLength = Len(strKeyWord)
-                                lngStart = txtViewFile.SelectionStart
+                                lngStart = txtViewFile.SelectionStart + Len(strKeyWord)
                                 Exit For
                             End If
                         End If

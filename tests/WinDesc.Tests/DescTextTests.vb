@@ -233,6 +233,8 @@ Public Class DescTextTests
         Run(e, "cmdReplace_Click", Nothing, EventArgs.Empty)
         Assert.Equal("NEAR AN ELM", TextOf(1))
         Assert.Equal("AN OAK AND AN OAK", e.txtViewFile.Text)
+        Run(e, "cmdFindNext_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(14, e.txtViewFile.SelectionStart)
         Assert.Equal("NO TREE", TextOf(2))
         e.Close()
     End Sub
