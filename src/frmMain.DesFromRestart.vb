@@ -130,7 +130,7 @@ ErrorHandler:
 
     ''' <summary>The work of DevTools > Create > .des File From Restart File into DesFile: a header
     ''' record, then one record a PID of the restart file, filled from its IDB data and history;
-    ''' False (with TmpError) when a download stops it.</summary>
+    ''' False (with TmpError) when a download, a write or the sort stops it.</summary>
     Friend Function MakeDesFromRestart(ByVal TmpRestartName As String, ByRef TmpError As String) As Boolean
         Dim TmpIDBData() As String, TmpData() As String, TmpPIDs() As String, TmpHData() As String, TmpVData() As String
         Dim ReadOnlyFile As Boolean
@@ -155,6 +155,7 @@ ErrorHandler:
         ' Record 0 is written with SSNum "0000" before any point records.
         Desc.SSNum = "0000"
         WriteRecord(DesFile, CurrRecord, ReadOnlyFile, TmpError)
+        If TmpError <> "" Then Return False
 
         ' Show progress bar
         PB.Maximum = UBound(TmpData) + 1
@@ -280,6 +281,7 @@ ErrorHandler:
 
                 ' Now append the completed record
                 WriteRecord(DesFile, CurrRecord, ReadOnlyFile, TmpError)
+                If TmpError <> "" Then Return False
 
                 ' Blank variable for next record
                 ClearDescVariable()
@@ -288,6 +290,7 @@ ErrorHandler:
 
         ' Sort file
         ReIndex(DesFile, TmpError)
+        If TmpError <> "" Then Return False
 
         Return True
     End Function

@@ -331,6 +331,10 @@ Public Class NgsAndDevToolsTests
         Assert.StartsWith("THE STATION IS LOCATED", d.HistoricalText)
         Assert.Contains(vbCrLf & vbCrLf & "RECOVERED IN GOOD CONDITION.", d.HistoricalText)
         Assert.Equal({"HV0041", "MILL POND"}, {Mark(2).Pid, Trim(Mark(2).Designation)})
+        ' A .des that cannot be written is an error, not a file created.
+        DesFile = Path.Combine(Dir, "gone", "job3.des")
+        Assert.False(New frmMain().MakeDesFromRestart(rs, err))
+        Assert.NotEqual("", err)
     End Sub
 
     <Fact>
