@@ -48,7 +48,10 @@ ErrHandler:
         If isValidPID(Selected) Then
             Call GetIDBData(Selected, PIDs, gblTimeOut, ErrMsg)
             If ErrMsg <> "" Then GoTo ErrHandler
-            If Not ListNeighborsByPID(PIDs, PidList, ErrMsg) Then Exit Sub
+            If Not ListNeighborsByPID(PIDs, PidList, ErrMsg) Then
+                If ErrMsg <> "" Then GoTo ErrHandler
+                Exit Sub
+            End If
         Else
             MsgBox("Invalid PID.", vbExclamation)
         End If
@@ -66,7 +69,8 @@ ErrHandler:
 
     ''' <summary>The work of DevTools > Neighbors by PID on the mark's IDB record (PIDs): loads
     ''' it, downloads its neighbors and lists them with distance and direction in a new viewer
-    ''' (PidList holds the listing); False when the viewer was canceled.</summary>
+    ''' (PidList holds the listing); False when the viewer was canceled or the record did not load
+    ''' (ErrMsg).</summary>
     Friend Function ListNeighborsByPID(ByVal PIDs() As String, ByRef PidList As String, ByRef ErrMsg As String) As Boolean
         Dim Pt() As String
         Dim Nlats() As String
@@ -96,6 +100,7 @@ ErrHandler:
 
         PidList = Join(PIDs, "|")
         Call LoadDescFromIDB(PidList, "", "", True, False, True, False, ErrMsg)
+        If ErrMsg <> "" Then Return False
 
         If Not IsFormLoaded("frmNeighbors") Then
             fEdit = New frmEdit
@@ -298,11 +303,11 @@ ErrHandler:
         Path = System.IO.Path.GetDirectoryName(OFD1.FileName)
         For Each FileNm In OFD1.FileNames
 
-            ' InStr matches ".des" anywhere in the full path, not only at the end.
-            If InStr(1, FileNm, ".des") > 0 Then ' we don't allow converting .des files to avoid corrupting Desfile names
+            ' InStr matches ".des" in any case anywhere in the full path, not only at the end.
+            If InStr(1, FileNm, ".des", CompareMethod.Text) > 0 Then ' we don't allow converting .des files to avoid corrupting Desfile names
                 ErrMsg = "Cannot convert .des file!"
 
-            ElseIf InStr(1, FileNm, ".dsc") > 0 Then ' or .dsc files, being small and unlikely candidates
+            ElseIf InStr(1, FileNm, ".dsc", CompareMethod.Text) > 0 Then ' or .dsc files, being small and unlikely candidates
                 ErrMsg = "Cannot convert .dsc file!"
             Else
 

@@ -317,6 +317,9 @@ Public Class NgsAndDevToolsTests
         Assert.Equal({"HV0047", "HV0048", "HV0049", "HV0050", "HV0052", "HV0041"}, rows.Select(Function(r) Left(r, 6)).ToArray)
         Assert.Equal("HV0048|0.015|041-58-42|" & "TOWER BASE RM 1".PadRight(50) & "|CGS   |19750612|DR|07|S|      |        |MD|045|" & "TOWER BASE NO 1 1975".PadRight(30), rows(1))
         Assert.All(rows, Sub(r) Assert.Equal(Split(list, vbCrLf)(3).Length, r.Length))
+        ' An IDB reply with no record lists nothing and hands back the load's error.
+        Assert.False(m.ListNeighborsByPID({""}, list, err))
+        Assert.Equal("No IDB data!", err)
     End Sub
 
     <Fact>
