@@ -102,8 +102,8 @@ ErrHandler:
                             Return "Invalid data format!"
                         End If
                         ' A description starting with a date is not used as the designation, so
-                        ' varDesig keeps its earlier value.
-                        If Not IsDate(VB.Left(vDat(2), 9)) Then varDesig = Trim(UCase(vDat(2)))
+                        ' a new mark from such a waypoint gets none.
+                        If Not IsDate(VB.Left(vDat(2), 9)) Then varDesig = Trim(UCase(vDat(2))) Else varDesig = ""
                         varLat = VB.Left(vDat(4), 11)
                         varLat = Replace(varLat, " ", "")
                         varLon = Mid(vDat(4), 13)

@@ -382,12 +382,15 @@ Public Class ToolsTests
         File.WriteAllLines(g, {"Grid" & vbTab & "Lat/Lon hddd" & Chr(176) & "mm'ss.s""", "Datum" & vbTab & "NAD83",
             "Header" & vbTab & "Name" & vbTab & "Description" & vbTab & "Type" & vbTab & "Position",
             "Waypoint" & vbTab & "AB1234" & vbTab & "ALPHA" & vbTab & "User Waypoint" & vbTab & "N38 30 00.1 W077 15 00.2",
-            "Waypoint" & vbTab & "ECHO" & vbTab & "echo" & vbTab & "User Waypoint" & vbTab & "N38 31 00.0 W77 16 00.0"})
+            "Waypoint" & vbTab & "ECHO" & vbTab & "echo" & vbTab & "User Waypoint" & vbTab & "N38 31 00.0 W77 16 00.0",
+            "Waypoint" & vbTab & "AB9999" & vbTab & "15-DEC-26 10:31:00" & vbTab & "User Waypoint" & vbTab & "N38 32 00.0 W77 17 00.0"})
         Dim added, updated As Short, vStr As String = ""
         Dim m As New frmMain
         Assert.Equal("", m.GetPositionsFromGarmin(g, added, updated, vStr))
         Assert.Equal("", vStr)
-        Assert.Equal({1S, 1S}, {added, updated})
+        Assert.Equal({2S, 1S}, {added, updated})
+        ' A new mark whose waypoint description is a date has no designation, not ECHO's.
+        Assert.Equal({"AB9999", ""}, {Mark(4).Pid, Trim(RemNull(Mark(4).Designation))})
         Dim d As DescRecord = Mark(1)
         Assert.Equal({"N383000.1", "W0771500.2", "O", "83"}, {d.Hemi1 & Trim(d.Latitude), d.Hemi2 & Trim(d.Longitude), d.HSource, d.HDat})
         d = Mark(3)
