@@ -647,10 +647,11 @@ Partial Friend Class frmMain
                     Next shtLoop
 
                     '   CONVERT NAD83 EASTING AND NORTHING TO LAT AND LON FOR SAVING
-                    If strHold2 <> "" And strData <> "" Then
-                        ' Conversion needs both values. Unit text other than iFT or sFT is taken
-                        ' as meters. The projection is chosen by the two characters at position
-                        ' 225 of strProjParams, and the result in radians is written as DMS.
+                    If strHold2 <> "" And strData <> "" And strProjParams <> "" Then
+                        ' Conversion needs both values and a zone. Unit text other than iFT or
+                        ' sFT is taken as meters. The projection is chosen by the two characters
+                        ' at position 225 of strProjParams, and the result in radians is written
+                        ' as DMS.
                         dblNorth = Val(strHold2)
                         dblEast = Val(strData)
                         If strImportUnits = "iFT" Then
