@@ -242,7 +242,7 @@ ErrHandler:
                 intPWidth = CInt(e.Graphics.MeasureString(strHeader2, PF).Width)    'width of description
                 intPHeight = CInt(e.Graphics.MeasureString(strHeader2, PF).Height)  'height of description
                 intPLeft = CInt((intPaperWidth - intPWidth) / 2)                   'horiz center on page
-                intPTop = CInt(intYMargin + ((intPrintHeight - intPHeight) / 2))    'vert center on page
+                intPTop = intPTop + (intPHeight * 2)                                'two lines below the first header
                 e.Graphics.DrawString(strHeader2, PF, System.Drawing.Brushes.Black, intPLeft, intPTop)
                 intLineNum = 5
             End If

@@ -197,23 +197,28 @@ Public Class ExportMergePrintTests
 
     <Fact>
     Public Sub PrintedHeaderIsCenteredAcrossThePage()
-        ' The header is the only text below the page's top quarter.
-        Dim m As New frmMain, pc As New PreviewPrintController
-        m.arrPrint = {"X"}
-        m.strHeader1 = "PROJECT HEADER"
-        m.PF = New System.Drawing.Font("Courier New", 12.0!)
-        SetField(m, "intMaxLines", 50S)
-        m.PrintDocument1.PrintController = pc
-        m.PrintDocument1.Print()
-        Dim b As New System.Drawing.Bitmap(pc.GetPreviewPageInfo()(0).Image)
-        Dim xs As New List(Of Integer)
-        For y As Integer = b.Height \ 4 To b.Height - 1 Step 2
-            For x As Integer = 0 To b.Width - 1
-                If b.GetPixel(x, y).GetBrightness < 0.5 Then xs.Add(x)
+        ' The header is the only text below the page's top quarter; a second header line stands
+        ' apart from the first, as a second band of inked rows.
+        For Each second As String In {"", "SECOND LINE"}
+            Dim m As New frmMain, pc As New PreviewPrintController
+            m.arrPrint = {"X"}
+            m.strHeader1 = "PROJECT HEADER"
+            m.strHeader2 = second
+            m.PF = New System.Drawing.Font("Courier New", 12.0!)
+            SetField(m, "intMaxLines", 50S)
+            m.PrintDocument1.PrintController = pc
+            m.PrintDocument1.Print()
+            Dim b As New System.Drawing.Bitmap(pc.GetPreviewPageInfo()(0).Image)
+            Dim xs As New List(Of Integer), ys As New List(Of Integer)
+            For y As Integer = b.Height \ 4 To b.Height - 1 Step 2
+                For x As Integer = 0 To b.Width - 1
+                    If b.GetPixel(x, y).GetBrightness < 0.5 Then xs.Add(x) : ys.Add(y)
+                Next
             Next
+            Assert.NotEmpty(xs)
+            Assert.InRange((xs.Min + xs.Max) / 2 / b.Width, 0.45, 0.55)
+            Assert.Equal(If(second = "", 1, 2), ys.Distinct.Count(Function(y) Not ys.Contains(y - 2)))
         Next
-        Assert.NotEmpty(xs)
-        Assert.InRange((xs.Min + xs.Max) / 2 / b.Width, 0.45, 0.55)
     End Sub
 
     <Fact>
