@@ -302,6 +302,7 @@ Partial Module modIntData
 
 			GetIntData(strURL, strIDBData, gblTimeOut, 3, ErrMsg)
 
+ParseReply:
 			If ErrMsg = "" Then
                 arrData = JsonConvert.DeserializeObject(Of clsMultineighbor())(strIDBData)
 
@@ -327,7 +328,8 @@ Partial Module modIntData
 					If ErrMsg = "" Then
 						strData = strData & strIDBData
 						x4 = 0
-						Exit Do
+						' The retry's reply is read as the first one's would have been.
+						GoTo ParseReply
 					End If
 					If x4 = 40 Then
 						Exit For

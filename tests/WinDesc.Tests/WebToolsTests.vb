@@ -129,6 +129,27 @@ Public Class WebToolsTests
         Assert.Equal(16, UBound(Split(rows(0), "|")))
         Assert.Equal("HV0041", Split(rows(0), "|")(1))
         Assert.True(Split(nb(0), vbCrLf).Length > 4)
+        ' The service answers "null" once; the retry 10 s later gets the neighbors.
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port, h As New Net.HttpListener, srv As String = BaseUrl
+        l.Stop()
+        h.Prefixes.Add("http://127.0.0.1:" & port & "/")
+        h.Start()
+        Dim th As New Threading.Thread(Sub()
+                                           For k As Integer = 1 To 2
+                                               Dim c As Net.HttpListenerContext = h.GetContext()
+                                               Dim b() As Byte = Text.Encoding.UTF8.GetBytes(If(k = 1, "null", New Net.WebClient().DownloadString(srv & c.Request.RawUrl)))
+                                               c.Response.OutputStream.Write(b, 0, b.Length) : c.Response.Close()
+                                           Next
+                                       End Sub)
+        th.Start()
+        BaseUrl = "http://127.0.0.1:" & port
+        ReDim nb(1)
+        GetNeighborsForAllJSON({"382215.12345", "382301.33"}, {"0753612.54321", "0753501.2"}, nb, msg, True)
+        h.Stop()
+        Assert.Equal("", msg)
+        Assert.StartsWith("|HV0041|", nb(1))
     End Sub
 
     <Fact>
