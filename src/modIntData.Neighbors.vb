@@ -529,6 +529,8 @@ ParseReply:
 		Do While InStr(strData, "<a href") > 0
 			x1 = InStr(1, strData, "<a href")
 			x2 = InStr(x1, strData, ">")
+			' A tag cut off before its ">" runs to the end of the text.
+			If x2 = 0 Then x2 = Len(strData)
 			strData = Left(strData, x1 - 1) & Mid(strData, x2 + 1)
 			strData = Replace(strData, "</a>", "")
 		Loop 

@@ -225,4 +225,11 @@ Public Class WebImportTests
         Assert.Equal("", msg)
         Assert.Contains(" HW0101  DESIGNATION -  BEACH 1957", data)
     End Sub
+
+    <Fact>
+    Public Sub DatasheetLinksKeepTheirTextAndACutOffLinkEndsIt()
+        Dim t As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() RemoveHyperlink("SEE <a href=""ds?HV0041"">HV0041</a> AND <a href=""ds?HV00"))
+        Assert.True(t.Wait(5000))
+        Assert.Equal("SEE HV0041 AND ", t.Result)
+    End Sub
 End Class
