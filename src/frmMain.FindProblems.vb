@@ -251,8 +251,10 @@ ErrHandler:
 			strAnsArray = Split(strOut(X), "|")
 			If UBound(strAnsArray) > 4 Then
 				' Only records whose field 2 ends in a space keep a value, taken from field 4; the
-				' blanks are removed below.
+				' blanks, and PIDs with no or short data, are removed below.
 				If VB.Right(strAnsArray(2), 1) = " " Then CurrPid(X) = strAnsArray(4) Else CurrPid(X) = ""
+			Else
+				CurrPid(X) = ""
 			End If
 		Next
 
