@@ -32,9 +32,10 @@ Friend Class frmListView
     Private Sub MakeCSVFile(ByRef strFileName As String, ByRef ErrMsg As String)
         On Error GoTo ErrHandler
         Dim FileNum As Short
-        Dim cf As Short, rw As Short, strT As String = ""
+        Dim cf As Short, rw As Short, strT As String = "", RowCount As Short
         '
-        NumRows = ListView1.Items.Count
+        ' Every row, the MEAN DIFFERENCE row too; NumRows stays the marks' count.
+        RowCount = ListView1.Items.Count
         '
         If Me.Controls.Count < 1 Then Exit Sub
         FileNum = FreeFile()
@@ -48,7 +49,7 @@ Friend Class frmListView
                 Print(FileNum, ",")
             End If
         Next cf
-        For rw = 0 To NumRows - 1
+        For rw = 0 To RowCount - 1
             ' The first column is the item's own Text; the rest come from SubItems(1) onward.
             Print(FileNum, ListView1.Items(rw).Text & ",")
             For cf = 1 To NumCols - 1
@@ -807,6 +808,9 @@ ErrHandler:
         Select Case strFunction
             Case "ChgElev"
                 'recalculate Elevations:
+                ' A mark with no DES elevation (read as 0, as in the loop below) cannot hold the
+                ' others, so selecting it changes nothing.
+                If idx < NumRows And Val(ListView1.Items(idx).SubItems(6).Text) = 0 Then Exit Sub
                 AdjElev = Val(ListView1.Items(idx).SubItems(6).Text) - Val(ListView1.Items(idx).SubItems(4).Text)
                 ' Rows 0 to NumRows-1 are the marks; the MEAN DIFFERENCE row sits at index
                 ' NumRows, outside this loop.

@@ -179,6 +179,33 @@ Public Class EditViewTests
     End Sub
 
     <Fact>
+    Public Sub CompareElevationsHoldsOnlyAMarkWithADesElevation()
+        ' ALPHA's DES elevation is 0.02 below its HGZ one; BRAVO has none.
+        Dim f As String = MakeDes(Path.Combine(Dir, "elev.des"), "1|AB1234|ALPHA", "2|AB1235|BRAVO")
+        Dim st As Short, isNew As Boolean, err As String = ""
+        ReadRecord(f, st, 1)
+        Desc.VSource = "A" : Desc.OHt = "100.10000"
+        WriteRecord(f, 1, isNew, err)
+        BbkObsFile = Path.Combine(Dir, "elev.hgz")
+        File.WriteAllLines(BbkObsFile, {"000010*30*0001" & "ALPHA".PadRight(37) & "100.12000".PadLeft(10) & "AB1234", "000020*30*0002" & "BRAVO".PadRight(37) & "50.00000".PadLeft(10) & "AB1235"})
+        Dim lv As New frmListView
+        lv.strFunction = "ChgElev"
+        lv.SetUpForm()
+        lv.Show()
+        ' Selecting BRAVO shifts nothing.
+        lv.ListView1.Items(1).Selected = True
+        Assert.Equal("50.00000", Trim(lv.ListView1.Items(1).SubItems(5).Text))
+        lv.ListView1.Items(1).Selected = False
+        ' The CSV has every row; holding ALPHA afterwards still writes the new mean.
+        ChDir(Dir)
+        Run(lv, "cmdCSVFile_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(4, File.ReadAllLines(Path.Combine(Dir, "Data.csv")).Length)
+        lv.ListView1.Items(0).Selected = True
+        Assert.Equal({"100.10000", "49.98000", "0.00000"}, {0, 1, 2}.Select(Function(i) Trim(lv.ListView1.Items(i).SubItems(If(i = 2, 7, 5)).Text)))
+        lv.Hide()
+    End Sub
+
+    <Fact>
     Public Sub ReplaceDataListsCodesOfTheChosenType()
         Dim d As New dlgRepData
         d.cboDataTypes.Text = "Surf mkr mag code"
