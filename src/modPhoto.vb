@@ -929,11 +929,13 @@ ERR_TRAP:
 
         If intOldWid >= intOldHt Then
             If (intNewWid) < 1024 Or (intNewHt) < 768 Then
+                img.Dispose()
                 blnResized = False
                 Exit Sub
             End If
         Else    'old portrait
             If (intNewWid) < 768 Or (intNewHt) < 1024 Then
+                img.Dispose()
                 blnResized = False
                 Exit Sub
             End If
@@ -1103,6 +1105,7 @@ ERR_TRAP:
         If intLtSide = 0 And intRtSide = 0 And intTop = 0 And intBottom = 0 Then    'autocrop
             If sngFactor < 1 Then       'landscape
                 If intOldHt <= 768 And intOldWid <= 1024 Then
+                    currentBMP.Dispose()
                     blnCropped = False
                 Else
                     If intOldHt > 768 Then                                 'if v high pic
@@ -1132,6 +1135,7 @@ ERR_TRAP:
                 ' Square photos use the tall limits: 1000x1000 is cropped to 768x1000 starting at
                 ' x 116.
                 If intOldHt <= 1024 And intOldWid <= 768 Then
+                    currentBMP.Dispose()
                     blnCropped = False
                 Else
                     If intOldHt > 1024 Then
@@ -1971,18 +1975,21 @@ ERR_TRAP:
         End If
 
         If blnOK = False Then
+            PhotoCurr.Dispose()
             strProblem = "Photo too large!"
             Exit Sub
         End If
 
         'check file naming
         If IsValidPhotoName(strPhotoFilename) = False Then
+            PhotoCurr.Dispose()
             strProblem = "Invalid filename!"
             Exit Sub
         End If
 
         'confirm the file length is < 400k
         If FileLen(strPhotoFilename) > 400000 Then
+            PhotoCurr.Dispose()
             strProblem = "File size too large!"
             Exit Sub
         End If
@@ -2007,6 +2014,7 @@ ERR_TRAP:
             Next intCount
         Catch
         End Try
+        PhotoCurr.Dispose()
 
         If intImageHt > 19 And intImageHt < 24 Then
             strProblem = ""
