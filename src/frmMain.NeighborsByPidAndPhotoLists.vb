@@ -69,8 +69,8 @@ ErrHandler:
 
     ''' <summary>The work of DevTools > Neighbors by PID on the mark's IDB record (PIDs): loads
     ''' it, downloads its neighbors and lists them with distance and direction in a new viewer
-    ''' (PidList holds the listing); False when the viewer was canceled or the record did not load
-    ''' (ErrMsg).</summary>
+    ''' (PidList holds the listing); False when the viewer was canceled or the record or its
+    ''' neighbors did not load (ErrMsg).</summary>
     Friend Function ListNeighborsByPID(ByVal PIDs() As String, ByRef PidList As String, ByRef ErrMsg As String) As Boolean
         Dim Pt() As String
         Dim Nlats() As String
@@ -111,6 +111,7 @@ ErrHandler:
         Nlons(0) = Desc.Longitude
 
         Call GetNeighborsForAllJSON(Nlats, Nlons, Neighbors, ErrMsg, True)
+        If ErrMsg <> "" Then Return False
         Lat1 = DMSToRad(Nlats(0))
         Lon1 = DMSToRad(Nlons(0))
 

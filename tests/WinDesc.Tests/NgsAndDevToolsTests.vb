@@ -320,6 +320,10 @@ Public Class NgsAndDevToolsTests
         ' An IDB reply with no record lists nothing and hands back the load's error.
         Assert.False(m.ListNeighborsByPID({""}, list, err))
         Assert.Equal("No IDB data!", err)
+        ' A record with no position gets no neighbors, and says so.
+        GetIDBData("HV0999", pids, gblTimeOut, err)
+        Assert.False(m.ListNeighborsByPID(pids, list, err))
+        Assert.Equal("No position(s) found for pid(s)", err)
     End Sub
 
     <Fact>
