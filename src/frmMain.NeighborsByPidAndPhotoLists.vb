@@ -105,6 +105,9 @@ ErrHandler:
         If Not IsFormLoaded("frmNeighbors") Then
             fEdit = New frmEdit
             fEdit.Name = "frmNeighbors"
+        Else
+            ' A later query lists into the viewer that is still open.
+            fEdit = TryCast(System.Windows.Forms.Application.OpenForms("frmNeighbors"), frmEdit)
         End If
 
         Nlats(0) = Desc.Latitude

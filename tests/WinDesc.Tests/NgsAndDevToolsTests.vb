@@ -311,6 +311,9 @@ Public Class NgsAndDevToolsTests
         Assert.True(m.ListNeighborsByPID(pids, list, err))
         Dim v As frmEdit = Viewer("Neighbors For TOWER BASE")
         Assert.Equal(list, v.txtEdit.Text)
+        ' A second query, with the viewer still open, lists into it.
+        Assert.True(m.ListNeighborsByPID(pids, list, err))
+        Assert.Equal(list, v.txtEdit.Text)
         v.Close()
         ' Rows under the second rule, nearest first, each as wide as the mark's own row above it.
         Dim rows() As String = Split(list, vbCrLf).Skip(5).ToArray
