@@ -403,8 +403,8 @@ ErrHandler:
         Dim Temp As String = ""
         ' The item text is used as the full path of the file to open.
         strFile = e.ClickedItem.ToString
-        ' Errors from here on are ignored, so a failed open gives no error message and no log
-        ' entry.
+        ' Errors from here on are ignored; OpenFile shows and logs its own, so a failed open is
+        ' still reported.
         On Error Resume Next
 
         '   When the clear list option in the recent files menu is clicked,
